@@ -280,7 +280,7 @@ Partial Friend Class Ana
 
             menuIptal()
 
-            frmLogin.ShowDialog() 'Modal Form'
+            Call New frmLogin303(Function(n) DilKarsiligi(n), KullanilanDil).ShowDialog() 'Modal Form'
 
             OSS_Click()
 

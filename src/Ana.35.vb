@@ -140,7 +140,7 @@ Partial Friend Class Ana
     End Sub
 
     Private Sub ToolStripButton4_Click(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
-        Form1.ShowDialog()
+        frmOgrencilerModern.ShowDialog()
 
     End Sub
 

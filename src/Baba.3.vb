@@ -290,6 +290,10 @@ Partial Public Class Baba
         LisansBilgileriniYenile()
     End Sub
 
+    Private Sub bq(sender As Object, e As EventArgs)
+        LisansBilgileriniYenile()
+    End Sub
+
     Private Sub LisansBilgileriniYenile()
         If lblLisansOzet Is Nothing OrElse Me.IsDisposed Then Return
 

@@ -67,7 +67,7 @@ Partial Public Class Baba
         End If
         '---------------
         Dim Versiyon1 As String, Versiyon As String, Versiyonuk As String
-        Versiyon = Trim(CStr(Year(Now) + 1)) & Trim(CStr(Month(Now))) & Trim(CStr(Day(Now)))
+        Versiyon = Trim(CStr(Year(Now) + 1)) & Trim(CStr(Month(Now))) & Trim(CStr(DateAndTime.Day(Now)))
         dgb = ""
         Snr = ""
         gm = ""

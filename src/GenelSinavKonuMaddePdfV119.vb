@@ -513,7 +513,7 @@ Public NotInheritable Class GenelSinavKonuMaddePdfV119
             Dim totalPct As Double = If(totalQ = 0, 0R, 100.0R * totalR / totalQ)
             AddCompactCard(sec, "KONU EŞLEŞMELERİ ÖZETİ", "Soru: " & totalQ.ToString() & "  |  D: " & totalR.ToString() & "  Y: " & totalW.ToString() & "  B: " & totalB.ToString() & "  |  Başarı: " & totalPct.ToString("0.0", CultureInfo.InvariantCulture) & " %", ScoreColor(totalPct))
         Next
-        Dim renderer As New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Always)
+        Dim renderer As New PdfDocumentRenderer(True)
         renderer.Document = doc
         renderer.RenderDocument()
         renderer.PdfDocument.Save(outputPath)

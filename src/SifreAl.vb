@@ -134,7 +134,7 @@ aaa:
         gecstr = Trim(CStr(Month(Bugun)))
         If Len(gecstr) = 1 Then gecstr = "0" & gecstr
         BYil = BYil & gecstr
-        gecstr = Trim(CStr(Day(Bugun)))
+        gecstr = Trim(CStr(DateAndTime.Day(Bugun)))
         If Len(gecstr) = 1 Then gecstr = "0" & gecstr
         BYil += gecstr
         Dim BYil1, BYil2, Bay1, Bay2, kkk As String

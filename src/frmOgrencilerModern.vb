@@ -122,7 +122,7 @@ Public Class frmOgrencilerModern
         StartPosition = FormStartPosition.CenterParent
 
         ArayuzKur()
-        AddHandler Load, AddressOf Yukle
+        AddHandler Load, Sub(s, e) Yukle()
     End Sub
 
     Private Function Dugme(ByVal yazi As String, ByVal renk As Color) As Button

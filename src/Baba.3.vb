@@ -152,6 +152,7 @@ Partial Public Class Baba
                     seciliDil = iniSatirlari(9).Trim()
                 End If
             End If
+            KullanilanDil = seciliDil
 
             IlkKurulumuHazirla()
             dilSozlugu.Clear()

@@ -33,6 +33,8 @@ Partial Public Class Baba
         Return Math.Max(0R, dogru - yanlis / dy)
     End Function
 
+    Friend Const SonucTablolariSql As String = "CREATE TABLE IF NOT EXISTS SinavOgrenciSonuclari (SinavNo TEXT NOT NULL,SatirNo INTEGER NOT NULL,KaynakSatirNo INTEGER,FormNo INTEGER,Kitapcik TEXT,HamKayit TEXT,OgrenciNo TEXT,ToplamDogru REAL,ToplamYanlis REAL,ToplamBos INTEGER,ToplamIptal INTEGER,ToplamNet REAL,ToplamPuan REAL,PRIMARY KEY(SinavNo,SatirNo));CREATE TABLE IF NOT EXISTS SinavOgrenciDersSonuclari (SinavNo TEXT NOT NULL,SatirNo INTEGER NOT NULL,DersNo INTEGER NOT NULL,Kitapcik TEXT,OgrenciCevap TEXT,DogruCevap TEXT,Dogru INTEGER,Yanlis INTEGER,Bos INTEGER,Iptal INTEGER,Net REAL,Puan REAL,PRIMARY KEY(SinavNo,SatirNo,DersNo));"
+
     Private Shared Sub DegerlendirmeSemasiniGuncelle(con As SQLiteConnection)
         Dim dyVar As Boolean = False
         Using cmd As New SQLiteCommand("PRAGMA table_info(Sinavlar)", con)
@@ -74,6 +76,9 @@ Partial Public Class Baba
             cmd.ExecuteNonQuery()
         End Using
         Using cmd As New SQLiteCommand("CREATE TABLE IF NOT EXISTS DegerlendirmeOzelPuanlar (SinavNo TEXT NOT NULL,DersNo INTEGER NOT NULL CHECK(DersNo BETWEEN 1 AND 50),Kitapcik TEXT NOT NULL CHECK(Kitapcik IN ('A','B','C','D','E','F','G','H','I','J','K','L','M','N','O','P')),SoruNo INTEGER NOT NULL CHECK(SoruNo BETWEEN 1 AND 500),Puan REAL NOT NULL CHECK(Puan >= 0),PRIMARY KEY(SinavNo,DersNo,Kitapcik,SoruNo));CREATE TABLE IF NOT EXISTS DegerlendirmeCevrim (SinavNo TEXT NOT NULL,NetAnahtari INTEGER NOT NULL,Puan REAL NOT NULL,PRIMARY KEY(SinavNo,NetAnahtari));", con)
+            cmd.ExecuteNonQuery()
+        End Using
+        Using cmd As New SQLiteCommand(SonucTablolariSql, con)
             cmd.ExecuteNonQuery()
         End Using
 

@@ -93,6 +93,8 @@ Public NotInheritable Class GenelSinavOssAktarV112
     End Function
 
     Private Shared Sub EnsureSchema(c As SQLiteConnection, tr As SQLiteTransaction)
+        Sql(c, tr, Baba.SonucTablolariSql)
+        If Convert.ToInt32(Scalar(c, tr, "SELECT COUNT(*) FROM pragma_table_info('Sinavlar') WHERE name='DY'")) = 0 Then Sql(c, tr, "ALTER TABLE Sinavlar ADD COLUMN DY REAL NOT NULL DEFAULT 0")
         ' One row per imported file and table. SinavNo is unique, so two sources never share an
         ' exam.
         Sql(c, tr, "CREATE TABLE IF NOT EXISTS _EskiSinavKaynaklari (" &

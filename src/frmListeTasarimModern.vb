@@ -256,7 +256,7 @@ Public Class frmListeTasarimModern
         Using cn As New SQLiteConnection("Data Source=" & dbPath & ";Version=3;Read Only=True;")
             cn.Open()
             ' The exam number is passed as trimmed text.
-            Dim sinavNo As String = Convert.ToString(SinavNo).Trim()
+            Dim sinavNo As String = Convert.ToString(Module1.SinavNo).Trim()
             Using cmd As New SQLiteCommand(
             "SELECT DersNo,DersAdi FROM SinavDersleri WHERE SinavNo=@sinav ORDER BY DersNo", cn)
                 cmd.Parameters.AddWithValue("@sinav", sinavNo)

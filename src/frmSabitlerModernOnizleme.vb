@@ -439,7 +439,7 @@ Public Class frmSabitlerModernOnizleme
         dtTarih.Format = DateTimePickerFormat.[Short]
         cmbSinavTipi.DropDownStyle = ComboBoxStyle.DropDownList
         cmbSinavTipi.Items.Add(D(208, ""))
-        For sinavNo = 1 To 5
+        For sinavNo As Integer = 1 To 5
             cmbSinavTipi.Items.Add(sinavNo.ToString())
         Next
         cmbSinavTipi.SelectedIndex = 0
@@ -801,9 +801,11 @@ Public Class frmSabitlerModernOnizleme
             End Using
             ' PratikKatsayi sütunu eski veritabanlarında yoksa eklenir.
             Dim pratikKatsayiVar As Boolean = False
+            Dim dersSutunlari As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             Using cmd As New SQLiteCommand("PRAGMA table_info(SinavDersleri)", conn)
                 Using reader = cmd.ExecuteReader()
                     While reader.Read()
+                        dersSutunlari.Add(Convert.ToString(reader("name")))
                         If String.Equals(Convert.ToString(reader("name")), "PratikKatsayi", StringComparison.OrdinalIgnoreCase) Then pratikKatsayiVar = True
                     End While
                 End Using
@@ -818,6 +820,15 @@ Public Class frmSabitlerModernOnizleme
                     cmd.ExecuteNonQuery()
                 End Using
             End If
+            For Each sutun In {"BarajAktif INTEGER NOT NULL DEFAULT 0", "BarajOrani REAL NOT NULL DEFAULT 50", "AltLimit REAL NOT NULL DEFAULT 0", "AltLimitAktif INTEGER NOT NULL DEFAULT 0"}
+                If dersSutunlari.Contains(sutun.Split(" "c)(0)) Then Continue For
+                Using cmd As New SQLiteCommand("ALTER TABLE SinavDersleri ADD COLUMN " & sutun, conn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Using cmd As New SQLiteCommand("CREATE TABLE IF NOT EXISTS SinavPuanlamaAyarlari (SinavNo TEXT PRIMARY KEY, Bucuklu INTEGER NOT NULL DEFAULT 0)", conn)
+                cmd.ExecuteNonQuery()
+            End Using
         End Using
     End Sub
 

@@ -75,7 +75,7 @@ Partial Public Class Baba
         '---------------------------------------------------
         tr = Format(Now, "dd.MM.yyyy")
         aa = tr
-        If CDate(aa) < CDate("28.06.2008") Then
+        If Date.ParseExact(aa, "dd.MM.yyyy", Nothing) < #6/28/2008# Then
             MsgBox("Sistem tarihini kontrol ediniz")
             End
         End If
@@ -341,7 +341,7 @@ Partial Public Class Baba
             cc = Karshi & aa
             gdona = cc
             xxcc = bb
-            TarihiAl = CDate(tr)
+            TarihiAl = Date.ParseExact(tr, "dd.MM.yyyy", Nothing)
             Demomu = 0
         Else
             Demomu = 1

@@ -344,6 +344,7 @@ CREATE TABLE "Kod_003" (
 CREATE INDEX "Kod_003_Sec_Kod" ON "Kod_003" ("Sec_Kod");
 
 CREATE TABLE "PuanTablo" (
+  "Kimlik" INTEGER PRIMARY KEY,
   "s_no" TEXT(4) COLLATE NOCASE,
   "A" SHORT,
   "B" SHORT,

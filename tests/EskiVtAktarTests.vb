@@ -56,6 +56,10 @@ Public Class EskiVtAktarTests
         GenelSinavEskiVtV101.OrtakTablolariAktar(yollar)
         GenelSinavEskiKodArsiviV103.Aktar(yollar)
         GenelSinavKod001V107.Uygula()
+        ' The exam picker shown at start makes Sinavlar, which the last stage fills.
+        Using s As New frmSinavSecModern()
+            GetType(frmSinavSecModern).GetMethod("FormLoaded", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s, New Object() {s, EventArgs.Empty})
+        End Using
         GenelSinavOssAktarV112.Aktar(yollar)
 
         Using cn As New SQLiteConnection("Data Source=" & GenelSinavDillerV97.DbYolu & ";Version=3;")

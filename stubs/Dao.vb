@@ -204,7 +204,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
 
         Friend Function TabloAdi(ad As String) As String
             Using cmd As New SQLiteCommand("SELECT name FROM sqlite_master WHERE type='table' AND name=@n COLLATE NOCASE", Cn)
-                cmd.Parameters.AddWithValue("@n", ad)
+                cmd.Parameters.AddWithValue("@n", ad.Trim())
                 Return TryCast(cmd.ExecuteScalar(), String)
             End Using
         End Function
@@ -297,7 +297,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Get
                 Dim l = Liste()
                 If TypeOf Index Is String Then
-                    Dim t = l.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                    Dim t = l.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index).Trim(), StringComparison.OrdinalIgnoreCase))
                     If t IsNot Nothing Then Return t
                 ElseIf CInt(Index) >= 0 AndAlso CInt(Index) < l.Count Then
                     Return l(CInt(Index))

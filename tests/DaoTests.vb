@@ -2,11 +2,12 @@ Imports System.Reflection
 Imports LanteLix
 Imports Microsoft.Office.Interop.Access.Dao
 
-' The legacy database jobs through Ana's and Module1's own DAO code, on the shipped sinav.accdb.
+' The legacy database jobs through Ana's and Module1's own DAO code, on the shipped database.
 Public Class DaoTests
-    ' A copy of the shipped sinav.accdb in a fresh folder, made the current folder as Ana does.
+    ' A copy of the shipped empty database (sinavbos.accdb: sinav.accdb as built, which runs change)
+    ' in a fresh folder, made the current folder as Ana does.
     Private Shared Function YeniKlasor() As String
-        Dim kaynak = Path.Combine(Path.GetDirectoryName(GetType(DaoTests).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinav.accdb")
+        Dim kaynak = Path.Combine(Path.GetDirectoryName(GetType(DaoTests).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb")
         Dim klasor = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(klasor)
         File.Copy(kaynak, Path.Combine(klasor, "sinav.accdb"))

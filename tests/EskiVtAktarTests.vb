@@ -7,7 +7,7 @@ Imports LanteLix
 Public Class EskiVtAktarTests
     <Fact>
     Public Sub FiveStagesBringLegacyRowsIntoModernDatabase()
-        Dim kaynak = Path.Combine(Path.GetDirectoryName(GetType(EskiVtAktarTests).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinav.accdb")
+        Dim kaynak = Path.Combine(Path.GetDirectoryName(GetType(EskiVtAktarTests).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb")
         Dim klasor = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(klasor)
         Dim dosya = Path.Combine(klasor, "eski.accdb")

@@ -416,18 +416,21 @@ Namespace Microsoft.Office.Interop.Access.Dao
     Public Class Fields
         Implements IEnumerable
         Private ReadOnly Liste As List(Of Field)
+        Private ReadOnly Adlar As New Dictionary(Of String, Field)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Ekle As Action(Of Field)
 
         Friend Sub New(liste As List(Of Field), ekle As Action(Of Field))
             Me.Liste = liste
             Me.Ekle = ekle
+            For Each f In liste
+                If Not Adlar.ContainsKey(f.Name) Then Adlar.Add(f.Name, f)
+            Next
         End Sub
 
         Default Public ReadOnly Property Item(Index As Object) As Field
             Get
                 If TypeOf Index Is String Then
-                    Dim f = Liste.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If f IsNot Nothing Then Return f
+                    If Adlar.ContainsKey(CStr(Index)) Then Return Adlar(CStr(Index))
                 ElseIf CInt(Index) >= 0 AndAlso CInt(Index) < Liste.Count Then
                     Return Liste(CInt(Index))
                 End If
@@ -619,6 +622,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         Private _Index As String
         Private IndexKolon As Integer()
         Private _NoMatch As Boolean
+        Private _Fields As Fields
 
         ' Table-type recordset: all rows of the table in physical order.
         Friend Sub New(db As Database, tablo As String)
@@ -712,7 +716,8 @@ Namespace Microsoft.Office.Interop.Access.Dao
 
         Public ReadOnly Property Fields As Fields
             Get
-                Return New Fields(Alanlar, Nothing)
+                If _Fields Is Nothing Then _Fields = New Fields(Alanlar, Nothing)
+                Return _Fields
             End Get
         End Property
 

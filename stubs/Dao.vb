@@ -73,10 +73,10 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Return 0
         End Function
 
-        ' DAO type -> declared SQLite type of a new column.
+        ' DAO type -> declared SQLite type of a new column. Yes/No holds no Null, as in Access.
         Friend Function TipAdi(tip As Short, boy As Integer) As String
             Select Case tip
-                Case DataTypeEnum.dbBoolean : Return "BIT"
+                Case DataTypeEnum.dbBoolean : Return "BIT NOT NULL DEFAULT 0"
                 Case DataTypeEnum.dbByte : Return "BYTE"
                 Case DataTypeEnum.dbInteger : Return "SHORT"
                 Case DataTypeEnum.dbLong : Return "LONG"

@@ -796,27 +796,36 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 End Try
             Next
             Iptal()
-            Dim sirala = If(Comparison.Trim().StartsWith("<"), Enumerable.Range(0, Satirlar.Count).Reverse(), Enumerable.Range(0, Satirlar.Count))
-            For Each i In sirala
-                Dim c = 0
-                For k = 0 To anahtar.Length - 1
-                    c = Karsilastir(Satirlar(i).D(IndexKolon(k)), anahtar(k))
-                    If c <> 0 Then Exit For
-                Next
-                Dim uyar As Boolean
-                Select Case Comparison.Trim()
-                    Case "=" : uyar = (c = 0)
-                    Case ">=" : uyar = (c >= 0)
-                    Case ">" : uyar = (c > 0)
-                    Case "<=" : uyar = (c <= 0)
-                    Case "<" : uyar = (c < 0)
-                End Select
-                If uyar Then
-                    Konum = i
-                    _NoMatch = False
-                    Return
-                End If
-            Next
+            ' Rows are in key order: binary search for the first row at or past the key.
+            Dim karsi = Function(i As Integer) As Integer
+                            For k = 0 To anahtar.Length - 1
+                                Dim c = Karsilastir(Satirlar(i).D(IndexKolon(k)), anahtar(k))
+                                If c <> 0 Then Return c
+                            Next
+                            Return 0
+                        End Function
+            Dim ilk = Function(esitDahil As Boolean) As Integer
+                          Dim alt = 0, ust = Satirlar.Count
+                          While alt < ust
+                              Dim orta = (alt + ust) \ 2
+                              Dim c = karsi(orta)
+                              If c > 0 OrElse (esitDahil AndAlso c = 0) Then ust = orta Else alt = orta + 1
+                          End While
+                          Return alt
+                      End Function
+            Dim yer As Integer
+            Select Case Comparison.Trim()
+                Case "=" : yer = ilk(True) : If yer < Satirlar.Count AndAlso karsi(yer) <> 0 Then yer = -1
+                Case ">=" : yer = ilk(True)
+                Case ">" : yer = ilk(False)
+                Case "<=" : yer = ilk(False) - 1
+                Case Else : yer = ilk(True) - 1
+            End Select
+            If yer >= 0 AndAlso yer < Satirlar.Count Then
+                Konum = yer
+                _NoMatch = False
+                Return
+            End If
             _NoMatch = True
             Konum = Satirlar.Count
         End Sub
@@ -864,20 +873,24 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 Else
                     Db.Calistir("INSERT INTO " & Tirnak(Tablo) & " (" & String.Join(", ", kolonlar.Select(Function(i) Tirnak(Alanlar(i).Name))) & ") VALUES (" & String.Join(", ", kolonlar.Select(Function(i, j) "@p" & j)) & ")", degerler)
                 End If
-                Dim s As New Satir With {.Id = Db.Cn.LastInsertRowId, .D = Tampon}
-                If IndexKolon Is Nothing Then
-                    Satirlar.Add(s)
-                Else
-                    Dim yer = Satirlar.FindIndex(Function(x) AnahtarKarsilastir(x, s) > 0)
-                    Satirlar.Insert(If(yer < 0, Satirlar.Count, yer), s)
-                End If
+                Yerlestir(New Satir With {.Id = Db.Cn.LastInsertRowId, .D = Tampon})
             ElseIf kolonlar.Count > 0 Then
                 Db.Calistir("UPDATE " & Tirnak(Tablo) & " SET " & String.Join(", ", kolonlar.Select(Function(i, j) Tirnak(Alanlar(i).Name) & " = @p" & j)) & " WHERE rowid = " & Satirlar(Konum).Id, degerler)
                 Satirlar(Konum).D = Tampon
+                If IndexKolon IsNot Nothing Then
+                    Satirlar.RemoveAt(Konum)
+                    Yerlestir(simdiki)
+                End If
             End If
             Db.ExcelDegisti = True
             Tampon = Nothing
             Konum = If(simdiki Is Nothing, Satirlar.Count, Satirlar.IndexOf(simdiki))
+        End Sub
+
+        ' A written row goes to its key place under an index, else to the end.
+        Private Sub Yerlestir(s As Satir)
+            Dim yer = If(IndexKolon Is Nothing, -1, Satirlar.FindIndex(Function(x) AnahtarKarsilastir(x, s) > 0))
+            Satirlar.Insert(If(yer < 0, Satirlar.Count, yer), s)
         End Sub
 
         Public Sub Delete()

@@ -119,4 +119,35 @@ Public Class DaoTests
         Assert.Equal(2, db.OpenRecordset("select * from PuanTablo where s_no='0002'").RecordCount)
         db.Close()
     End Sub
+
+    ' Ana's exam delete (Button1): Seek on sabit and Cevap, Delete there, delete loop on the
+    ' exam's PuanTablo rows and drop of its oss table; other exams stay.
+    <Fact>
+    Public Sub AnaDeletesChosenExamRows()
+        YeniKlasor()
+        Dim db = Module1.AccessDatabaseEngine.OpenDatabase(Module1.SinavDosyaAdi)
+        For Each no In {"0001", "0002"}
+            Ekle(db, "sabit", "S_NO", no)
+            Ekle(db, "Cevap", "S_No", no)
+            Ekle(db, "PuanTablo", "s_no", no, "A", 1)
+            Ekle(db, "PuanTablo", "s_no", no, "A", 2)
+        Next
+        Using f As New Ana()
+            Cagir(f, "CreateTableDefX", "oss0002")
+            Dim alan = Function(ad As String) GetType(Ana).GetField(ad, BindingFlags.NonPublic Or BindingFlags.Instance)
+            alan("dbsOss").SetValue(f, db)
+            alan("rsSabit").SetValue(f, db.OpenRecordset("sabit"))
+            alan("rsCevap").SetValue(f, db.OpenRecordset("Cevap"))
+            Module1.SinavNo = Nothing
+            f.List4.Items.Add("0002 - deneme")
+            f.List4.SelectedIndex = 0
+            Cagir(f, "Button1_Click", f, EventArgs.Empty)
+        End Using
+        For Each t In {"sabit", "Cevap", "PuanTablo"}
+            Assert.Equal("0001", db.OpenRecordset("select * from " & t & " order by 1").Fields(If(t = "PuanTablo", 1, 0)).Value)
+            Assert.Equal(If(t = "PuanTablo", 2, 1), db.OpenRecordset(t).RecordCount)
+        Next
+        Assert.DoesNotContain("oss0002", db.TableDefs.Cast(Of TableDef).Select(Function(t) t.Name))
+        db.Close()
+    End Sub
 End Class

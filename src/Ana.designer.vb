@@ -408,7 +408,7 @@ Partial Friend Class Ana
         Me.Frame5.Controls.Add(Me._Image13_7)
         Me.Frame5.Controls.Add(Me._Image13_8)
         Me.Frame5.Controls.Add(Me._Image13_9)
-        Me.Frame5.Location = New System.Drawing.Point(4, 574)
+        Me.Frame5.Location = New System.Drawing.Point(4, 654)
         Me.Frame5.Name = "Frame5"
         Me.Frame5.Size = New System.Drawing.Size(90, 60)
         Me.Frame5.Text = "%"
@@ -424,7 +424,7 @@ Partial Friend Class Ana
         Me.Frame13.Controls.Add(Me.Command45)
         Me.Frame13.Location = New System.Drawing.Point(4, 68)
         Me.Frame13.Name = "Frame13"
-        Me.Frame13.Size = New System.Drawing.Size(600, 104)
+        Me.Frame13.Size = New System.Drawing.Size(600, 106)
         Me.Frame13.Visible = False
         '
         'Frame1
@@ -466,13 +466,13 @@ Partial Friend Class Ana
         Me.Frame3.Controls.Add(Me.Command5)
         Me.Frame3.Location = New System.Drawing.Point(4, 68)
         Me.Frame3.Name = "Frame3"
-        Me.Frame3.Size = New System.Drawing.Size(980, 500)
+        Me.Frame3.Size = New System.Drawing.Size(980, 580)
         Me.Frame3.Text = "Listeler"
         Me.Frame3.Visible = False
         '
         'Label14
         '
-        Me.Label14.Location = New System.Drawing.Point(100, 608)
+        Me.Label14.Location = New System.Drawing.Point(100, 680)
         Me.Label14.Name = "Label14"
         Me.Label14.Size = New System.Drawing.Size(880, 22)
         Me.Label14.Visible = False
@@ -495,7 +495,7 @@ Partial Friend Class Ana
         '
         Me.Button20.Location = New System.Drawing.Point(845, 70)
         Me.Button20.Name = "Button20"
-        Me.Button20.Size = New System.Drawing.Size(135, 30)
+        Me.Button20.Size = New System.Drawing.Size(135, 40)
         Me.Button20.Text = "Dönem Değiştir"
         '
         'PictureBox24
@@ -526,7 +526,7 @@ Partial Friend Class Ana
         '
         Me.Image14.Location = New System.Drawing.Point(0, 40)
         Me.Image14.Name = "Image14"
-        Me.Image14.Size = New System.Drawing.Size(1000, 640)
+        Me.Image14.Size = New System.Drawing.Size(1000, 720)
         Me.Image14.Visible = False
         '
         '_Image13_11
@@ -647,27 +647,27 @@ Partial Friend Class Ana
         '
         'Button9
         '
-        Me.Button9.Location = New System.Drawing.Point(165, 60)
+        Me.Button9.Location = New System.Drawing.Point(165, 56)
         Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(100, 32)
+        Me.Button9.Size = New System.Drawing.Size(100, 40)
         '
         'Button10
         '
-        Me.Button10.Location = New System.Drawing.Point(270, 60)
+        Me.Button10.Location = New System.Drawing.Point(270, 56)
         Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(100, 32)
+        Me.Button10.Size = New System.Drawing.Size(100, 40)
         '
         'Command44
         '
-        Me.Command44.Location = New System.Drawing.Point(380, 60)
+        Me.Command44.Location = New System.Drawing.Point(380, 56)
         Me.Command44.Name = "Command44"
-        Me.Command44.Size = New System.Drawing.Size(100, 32)
+        Me.Command44.Size = New System.Drawing.Size(100, 40)
         '
         'Command45
         '
-        Me.Command45.Location = New System.Drawing.Point(485, 60)
+        Me.Command45.Location = New System.Drawing.Point(485, 56)
         Me.Command45.Name = "Command45"
-        Me.Command45.Size = New System.Drawing.Size(100, 32)
+        Me.Command45.Size = New System.Drawing.Size(100, 40)
         '
         'List4
         '
@@ -680,13 +680,13 @@ Partial Friend Class Ana
         '
         Me.Button1.Location = New System.Drawing.Point(500, 24)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(100, 32)
+        Me.Button1.Size = New System.Drawing.Size(100, 40)
         '
         'Button2
         '
-        Me.Button2.Location = New System.Drawing.Point(500, 62)
+        Me.Button2.Location = New System.Drawing.Point(500, 70)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(100, 32)
+        Me.Button2.Size = New System.Drawing.Size(100, 40)
         '
         'List3
         '
@@ -721,7 +721,7 @@ Partial Friend Class Ana
         Me.GroupBox4.Controls.Add(Me.Button17)
         Me.GroupBox4.Location = New System.Drawing.Point(330, 24)
         Me.GroupBox4.Name = "GroupBox4"
-        Me.GroupBox4.Size = New System.Drawing.Size(302, 214)
+        Me.GroupBox4.Size = New System.Drawing.Size(302, 226)
         Me.GroupBox4.Text = "Sınavlar"
         Me.GroupBox4.Visible = False
         '
@@ -739,138 +739,138 @@ Partial Friend Class Ana
         Me.GroupBox1.Controls.Add(Me.Button8)
         Me.GroupBox1.Location = New System.Drawing.Point(330, 24)
         Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(310, 250)
+        Me.GroupBox1.Size = New System.Drawing.Size(310, 262)
         '
         'Command12
         '
-        Me.Command12.Location = New System.Drawing.Point(330, 280)
+        Me.Command12.Location = New System.Drawing.Point(330, 300)
         Me.Command12.Name = "Command12"
-        Me.Command12.Size = New System.Drawing.Size(310, 32)
+        Me.Command12.Size = New System.Drawing.Size(310, 40)
         '
         'Button11
         '
-        Me.Button11.Location = New System.Drawing.Point(330, 315)
+        Me.Button11.Location = New System.Drawing.Point(330, 345)
         Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(310, 32)
+        Me.Button11.Size = New System.Drawing.Size(310, 40)
         '
         'Button15
         '
-        Me.Button15.Location = New System.Drawing.Point(330, 350)
+        Me.Button15.Location = New System.Drawing.Point(330, 390)
         Me.Button15.Name = "Button15"
-        Me.Button15.Size = New System.Drawing.Size(310, 32)
+        Me.Button15.Size = New System.Drawing.Size(310, 40)
         '
         'Button19
         '
-        Me.Button19.Location = New System.Drawing.Point(330, 385)
+        Me.Button19.Location = New System.Drawing.Point(330, 435)
         Me.Button19.Name = "Button19"
-        Me.Button19.Size = New System.Drawing.Size(310, 32)
+        Me.Button19.Size = New System.Drawing.Size(310, 40)
         Me.Button19.Text = "Gruplara Göre (Excel)"
         '
         'Button18
         '
-        Me.Button18.Location = New System.Drawing.Point(330, 420)
+        Me.Button18.Location = New System.Drawing.Point(330, 480)
         Me.Button18.Name = "Button18"
-        Me.Button18.Size = New System.Drawing.Size(310, 32)
+        Me.Button18.Size = New System.Drawing.Size(310, 40)
         Me.Button18.Text = "Çoklu Sınav (Excel)"
         '
         'Button21
         '
-        Me.Button21.Location = New System.Drawing.Point(330, 455)
+        Me.Button21.Location = New System.Drawing.Point(330, 525)
         Me.Button21.Name = "Button21"
-        Me.Button21.Size = New System.Drawing.Size(310, 32)
+        Me.Button21.Size = New System.Drawing.Size(310, 40)
         Me.Button21.Text = "Tüm Sınavlar (Excel)"
         '
         'Button6
         '
         Me.Button6.Location = New System.Drawing.Point(652, 24)
         Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(316, 32)
+        Me.Button6.Size = New System.Drawing.Size(316, 40)
         '
         'Label8
         '
-        Me.Label8.Location = New System.Drawing.Point(652, 64)
+        Me.Label8.Location = New System.Drawing.Point(652, 74)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(100, 22)
         '
         'TextBox3
         '
-        Me.TextBox3.Location = New System.Drawing.Point(760, 61)
+        Me.TextBox3.Location = New System.Drawing.Point(760, 71)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(100, 23)
         '
         'TextBox4
         '
-        Me.TextBox4.Location = New System.Drawing.Point(868, 61)
+        Me.TextBox4.Location = New System.Drawing.Point(868, 71)
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.Size = New System.Drawing.Size(100, 23)
         '
         'Button13
         '
-        Me.Button13.Location = New System.Drawing.Point(652, 92)
+        Me.Button13.Location = New System.Drawing.Point(652, 102)
         Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(316, 32)
+        Me.Button13.Size = New System.Drawing.Size(316, 40)
         Me.Button13.Text = "Karne Toplam Puan (Excel)"
         '
         'Button14
         '
-        Me.Button14.Location = New System.Drawing.Point(652, 127)
+        Me.Button14.Location = New System.Drawing.Point(652, 147)
         Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(316, 32)
+        Me.Button14.Size = New System.Drawing.Size(316, 40)
         Me.Button14.Text = "Karne Ortalama Puan (Excel)"
         '
         'Button3
         '
-        Me.Button3.Location = New System.Drawing.Point(652, 172)
+        Me.Button3.Location = New System.Drawing.Point(652, 200)
         Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(316, 32)
+        Me.Button3.Size = New System.Drawing.Size(316, 40)
         '
         'ComboBox10
         '
-        Me.ComboBox10.Location = New System.Drawing.Point(652, 207)
+        Me.ComboBox10.Location = New System.Drawing.Point(652, 245)
         Me.ComboBox10.Name = "ComboBox10"
         Me.ComboBox10.Size = New System.Drawing.Size(316, 23)
         '
         'Button4
         '
-        Me.Button4.Location = New System.Drawing.Point(652, 242)
+        Me.Button4.Location = New System.Drawing.Point(652, 276)
         Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(316, 32)
+        Me.Button4.Size = New System.Drawing.Size(316, 40)
         '
         'Label3
         '
-        Me.Label3.Location = New System.Drawing.Point(652, 284)
+        Me.Label3.Location = New System.Drawing.Point(652, 326)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(316, 22)
         '
         'ComboBox1
         '
-        Me.ComboBox1.Location = New System.Drawing.Point(652, 308)
+        Me.ComboBox1.Location = New System.Drawing.Point(652, 350)
         Me.ComboBox1.Name = "ComboBox1"
         Me.ComboBox1.Size = New System.Drawing.Size(316, 23)
         '
         'Button5
         '
-        Me.Button5.Location = New System.Drawing.Point(652, 338)
+        Me.Button5.Location = New System.Drawing.Point(652, 380)
         Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(316, 32)
+        Me.Button5.Size = New System.Drawing.Size(316, 40)
         '
         'Label7
         '
-        Me.Label7.Location = New System.Drawing.Point(652, 392)
+        Me.Label7.Location = New System.Drawing.Point(652, 436)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(150, 22)
         '
         'Button12
         '
-        Me.Button12.Location = New System.Drawing.Point(810, 386)
+        Me.Button12.Location = New System.Drawing.Point(810, 425)
         Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(158, 32)
+        Me.Button12.Size = New System.Drawing.Size(158, 40)
         '
         'Command5
         '
-        Me.Command5.Location = New System.Drawing.Point(652, 455)
+        Me.Command5.Location = New System.Drawing.Point(652, 525)
         Me.Command5.Name = "Command5"
-        Me.Command5.Size = New System.Drawing.Size(316, 32)
+        Me.Command5.Size = New System.Drawing.Size(316, 40)
         '
         '_Label1_0
         '
@@ -965,15 +965,15 @@ Partial Friend Class Ana
         '
         'Button7
         '
-        Me.Button7.Location = New System.Drawing.Point(8, 206)
+        Me.Button7.Location = New System.Drawing.Point(8, 212)
         Me.Button7.Name = "Button7"
-        Me.Button7.Size = New System.Drawing.Size(145, 32)
+        Me.Button7.Size = New System.Drawing.Size(145, 40)
         '
         'Button8
         '
-        Me.Button8.Location = New System.Drawing.Point(157, 206)
+        Me.Button8.Location = New System.Drawing.Point(157, 212)
         Me.Button8.Name = "Button8"
-        Me.Button8.Size = New System.Drawing.Size(145, 32)
+        Me.Button8.Size = New System.Drawing.Size(145, 40)
         '
         'Label9
         '
@@ -1031,14 +1031,14 @@ Partial Friend Class Ana
         '
         Me.Button16.Location = New System.Drawing.Point(8, 150)
         Me.Button16.Name = "Button16"
-        Me.Button16.Size = New System.Drawing.Size(140, 32)
+        Me.Button16.Size = New System.Drawing.Size(140, 40)
         Me.Button16.Text = "Kapat"
         '
         'Button17
         '
         Me.Button17.Location = New System.Drawing.Point(154, 150)
         Me.Button17.Name = "Button17"
-        Me.Button17.Size = New System.Drawing.Size(140, 32)
+        Me.Button17.Size = New System.Drawing.Size(140, 40)
         Me.Button17.Text = "Liste (Excel)"
         '
         'staLabel
@@ -1068,7 +1068,7 @@ Partial Friend Class Ana
         'Ana
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1000, 680)
+        Me.ClientSize = New System.Drawing.Size(1000, 760)
         Me.Controls.Add(Me.Frame5)
         Me.Controls.Add(Me.Frame13)
         Me.Controls.Add(Me.Frame1)

@@ -120,7 +120,7 @@ Public NotInheritable Class GenelSinavKonuAktar
                     row.Add(TextValue(CallByName(cell, "Value2", CallType.Get)))
                     ' Each cell proxy is released at once, or thousands of them stay alive until
                     ' Excel quits.
-                    Marshal.ReleaseComObject(cell)
+                    If Marshal.IsComObject(cell) Then Marshal.ReleaseComObject(cell)
                 Next
                 result.Add(row)
             Next
@@ -130,12 +130,12 @@ Public NotInheritable Class GenelSinavKonuAktar
             ' Try so one failure does not stop the rest of the cleanup.
             If wb IsNot Nothing Then
                 Try : CallByName(wb, "Close", CallType.Method, False) : Catch : End Try
-                Marshal.ReleaseComObject(wb)
+                If Marshal.IsComObject(wb) Then Marshal.ReleaseComObject(wb)
             End If
-            If ws IsNot Nothing Then Marshal.ReleaseComObject(ws)
+            If ws IsNot Nothing AndAlso Marshal.IsComObject(ws) Then Marshal.ReleaseComObject(ws)
             If app IsNot Nothing Then
                 Try : CallByName(app, "Quit", CallType.Method) : Catch : End Try
-                Marshal.ReleaseComObject(app)
+                If Marshal.IsComObject(app) Then Marshal.ReleaseComObject(app)
             End If
         End Try
     End Function

@@ -35,6 +35,11 @@ Public NotInheritable Class GenelSinavKonuMaddePdfV119
     Private Sub New()
     End Sub
 
+    ' PDFsharp finds no font of its own under Mono; the resolver may be set only once per process.
+    Shared Sub New()
+        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
+    End Sub
+
     Private Shared Function S(value As Object) As String
         Return If(value Is Nothing OrElse value Is DBNull.Value, "", Convert.ToString(value, CultureInfo.InvariantCulture))
     End Function

@@ -35,7 +35,7 @@ Public Class frmDeneme
                 tableCell.Blocks.Add(tableCellParagraph)
             Next
         Next
-        ' Save picks the PDF format from the .pdf extension; the folder must already exist.
-        document.Save("c:\sekonictarama\HelloWorld.pdf")
+        ' Save picks the PDF format from the .pdf extension.
+        document.Save(IO.Path.Combine(Application.StartupPath, "HelloWorld.pdf"))
     End Sub
 End Class

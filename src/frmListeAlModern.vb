@@ -1000,9 +1000,7 @@ Partial Public Class frmListeAlModern
         Dim wb As Object = Nothing
         Dim ws As Object = Nothing
         Try
-            Dim t As Type = Type.GetTypeFromProgID("Excel.Application")
-            If t Is Nothing Then Throw New InvalidOperationException(D(390, "Microsoft Excel bulunamadı."))
-            app = Activator.CreateInstance(t)
+            app = CreateObject("Excel.Application")
             SetCom(app, "Visible", visible)
             SetCom(app, "DisplayAlerts", False)
             ' v26.1: Excel'in metin-sayı uyarısı engellenir.

@@ -306,9 +306,7 @@ Public Class frmSoruAnaliziModern : Inherits Form
 
         Dim excel As Object = Nothing, workbook As Object = Nothing, worksheet As Object = Nothing
         Try
-            Dim excelType = Type.GetTypeFromProgID("Excel.Application")
-            If excelType Is Nothing Then Throw New InvalidOperationException("Microsoft Excel kurulu değil.")
-            excel = Activator.CreateInstance(excelType)
+            excel = CreateObject("Excel.Application")
             CallByName(excel, "Visible", CallType.Let, False)
             CallByName(excel, "DisplayAlerts", CallType.Let, False)
             Dim workbooks = CallByName(excel, "Workbooks", CallType.Get)
@@ -466,9 +464,7 @@ Public Class frmSoruAnaliziModern : Inherits Form
 
         Dim excel As Object = Nothing, workbook As Object = Nothing, worksheet As Object = Nothing
         Try
-            Dim excelType = Type.GetTypeFromProgID("Excel.Application")
-            If excelType Is Nothing Then Throw New InvalidOperationException("Microsoft Excel kurulu değil.")
-            excel = Activator.CreateInstance(excelType)
+            excel = CreateObject("Excel.Application")
             CallByName(excel, "Visible", CallType.Let, False)
             CallByName(excel, "DisplayAlerts", CallType.Let, False)
             workbook = CallByName(CallByName(excel, "Workbooks", CallType.Get), "Add", CallType.Method)

@@ -25,7 +25,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ActiveChart As Chart
 
         Shared Sub New()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Instances.ToList().ForEach(Sub(a) a.Show(False))
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Instances.ToList().ForEach(Sub(a) a.Show())
         End Sub
 
         Public Sub New()
@@ -40,19 +40,21 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
             Set(value As Boolean)
                 userCtl = value
-                If value Then Show(True)
+                If value Then Show()
             End Set
         End Property
 
-        ' Stands for the screen: every shown workbook never saved is written to the temp folder.
-        Private Sub Show(again As Boolean)
+        ' Stands for the screen: every shown workbook never saved is written to the temp folder (again
+        ' at exit, so the file holds what the job wrote last); its path is printed the first time.
+        Private Sub Show()
             If Not (Visible OrElse userCtl) Then Return
             For Each book In Workbooks.Open_
-                If book.FullName <> "" OrElse (book.Shown <> "" AndAlso Not again) Then Continue For
-                If book.Shown = "" Then book.Shown = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LanteLix-Excel", book.Name & ".xlsx")
+                If book.FullName <> "" Then Continue For
+                Dim first = book.Shown = ""
+                If first Then book.Shown = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LanteLix-Excel", book.Name & ".xlsx")
                 Directory.CreateDirectory(System.IO.Path.GetDirectoryName(book.Shown))
                 book.Write(book.Shown)
-                Console.Error.WriteLine(book.Shown)
+                If first Then Console.Error.WriteLine(book.Shown)
             Next
         End Sub
 
@@ -141,9 +143,10 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Friend Sub Write(fileName As String)
-            Using stream = File.Create(fileName)
-                X.SaveAs(stream)
-            End Using
+            ' ClosedXML keeps the stream of a save as the source of the next one: it stays open.
+            Dim stream As New MemoryStream()
+            X.SaveAs(stream)
+            File.WriteAllBytes(fileName, stream.ToArray())
         End Sub
 
         Public Sub SaveAs(Filename As String, Optional FileFormat As Object = Nothing)

@@ -202,6 +202,17 @@ Public Class OfficeJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GemBoxDenemeBelgesiPdfOlur()
+        Dim pdf = Yeni("HelloWorld.pdf")
+        Using f As New frmDeneme()
+            Ekran.Cagir(f, "Button1_Click", Nothing, EventArgs.Empty)
+        End Using
+        Using d = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(1, d.PageCount)
+        End Using
+    End Sub
+
     ' Topics of lesson 1 for booklet A; question 5's answer is left to the key already saved.
     Private Shared Function KonuDosyasi() As String
         Dim dosya = Path.Combine(OfficeSinavi.Klasor, "konu7001.xlsx")

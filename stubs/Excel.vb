@@ -517,9 +517,16 @@ Namespace Microsoft.Office.Interop.Excel
             If R.RowCount() > 1 OrElse R.ColumnCount() > 1 Then R.Merge()
         End Sub
 
+        ' Fits the range's columns to their used cells.
         Public Sub AutoFit()
-            Dim last = Math.Min(R.RangeAddress.LastAddress.RowNumber, If(Sheet.X.LastRowUsed()?.RowNumber(), 1))
-            For Each col In R.Columns() : col.WorksheetColumn().AdjustToContents(Row, Math.Max(Row, last)) : Next
+            Dim used = Sheet.X.RangeUsed()
+            If used Is Nothing Then Return
+            Dim a = R.RangeAddress, u = used.RangeAddress
+            Dim top = Math.Max(Row, u.FirstAddress.RowNumber), bottom = Math.Min(a.LastAddress.RowNumber, u.LastAddress.RowNumber)
+            If top > bottom Then Return
+            For c = Math.Max(Column, u.FirstAddress.ColumnNumber) To Math.Min(a.LastAddress.ColumnNumber, u.LastAddress.ColumnNumber)
+                Sheet.X.Column(c).AdjustToContents(top, bottom)
+            Next
         End Sub
     End Class
 

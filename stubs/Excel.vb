@@ -1,5 +1,5 @@
-' Stand-in for Microsoft Excel as the program drives it late bound (CreateObject("Excel.Application"),
-' Type.GetTypeFromProgID + Activator): Application, Workbooks, Workbook, Sheets, Worksheet, Range and
+' Stand-in for Microsoft Excel as the program drives it late bound (CreateObject("Excel.Application")
+' finds it by its ProgId): Application, Workbooks, Workbook, Sheets, Worksheet, Range and
 ' the members the program calls, kept in ClosedXML workbooks. Workbooks.Open reads a real .xlsx and
 ' SaveAs writes one. Excel itself is a program on the user's screen: a workbook it is left showing
 ' unsaved is written to <temp>/LanteLix-Excel/BookN.xlsx (path printed on standard error) when the job
@@ -429,7 +429,7 @@ Namespace Microsoft.Office.Interop.Excel
         Private Shared Sub Put(c As IXLCell, v As Object)
             Dim s = TryCast(v, String), d As Double
             If s IsNot Nothing AndAlso s.Length > 1 AndAlso s.StartsWith("=") Then c.FormulaA1 = s.Substring(1) : Return
-            If s IsNot Nothing AndAlso c.Style.NumberFormat.Format <> "@" AndAlso Double.TryParse(s, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.CurrentCulture, d) Then v = d
+            If s IsNot Nothing AndAlso c.Style.NumberFormat.Format <> "@" AndAlso Double.TryParse(s, NumberStyles.Float, CultureInfo.CurrentCulture, d) Then v = d
             c.Value = XLCellValue.FromObject(If(TypeOf v Is DBNull, Nothing, v))
         End Sub
 

@@ -24,18 +24,19 @@ Public Class OfficeSinavi
         File.WriteAllLines(txt, {"0001Ali YilmazAABCDEEDCBA", "0002Ayse Kaya AABCDAEDCBE", "0003Can Demir AABC  EDC  ",
                                  "0004Ece Sahin AEDCBAABCDE", "0005Efe Aydin ABBBBBCCCCC", "0006Nur Celik A          "})
         File.WriteAllLines(csv, {"No;Sinif", "0001;9A", "0002;9B", "0003;9A", "0004;9C", "0005;9B", "0006;9A"})
-        Dim b As New Baba()
-        Module1.SinavNo = No
-        frmSabitlerModernOnizleme.LastSelectedFormNo = 4
-        Ekran.Cagir(b, "BuildTransferPreview")
-        DirectCast(Ekran.Alan(b, "txtTransferTxt"), TextBox).Text = txt
-        ' The external-field dialog: student number from ALAN01, CSV key "No", class from "Sinif".
-        Ekran.Calistir(Sub() Ekran.Cagir(b, "TransferDegerlendir", Nothing, EventArgs.Empty), csv,
-                       Sub(f)
-                           Dim kutular = Ekran.Denetimler(Of ComboBox)(f)
-                           kutular(0).SelectedIndex = 0 : kutular(1).SelectedIndex = 0 : kutular(2).SelectedIndex = 1
-                           Ekran.Denetimler(Of Button)(f).First(Function(x) x.Text.StartsWith("Eşleştir")).PerformClick()
-                       End Sub)
+        Using b As New Baba()
+            Module1.SinavNo = No
+            frmSabitlerModernOnizleme.LastSelectedFormNo = 4
+            Ekran.Cagir(b, "BuildTransferPreview")
+            DirectCast(Ekran.Alan(b, "txtTransferTxt"), TextBox).Text = txt
+            ' The external-field dialog: student number from ALAN01, CSV key "No", class from "Sinif".
+            Ekran.Calistir(Sub() Ekran.Cagir(b, "TransferDegerlendir", Nothing, EventArgs.Empty), csv,
+                           Sub(f)
+                               Dim kutular = Ekran.Denetimler(Of ComboBox)(f)
+                               kutular(0).SelectedIndex = 0 : kutular(1).SelectedIndex = 0 : kutular(2).SelectedIndex = 1
+                               Ekran.Denetimler(Of Button)(f).First(Function(x) x.Text.StartsWith("Eşleştir")).PerformClick()
+                           End Sub)
+        End Using
     End Sub
 
     Public Shared Sub Sql(text As String, ParamArray values() As Object)

@@ -12,16 +12,18 @@ Friend Module BabaAdim
         Return o.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
     End Function
 
-    ''' <summary>Runs the job and answers every modal window it opens (file dialogs get dosya); returns their captions.</summary>
-    Friend Function Yanitla(isi As Action, Optional sonuc As DialogResult = DialogResult.OK, Optional dosya As String = Nothing) As List(Of String)
+    ''' <summary>Runs the job and answers each modal window it opens (a file dialog gets dosya, the first other eylem); returns the captions and texts of the rest.</summary>
+    Friend Function Yanitla(isi As Action, Optional sonuc As DialogResult = DialogResult.OK, Optional dosya As String = Nothing, Optional eylem As Action(Of Form) = Nothing) As List(Of String)
         Dim gorulen As New List(Of String)
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
-                                   Dim kutu = Kontroller(f).OfType(Of ComboBox)().FirstOrDefault()
-                                   If dosya IsNot Nothing AndAlso f.GetType().Name.Contains("FileDialog") AndAlso kutu IsNot Nothing Then
-                                       kutu.Text = dosya : dosya = Nothing
-                                       Kontroller(f).OfType(Of Button)().First(Function(b) b.Text.Contains("Open")).PerformClick()
+                                   Dim ac = Kontroller(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Contains("Open"))
+                                   If dosya IsNot Nothing AndAlso ac IsNot Nothing Then
+                                       Kontroller(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = dosya
+                                       dosya = Nothing : ac.PerformClick()
+                                   ElseIf eylem IsNot Nothing Then
+                                       Dim e = eylem : eylem = Nothing : e(f)
                                    Else
                                        gorulen.Add(f.Text & "|" & Convert.ToString(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
                                        f.DialogResult = sonuc

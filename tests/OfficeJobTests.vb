@@ -58,10 +58,10 @@ End Class
 
 ' Runs a job as a user would: a timer answers the dialogs it opens (a file dialog gets the given file,
 ' a message box is noted and closed, any other modal form goes to formda).
-Public Module Ekran
-    Public ReadOnly Mesajlar As New List(Of String)
+Public NotInheritable Class Ekran
+    Public Shared ReadOnly Mesajlar As New List(Of String)
 
-    Public Sub Calistir(isi As Action, Optional dosya As String = Nothing, Optional formda As Action(Of Form) = Nothing)
+    Public Shared Sub Calistir(isi As Action, Optional dosya As String = Nothing, Optional formda As Action(Of Form) = Nothing)
         Dim goruldu As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
@@ -84,7 +84,7 @@ Public Module Ekran
         End Using
     End Sub
 
-    Public Function Alan(o As Object, ad As String) As Object
+    Public Shared Function Alan(o As Object, ad As String) As Object
         Dim t = o.GetType()
         Do Until t Is Nothing OrElse t.GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) IsNot Nothing
             t = t.BaseType
@@ -92,16 +92,16 @@ Public Module Ekran
         Return t.GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
     End Function
 
-    Public Function Cagir(o As Object, ad As String, ParamArray args() As Object) As Object
+    Public Shared Function Cagir(o As Object, ad As String, ParamArray args() As Object) As Object
         Return o.GetType().GetMethod(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, args)
     End Function
 
-    Public Function Denetimler(Of T As Control)(c As Control) As List(Of T)
+    Public Shared Function Denetimler(Of T As Control)(c As Control) As List(Of T)
         Dim sonuc = c.Controls.OfType(Of T)().ToList()
         For Each alt As Control In c.Controls : sonuc.AddRange(Denetimler(Of T)(alt)) : Next
         Return sonuc
     End Function
-End Module
+End Class
 
 Public Class OfficeJobTests
     Implements IClassFixture(Of OfficeSinavi)

@@ -68,8 +68,9 @@ Public Class EskiVtAktarTests
             Assert.Equal(1, say("SELECT COUNT(*) FROM Kod_101 WHERE Sec_Kod='5A' AND Sec_Ad='Sinif 5A'"))
             Assert.Equal(1, say("SELECT COUNT(*) FROM Ogrenciler WHERE Sec_Kod='101'"))
             Assert.Equal(1, say("SELECT COUNT(*) FROM OptikFormAlanlari WHERE AlanAdi='Adi Soyadi'"))
-            Assert.Equal(3, say("SELECT COUNT(*) FROM SinavOgrenciSonuclari"))
-            Assert.Equal(12, say("SELECT Dogru FROM SinavOgrenciDersSonuclari WHERE SatirNo=2 AND DersNo=1"))
+            Dim sinav = "(SELECT SinavNo FROM _EskiSinavKaynaklari WHERE KaynakDosya='" & dosya & "')"
+            Assert.Equal(3, say("SELECT COUNT(*) FROM SinavOgrenciSonuclari WHERE SinavNo=" & sinav))
+            Assert.Equal(12, say("SELECT Dogru FROM SinavOgrenciDersSonuclari WHERE SatirNo=2 AND DersNo=1 AND SinavNo=" & sinav))
         End Using
     End Sub
 End Class

@@ -14,9 +14,9 @@ Partial Friend Class Ana
     ''' Builds the Excel sheet for the layout chosen in List3. Rows 1 to 4 hold titles, row 5 merged
     ''' subject names, row 6 captions, and each row from 7 holds one student, optionally followed by
     ''' summary rows. Layout captions from Kod_002 are turned into field names of table "oss" &amp;
-    ''' SinavNo.
+    ''' SinavNo. Without Sayfa it writes into a new workbook.
     ''' </summary>
-    Private Sub ExcelYazModul()
+    Private Sub ExcelYazModul(Optional Sayfa As Object = Nothing)
         Dim SonAlan As Integer
         Dim Satir As Integer
         Dim ExlTarih As String, ExlDersAne As String
@@ -253,11 +253,16 @@ Partial Friend Class Ana
             ' Excel create
             ExlDersAne = Dersane_Adi
             ExlTarih = SinavTarihi
-            xlsapp = CreateObject("Excel.Application")
-            xlsapp.Visible = True
-            xlsBook = xlsapp.Workbooks.Add()
-            xlsSayfa = xlsBook.ActiveSheet
-            xlsSayfa.Name = ExlDersAne
+            ' ExcelYazModul1 hands in one sheet of its workbook per exam.
+            If IsNothing(Sayfa) Then
+                xlsapp = CreateObject("Excel.Application")
+                xlsapp.Visible = True
+                xlsBook = xlsapp.Workbooks.Add()
+                xlsSayfa = xlsBook.ActiveSheet
+                xlsSayfa.Name = ExlDersAne
+            Else
+                xlsSayfa = Sayfa
+            End If
 
 
             With xlsSayfa.PageSetup

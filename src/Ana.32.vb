@@ -17,16 +17,16 @@ Partial Friend Class Ana
         ' The field keeps its value between clicks, so it is reset before counting; after this
         ' handler it ranges from 1 to 4.
         GenelSheetSayaci = 0
-        If ComboBox5.SelectedIndex <> -1 Then
+        If ComboBox5.SelectedIndex > 0 Then
             GenelSheetSayaci += 1
         End If
-        If ComboBox6.SelectedIndex <> -1 Then
+        If ComboBox6.SelectedIndex > 0 Then
             GenelSheetSayaci += 1
         End If
-        If ComboBox7.SelectedIndex <> -1 Then
+        If ComboBox7.SelectedIndex > 0 Then
             GenelSheetSayaci += 1
         End If
-        If ComboBox8.SelectedIndex <> -1 Then
+        If ComboBox8.SelectedIndex > 0 Then
             GenelSheetSayaci += 1
         End If
         ' With no sheet chosen the count is forced to 1, so the export always runs with at least

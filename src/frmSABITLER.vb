@@ -88,15 +88,17 @@ Public Class frmSABITLER
                 SinavTipNo = .Fields("SinavTipi").Value & ""
                 Dersane_Adi = .Fields("DER_ADI").Value & ""
                 SinavTarihi = .Fields("TARIH").Value & ""
+                If TypeOf .Fields("TARIH").Value Is Date Then SinavTarihi = Format(.Fields("TARIH").Value, "dd.MM.yyyy")
                 xAciklama = .Fields("Aciklama").Value & ""
-                KitapcikDikkateAlinmasin = CBool(.Fields("kitda").Value)
-                ToplamDersSay = Val(.Fields("B").Value & "")
+                ' A null number fails its conversion and is skipped, so it stays at the 0 set above.
+                KitapcikDikkateAlinmasin = .Fields("kitda").Value
+                ToplamDersSay = .Fields("B").Value
                 For i As Integer = 1 To 12
-                    Dersimiz(0, i) = Val(.Fields("Kat" & i).Value & "")
+                    Dersimiz(0, i) = CDbl(.Fields("Kat" & i).Value)
                     Dersimiz(1, i) = .Fields("Ders" & i).Value & ""
-                    Dersimiz(2, i) = Val(.Fields("Soru" & i).Value & "")
-                    Dersimiz(3, i) = Val(.Fields("aKat" & i).Value & "")
-                    Dersimiz(4, i) = Val(.Fields("aKat" & (12 + i)).Value & "")
+                    Dersimiz(2, i) = CInt(.Fields("Soru" & i).Value)
+                    Dersimiz(3, i) = CDbl(.Fields("aKat" & i).Value)
+                    Dersimiz(4, i) = CDbl(.Fields("aKat" & (12 + i)).Value)
                     If i <= ToplamDersSay Then SaySoru = SaySoru + Dersimiz(2, i)
                 Next
             End If
@@ -189,7 +191,7 @@ Public Class frmSABITLER
             End If
             .Fields("TARIH").Value = txtTarih.Text
             .Fields("DER_ADI").Value = txtKurum.Text
-            .Fields("DY").Value = Val(txtDY.Text)
+            .Fields("DY").Value = Val(Replace(txtDY.Text, ",", "."))
             .Fields("B").Value = Val(txtB.Text)
             .Fields("Aciklama").Value = txtAciklama.Text
             .Fields("SinavTipi").Value = cmbTip.Text

@@ -22,12 +22,13 @@ Public Class AnaFormsTests
         db.Close()
     End Sub
 
-    ' The workbook the Excel stand-in writes when a job leaves it to the user.
-    Private Shared Function Calistir(is_ As Action) As XLWorkbook
+    ' Clicks b (its form is not shown, so PerformClick would not) and returns the workbook the
+    ' Excel stand-in writes when the job leaves it to the user.
+    Private Shared Function Tikla(b As Button) As XLWorkbook
         Dim eski = Console.Error, yazi As New StringWriter()
         Console.SetError(yazi)
         Try
-            is_()
+            GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
         Finally
             Console.SetError(eski)
         End Try
@@ -65,5 +66,44 @@ Public Class AnaFormsTests
         SinavNo = "8"
         g.doldur()
         Assert.Equal({"0", "", ""}, {CStr(ToplamDersSay), CStr(Dersimiz(1, 1)), SinavTipNo})
+    End Sub
+
+    <Fact>
+    Public Sub Button17HerSecilenSinavaBirSayfaYazar()
+        SinavDosyaAdi = Veritabani()
+        SinavYaz("1") : SinavYaz("2")
+        Dim db = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        db.Execute("INSERT INTO Kod_002 (Sec_Kod, ListeAdi, Alan01, Alan02) VALUES ('1', 'Liste', 'Ders 1 Puan', 'Toplam Puan')")
+        db.Close()
+        SinavNo = "1"
+        Using a As New Ana()
+            a.List3.Items.Add("1 - Liste") : a.List3.SelectedIndex = 0
+            For Each k In {a.ComboBox5, a.ComboBox6, a.ComboBox7, a.ComboBox8}
+                k.Items.AddRange({"...Seçiniz", "1    - 01.01.2026 - Bir", "2    - 02.01.2026 - İki"})
+                k.SelectedIndex = 0
+            Next
+            a.ComboBox6.SelectedIndex = 1 : a.ComboBox8.SelectedIndex = 2
+            Dim kitap = Tikla(a.Button17)
+            Assert.Equal({"2", "1"}, kitap.Worksheets.Select(Function(w) w.Name).ToArray())
+            Assert.Equal({10.0, 30.0, 30.0}, {kitap.Worksheet("1").Cell(7, 1).Value.GetNumber(), kitap.Worksheet("1").Cell(8, 1).Value.GetNumber(), kitap.Worksheet("2").Cell(8, 2).Value.GetNumber()})
+        End Using
+        Assert.Equal("1", SinavNo)
+    End Sub
+
+    <Fact>
+    Public Sub Button6KarneAraliktakiOgrenciyeSecilenFontVeRenklerle()
+        SinavDosyaAdi = Veritabani()
+        SinavYaz("3")
+        SinavNo = "3"
+        Call New frmSABITLER().doldur()
+        BirinciRenk = 15 : IkinciRenk = 50
+        Using a As New Ana()
+            a.TextBox1.Text = "12" : a.TextBox2.Text = "9" : a.TextBox3.Text = "2" : a.TextBox4.Text = "2"
+            Dim s = Tikla(a.Button6).Worksheet(1)
+            Assert.Equal({"Ayşe", "Türkçe", "ABC", "ABC"}, {s.Cell(2, 2).GetString(), s.Cell(5, 1).GetString(), s.Cell(6, 2).GetString(), s.Cell(7, 2).GetString()})
+            Assert.Equal({30.0, 30.0}, {s.Cell(5, 6).Value.GetNumber(), s.Cell(8, 6).Value.GetNumber()})
+            Assert.Equal({12.0, 9.0}, {s.Cell(5, 1).Style.Font.FontSize, s.Cell(6, 2).Style.Font.FontSize})
+            Assert.Equal({XLColor.FromIndex(22), XLColor.FromIndex(57)}, {s.Cell(4, 1).Style.Fill.BackgroundColor, s.Cell(6, 1).Style.Fill.BackgroundColor})
+        End Using
     End Sub
 End Class

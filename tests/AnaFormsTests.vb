@@ -2,13 +2,14 @@ Imports ClosedXML.Excel
 Imports LanteLix
 
 Public Class AnaFormsTests
-    ' A copy of the shipped exam database, so each test writes to its own file.
-    Private Shared Function Veritabani() As String
-        Dim klasor = Path.GetDirectoryName(GetType(AnaFormsTests).Assembly.Location)
-        Dim yol = Path.Combine(klasor, "anaforms-" & Guid.NewGuid().ToString("N") & ".accdb")
-        File.Copy(Path.Combine(klasor, "sinav.accdb"), yol)
-        Return yol
-    End Function
+    ' A copy of the shipped empty database with the columns Ana adds at start (Sabit_Alan_Ekle).
+    Private Shared Sub Veritabani()
+        SinavDosyaAdi = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(AnaFormsTests).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb"), SinavDosyaAdi)
+        Using a As New Ana()
+            GetType(Ana).GetMethod("Sabit_Alan_Ekle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(a, Nothing)
+        End Using
+    End Sub
 
     ' Exam no with lesson 1 (3 questions) and its results table holding two students.
     Private Shared Sub SinavYaz(no As String)
@@ -37,7 +38,7 @@ Public Class AnaFormsTests
 
     <Fact>
     Public Sub SabitlerKaydedilirDoldurPuanlamaninOkuduguDegerleriKurar()
-        SinavDosyaAdi = Veritabani()
+        Veritabani()
         SinavNo = "7"
         Using f As New frmSABITLER()
             f.Show()
@@ -70,7 +71,7 @@ Public Class AnaFormsTests
 
     <Fact>
     Public Sub Button17HerSecilenSinavaBirSayfaYazar()
-        SinavDosyaAdi = Veritabani()
+        Veritabani()
         SinavYaz("1") : SinavYaz("2")
         Dim db = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
         db.Execute("INSERT INTO Kod_002 (Sec_Kod, ListeAdi, Alan01, Alan02) VALUES ('1', 'Liste', 'Ders 1 Puan', 'Toplam Puan')")
@@ -92,7 +93,7 @@ Public Class AnaFormsTests
 
     <Fact>
     Public Sub Button6KarneAraliktakiOgrenciyeSecilenFontVeRenklerle()
-        SinavDosyaAdi = Veritabani()
+        Veritabani()
         SinavYaz("3")
         SinavNo = "3"
         Call New frmSABITLER().doldur()

@@ -21,10 +21,10 @@ Public Class frmSABITLER
         ClientSize = New Size(760, 620)
         FormBorderStyle = FormBorderStyle.FixedDialog
         StartPosition = FormStartPosition.CenterScreen
-        Text = DilKarsiligi(32)
-        ' Labels from DilKarsiligi 33-37 and 54, each with its input on the same line.
+        ' Each caption's DilKarsiligi number is kept in Tag; the texts are set when shown.
+        ' Labels 33-37 and 54, each with its input on the same line.
         For i As Integer = 0 To 5
-            Controls.Add(New Label With {.Text = DilKarsiligi(If(i = 5, 54, 33 + i)), .Location = New Point(8, Satir + 3), .Size = New Size(330, 18)})
+            Controls.Add(New Label With {.Tag = If(i = 5, 54, 33 + i), .Location = New Point(8, Satir + 3), .Size = New Size(330, 18)})
             If i < 5 Then
                 Kutu(i) = New TextBox With {.Location = New Point(340, Satir), .Size = New Size(If(i = 1 Or i = 4, 400, 100), 20)}
                 Controls.Add(Kutu(i))
@@ -33,33 +33,29 @@ Public Class frmSABITLER
         Next
         txtTarih = Kutu(0) : txtKurum = Kutu(1) : txtDY = Kutu(2) : txtB = Kutu(3) : txtAciklama = Kutu(4)
         cmbTip = New ComboBox With {.Location = New Point(340, Satir - 24), .Size = New Size(100, 20)}
-        chkPuanlama = New CheckBox With {.Text = DilKarsiligi(51), .Location = New Point(8, Satir), .Size = New Size(300, 20)}
-        chkTablo = New CheckBox With {.Text = DilKarsiligi(53), .Location = New Point(320, Satir), .Size = New Size(120, 20)}
+        chkPuanlama = New CheckBox With {.Tag = 51, .Location = New Point(8, Satir), .Size = New Size(300, 20)}
+        chkTablo = New CheckBox With {.Tag = 53, .Location = New Point(320, Satir), .Size = New Size(120, 20)}
         chkKitda = New CheckBox With {.Text = "Kitapçık dikkate alınmasın", .Location = New Point(450, Satir), .Size = New Size(290, 20)}
         Grid1 = New DataGridView With {.Location = New Point(8, Satir + 28), .Size = New Size(744, 310), .AllowUserToAddRows = False, .RowHeadersWidth = 90}
         For Each Baslik In {38, 71, 72, 73, 75}
-            Grid1.Columns.Add("c" & Baslik, DilKarsiligi(Baslik))
+            Grid1.Columns.Add(New DataGridViewTextBoxColumn With {.Tag = Baslik})
         Next
-        Grid1.Columns.Add(New DataGridViewCheckBoxColumn With {.HeaderText = DilKarsiligi(76)})
-        Grid1.Columns.Add("cCevap", DilKarsiligi(74))
-        Grid1.Columns(0).Width = 160
-        Grid1.Columns(6).Width = 260
+        Grid1.Columns.Add(New DataGridViewCheckBoxColumn With {.Tag = 76})
+        Grid1.Columns.Add(New DataGridViewTextBoxColumn With {.Tag = 74})
+        Grid1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        Grid1.Columns(0).FillWeight = 200
+        Grid1.Columns(6).FillWeight = 300
         For i As Integer = 1 To 12
             Grid1.Rows.Add()
-            Grid1.Rows(i - 1).HeaderCell.Value = DilKarsiligi(38 + i)
         Next
         Satir += 346
         cmbKitapcik = New ComboBox With {.Location = New Point(8, Satir), .Size = New Size(50, 20), .DropDownStyle = ComboBoxStyle.DropDownList}
         cmbKitapcik.Items.AddRange({"A", "B", "C", "D", "E", "F", "G", "H"})
-        Controls.Add(New Label With {.Text = DilKarsiligi(143), .Location = New Point(66, Satir + 3), .Size = New Size(686, 18)})
-        ' The legend of the key characters the scoring knows (CevapDog): G..P two options, X all.
-        lblIpucu = New Label With {.Text = DilKarsiligi(55) & ": ' ' = " & DilKarsiligi(56) & " / " & DilKarsiligi(57), .Location = New Point(8, Satir + 28), .Size = New Size(744, 100)}
-        For i As Integer = 58 To 68
-            lblIpucu.Text = lblIpucu.Text & ",  " & Mid("PGHIJKLMNOX", i - 57, 1) & " = " & DilKarsiligi(i)
-        Next
-        Command1 = New Button With {.Text = DilKarsiligi(69), .Location = New Point(8, 585), .Size = New Size(200, 28)}
-        Command2 = New Button With {.Text = DilKarsiligi(52), .Location = New Point(216, 585), .Size = New Size(330, 28)}
-        Command3 = New Button With {.Text = DilKarsiligi(108), .Location = New Point(554, 585), .Size = New Size(198, 28)}
+        Controls.Add(New Label With {.Tag = 143, .Location = New Point(66, Satir + 3), .Size = New Size(686, 18)})
+        lblIpucu = New Label With {.Location = New Point(8, Satir + 28), .Size = New Size(744, 56)}
+        Command1 = New Button With {.Tag = 69, .Location = New Point(8, 585), .Size = New Size(200, 28)}
+        Command2 = New Button With {.Tag = 52, .Location = New Point(216, 585), .Size = New Size(330, 28)}
+        Command3 = New Button With {.Tag = 108, .Location = New Point(554, 585), .Size = New Size(198, 28)}
         Controls.AddRange({cmbTip, chkPuanlama, chkTablo, chkKitda, Grid1, cmbKitapcik, lblIpucu, Command1, Command2, Command3})
     End Sub
 
@@ -113,6 +109,20 @@ Public Class frmSABITLER
         Dim dbs As DAO.Database
         Dim rs As DAO.Recordset
         Text = DilKarsiligi(32) & " - " & SinavNo
+        For Each c As Control In Controls
+            If TypeOf c.Tag Is Integer Then c.Text = DilKarsiligi(c.Tag)
+        Next
+        For Each k As DataGridViewColumn In Grid1.Columns
+            k.HeaderText = DilKarsiligi(k.Tag)
+        Next
+        For i As Integer = 1 To 12
+            Grid1.Rows(i - 1).HeaderCell.Value = DilKarsiligi(38 + i)
+        Next
+        ' The legend of the key characters the scoring knows (CevapDog): G..P two options, X all.
+        lblIpucu.Text = DilKarsiligi(55) & ": ' ' = " & DilKarsiligi(56) & " / " & DilKarsiligi(57)
+        For i As Integer = 58 To 68
+            lblIpucu.Text = lblIpucu.Text & ",  " & Mid("PGHIJKLMNOX", i - 57, 1) & " = " & DilKarsiligi(i)
+        Next
         dbs = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
         cmbTip.Items.Clear()
         rs = dbs.OpenRecordset("Kod_001")

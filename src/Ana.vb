@@ -86,7 +86,7 @@ Partial Friend Class Ana
     Dim GrupToplamA() As Object
     Dim GrupToplamB() As Integer
     Dim Deg_Durum As Short 'Deðerlendirme durumunu belli eder!
-    Dim Sutunlar() As String
+    Dim Sutunlar(104) As String
     Dim KodDosyalari() As String
     Dim snosiralama As String
     Dim Duracak As Boolean

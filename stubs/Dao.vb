@@ -150,6 +150,14 @@ Namespace Microsoft.Office.Interop.Access.Dao
         Private ReadOnly _Name As String
         Private ReadOnly Calisma As IXLWorkbook
         Friend ExcelDegisti As Boolean
+        Friend Surum As Long      ' writes through this connection
+
+        ' Changes when this connection or another one has written to the file.
+        Friend Function Durum() As String
+            Using cmd As New SQLiteCommand("PRAGMA data_version", Cn)
+                Return Convert.ToString(cmd.ExecuteScalar()) & ":" & Surum
+            End Using
+        End Function
 
         Friend Sub New(yol As String, excel As Boolean)
             _Name = yol
@@ -196,6 +204,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 Next
                 Try
                     cmd.ExecuteNonQuery()
+                    Surum += 1
                 Catch ex As SQLiteException
                     Throw Hata(3000, ex.Message)
                 End Try
@@ -623,6 +632,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         Private IndexKolon As Integer()
         Private _NoMatch As Boolean
         Private _Fields As Fields
+        Private Gorulen As String
 
         ' Table-type recordset: all rows of the table in physical order.
         Friend Sub New(db As Database, tablo As String)
@@ -630,6 +640,24 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Me.Tablo = tablo
             TabloTipi = True
             Yukle("SELECT rowid AS __rid, * FROM " & Tirnak(tablo) & " ORDER BY rowid", Nothing)
+            Gorulen = db.Durum()
+        End Sub
+
+        ' Like DAO's table-type recordsets, it sees the rows that other recordsets or connections
+        ' wrote since it was read; the current row stays current.
+        Private Sub Tazele()
+            If Not TabloTipi OrElse Tampon IsNot Nothing OrElse Gorulen = Db.Durum() Then Return
+            Dim id = If(Konum >= 0 AndAlso Konum < Satirlar.Count, Satirlar(Konum).Id, -1L)
+            Satirlar.Clear()
+            Yukle("SELECT rowid AS __rid, * FROM " & Tirnak(Tablo) & " ORDER BY rowid", Nothing)
+            If IndexKolon IsNot Nothing Then
+                Dim sirali = Satirlar.OrderBy(Function(x) x, Comparer(Of Satir).Create(AddressOf AnahtarKarsilastir)).ToList()
+                Satirlar.Clear()
+                Satirlar.AddRange(sirali)
+            End If
+            Konum = Satirlar.FindIndex(Function(x) x.Id = id)
+            If Konum < 0 Then Konum = Satirlar.Count
+            Gorulen = Db.Durum()
         End Sub
 
         ' Dynaset on SQL text; a plain one-table SELECT stays updatable.
@@ -660,8 +688,10 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 End Try
                 Using r
                     Dim idKolon = -1
+                    Dim yeniden = Alanlar.Count > 0
                     For i = 0 To r.FieldCount - 1
                         If r.GetName(i) = "__rid" Then idKolon = i : Continue For
+                        If yeniden Then Continue For
                         Dim boy As Integer
                         Dim tip = TipCoz(r.GetDataTypeName(i), boy)
                         Alanlar.Add(New Field With {.Name = r.GetName(i), .Type = tip, .Size = boy, .Rs = Me, .Sira = Alanlar.Count})
@@ -671,6 +701,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
                         Dim k = 0
                         For i = 0 To r.FieldCount - 1
                             If i = idKolon Then s.Id = r.GetInt64(i) : Continue For
+                            If k >= Alanlar.Count Then Continue For
                             Dim v As Object
                             Try
                                 v = r.GetValue(i)
@@ -762,6 +793,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         End Sub
 
         Public Sub MoveFirst()
+            Tazele()
             Gerekli(Satirlar.Count > 0)
             Iptal()
             Konum = 0
@@ -780,6 +812,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         End Sub
 
         Public Sub MoveLast(Optional Options As Integer = 0)
+            Tazele()
             Gerekli(Satirlar.Count > 0)
             Iptal()
             Konum = Satirlar.Count - 1
@@ -788,6 +821,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         ' Finds the first row, in the order of the current index, whose key compares as asked.
         Public Sub Seek(Comparison As String, Key1 As Object, Optional Key2 As Object = Nothing, Optional Key3 As Object = Nothing, Optional Key4 As Object = Nothing, Optional Key5 As Object = Nothing, Optional Key6 As Object = Nothing)
             If IndexKolon Is Nothing Then Throw Hata(3019, "Operation invalid without a current index.")
+            Tazele()
             Dim anahtar = New Object() {If(Key1, ""), Key2, Key3, Key4, Key5, Key6}.TakeWhile(Function(k) k IsNot Nothing).Take(IndexKolon.Length).ToArray()
             For i = 0 To anahtar.Length - 1
                 Try
@@ -883,6 +917,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 End If
             End If
             Db.ExcelDegisti = True
+            If TabloTipi Then Gorulen = Db.Durum()
             Tampon = Nothing
             Konum = If(simdiki Is Nothing, Satirlar.Count, Satirlar.IndexOf(simdiki))
         End Sub
@@ -898,6 +933,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Gerekli(Not EOF AndAlso Not BOF AndAlso Not Silindi)
             Db.Calistir("DELETE FROM " & Tirnak(Tablo) & " WHERE rowid = " & Satirlar(Konum).Id)
             Db.ExcelDegisti = True
+            If TabloTipi Then Gorulen = Db.Durum()
             Satirlar.RemoveAt(Konum)
             Tampon = Nothing
             Silindi = True

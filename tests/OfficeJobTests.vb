@@ -154,6 +154,8 @@ Public Class OfficeJobTests
     <Fact>
     Public Sub OzelListeCevaplariSoruSoruYazar()
         Dim dosya = Yeni("Genel", "OzelListe_7001_Deneme_01.xlsx")
+        ' Genel Sabitler's default type: 1 for a right answer, 0 for a wrong one.
+        Module1.OzelListe10 = True : Module1.OzelListeKat = False
         Using f = ListeFormu()
             Ekran.Calistir(Sub() Ekran.Cagir(f, "ExportSpecialClick", Nothing, EventArgs.Empty))
         End Using

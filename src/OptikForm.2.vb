@@ -117,6 +117,18 @@ LOOP_1:
 
     End Sub
 
+    Private Sub OptikForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        dbsOss = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        rsVisual = dbsOss.OpenRecordset("Kod_001")
+        rsKod3 = dbsOss.OpenRecordset("Kod_003")
+        ' Picking the first form type raises SelectedIndexChanged, which loads it through ComboSec.
+        ComboBox26.Text = "1"
+    End Sub
+
+    Private Sub ComboBox26_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox26.SelectedIndexChanged
+        ComboSec()
+    End Sub
+
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Me.Hide()
     End Sub
@@ -291,7 +303,7 @@ LOOP_1:
     ''' Labels 30, 31 and 33 reuse the same texts as Labels 2, 3 and 32. Labels 36 and 37 share one
     ''' text.
     ''' </summary>
-    Private Sub OptikForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OptikForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         Me.Text = DilKarsiligi(20)
         Label29.Text = DilKarsiligi(22)

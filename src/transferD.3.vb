@@ -236,6 +236,52 @@ Partial Friend Class transferD
 
 
     End Sub
+    Private Sub transferD_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Opens the tables the handlers use and fills the rows: the fields of the form type from
+        ' Kod_001 (name, length), then the lessons of the exam, then the positions last saved by
+        ' DegIniYaz. Rows with no length stay hidden; row 24 is the booklet.
+        On Error Resume Next
+        ilkGecis = True
+        text2ilkgecis = True
+        dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        rsCevap = dbsDBS.OpenRecordset("Cevap")
+        rsCevap.Index = "S_No"
+        rsVisual = dbsDBS.OpenRecordset("Kod_001")
+        rsVisual.Index = "Sec_Kod"
+        rsVisual.Seek("=", SinavTipNo)
+        rsSabit = dbsDBS.OpenRecordset("sabit")
+        rsSabit.Index = "S_NO"
+        rsSabit.Seek("=", SinavNo)
+        CevapBasla = 1
+        For i As Integer = 1 To 24
+            If Not rsVisual.NoMatch Then
+                Label1(i).Text = rsVisual.Fields(2 * i - 1).Value
+                Uzunluk(i) = Val(rsVisual.Fields(2 * i).Value)
+            End If
+            If Uzunluk(i) <> 0 Then CevapBasla = i + 1
+        Next
+        For i As Integer = 1 To 12
+            CokluCevap(i) = rsSabit.Fields("coklu" & Trim(Str(i))).Value
+            If i <= Val(rsSabit.Fields("B").Value) Then
+                Label1(CevapBasla + i - 1).Text = Dersimiz(1, i)
+                Uzunluk(CevapBasla + i - 1) = Dersimiz(2, i)
+            End If
+        Next
+        Text2den = True
+        FileOpen(156, "Deg" & SinavTipNo & ".ini", OpenMode.Input)
+        For i As Integer = 0 To 49
+            Text2(i).Text = Trim(LineInput(156))
+        Next
+        FileClose(156)
+        For i As Integer = 0 To 24
+            Text2(i * 2).Visible = Uzunluk(i + 1) <> 0 Or i = 24
+            Text2(i * 2 + 1).Visible = Uzunluk(i + 1) <> 0 Or i = 24
+            Label1(i + 1).Visible = Uzunluk(i + 1) <> 0 Or i = 24
+            Text2(i * 2).BackColor = System.Drawing.ColorTranslator.FromOle(QBColor(9 + i Mod 6))
+            Text2(i * 2 + 1).BackColor = Text2(i * 2).BackColor
+        Next
+        Text2den = False
+    End Sub
     Private Sub transferD_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         ' The file is loaded only on the first activation. Captions are reapplied on every
         ' activation.

@@ -105,6 +105,20 @@ Partial Friend Class transferD
             End If
         Next cikti
     End Sub
+    Private Sub Label6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label6.Click
+        ' The ruler column clicked goes into the pair chosen in Text2_MouseClick: a first click sets
+        ' start and end, a next click to the right of a one-column pair moves its end.
+        Dim Sutun As Integer
+        For I As Integer = 0 To 69
+            If sender Is Label6.Item(I) Then Sutun = HScroll1.Value + I
+        Next
+        If Val(Text2(BulunduguYer).Text) < 1 Or Val(Text2(BulunduguYer).Text) <> Val(Text2(BulunduguYer + 1).Text) Or Sutun < Val(Text2(BulunduguYer).Text) Then Text2(BulunduguYer).Text = Sutun
+        Text2(BulunduguYer + 1).Text = Sutun
+    End Sub
+    Private Sub Text2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text2.TextChanged
+        ' Samples and ruler follow the positions unless Text2den holds the refresh back.
+        If Not Text2den Then label3ler()
+    End Sub
     Private Sub label3ler()
         Dim j, A1, A2 As Integer
         For i As Integer = 0 To 24

@@ -762,29 +762,29 @@ Partial Class transferD
         Me.HScroll1.Size = New System.Drawing.Size(910, 17)
         Me.HScroll1.TabIndex = 8
         Me.Label4.SetIndex(Me._Label4_0, CType(0, Short))
-        Me._Label4_0.Location = New System.Drawing.Point(166, 124)
+        Me._Label4_0.Location = New System.Drawing.Point(144, 124)
         Me._Label4_0.Name = "_Label4_0"
-        Me._Label4_0.Size = New System.Drawing.Size(44, 16)
+        Me._Label4_0.Size = New System.Drawing.Size(58, 16)
         Me._Label4_0.Text = "Başlangıç"
         Me.Label4.SetIndex(Me._Label4_1, CType(1, Short))
-        Me._Label4_1.Location = New System.Drawing.Point(210, 124)
+        Me._Label4_1.Location = New System.Drawing.Point(204, 124)
         Me._Label4_1.Name = "_Label4_1"
-        Me._Label4_1.Size = New System.Drawing.Size(44, 16)
+        Me._Label4_1.Size = New System.Drawing.Size(58, 16)
         Me._Label4_1.Text = "Bitiş"
         Me.Label4.SetIndex(Me._Label4_2, CType(2, Short))
-        Me._Label4_2.Location = New System.Drawing.Point(254, 124)
+        Me._Label4_2.Location = New System.Drawing.Point(264, 124)
         Me._Label4_2.Name = "_Label4_2"
         Me._Label4_2.Size = New System.Drawing.Size(200, 16)
         Me._Label4_2.Text = "Örnek"
-        Me.Label8.Location = New System.Drawing.Point(636, 124)
+        Me.Label8.Location = New System.Drawing.Point(614, 124)
         Me.Label8.Name = "Label8"
-        Me.Label8.Size = New System.Drawing.Size(44, 16)
+        Me.Label8.Size = New System.Drawing.Size(58, 16)
         Me.Label8.Text = "Başlangıç"
-        Me.Label7.Location = New System.Drawing.Point(680, 124)
+        Me.Label7.Location = New System.Drawing.Point(674, 124)
         Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(44, 16)
+        Me.Label7.Size = New System.Drawing.Size(58, 16)
         Me.Label7.Text = "Bitiş"
-        Me.Label2.Location = New System.Drawing.Point(724, 124)
+        Me.Label2.Location = New System.Drawing.Point(734, 124)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(200, 16)
         Me.Label2.Text = "Örnek"
@@ -796,21 +796,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_1, CType(1, Short))
         Me._Label1_1.Location = New System.Drawing.Point(32, 147)
         Me._Label1_1.Name = "_Label1_1"
-        Me._Label1_1.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_1.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_0, CType(0, Short))
-        Me._Text2_0.Location = New System.Drawing.Point(166, 144)
+        Me._Text2_0.Location = New System.Drawing.Point(144, 144)
         Me._Text2_0.Name = "_Text2_0"
-        Me._Text2_0.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_0.Size = New System.Drawing.Size(56, 20)
         Me._Text2_0.TabIndex = 9
         Me.Text2.SetIndex(Me._Text2_1, CType(1, Short))
-        Me._Text2_1.Location = New System.Drawing.Point(210, 144)
+        Me._Text2_1.Location = New System.Drawing.Point(204, 144)
         Me._Text2_1.Name = "_Text2_1"
-        Me._Text2_1.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_1.Size = New System.Drawing.Size(56, 20)
         Me._Text2_1.TabIndex = 10
         Me.Label3.SetIndex(Me._Label3_0, CType(0, Short))
-        Me._Label3_0.Location = New System.Drawing.Point(254, 147)
+        Me._Label3_0.Location = New System.Drawing.Point(264, 147)
         Me._Label3_0.Name = "_Label3_0"
-        Me._Label3_0.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_0.Size = New System.Drawing.Size(204, 16)
         Me._Label3_0.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_1, CType(1, Short))
         Me._Label5_1.Location = New System.Drawing.Point(8, 169)
@@ -820,21 +820,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_2, CType(2, Short))
         Me._Label1_2.Location = New System.Drawing.Point(32, 169)
         Me._Label1_2.Name = "_Label1_2"
-        Me._Label1_2.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_2.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_2, CType(2, Short))
-        Me._Text2_2.Location = New System.Drawing.Point(166, 166)
+        Me._Text2_2.Location = New System.Drawing.Point(144, 166)
         Me._Text2_2.Name = "_Text2_2"
-        Me._Text2_2.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_2.Size = New System.Drawing.Size(56, 20)
         Me._Text2_2.TabIndex = 11
         Me.Text2.SetIndex(Me._Text2_3, CType(3, Short))
-        Me._Text2_3.Location = New System.Drawing.Point(210, 166)
+        Me._Text2_3.Location = New System.Drawing.Point(204, 166)
         Me._Text2_3.Name = "_Text2_3"
-        Me._Text2_3.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_3.Size = New System.Drawing.Size(56, 20)
         Me._Text2_3.TabIndex = 12
         Me.Label3.SetIndex(Me._Label3_1, CType(1, Short))
-        Me._Label3_1.Location = New System.Drawing.Point(254, 169)
+        Me._Label3_1.Location = New System.Drawing.Point(264, 169)
         Me._Label3_1.Name = "_Label3_1"
-        Me._Label3_1.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_1.Size = New System.Drawing.Size(204, 16)
         Me._Label3_1.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_2, CType(2, Short))
         Me._Label5_2.Location = New System.Drawing.Point(8, 191)
@@ -844,21 +844,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_3, CType(3, Short))
         Me._Label1_3.Location = New System.Drawing.Point(32, 191)
         Me._Label1_3.Name = "_Label1_3"
-        Me._Label1_3.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_3.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_4, CType(4, Short))
-        Me._Text2_4.Location = New System.Drawing.Point(166, 188)
+        Me._Text2_4.Location = New System.Drawing.Point(144, 188)
         Me._Text2_4.Name = "_Text2_4"
-        Me._Text2_4.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_4.Size = New System.Drawing.Size(56, 20)
         Me._Text2_4.TabIndex = 13
         Me.Text2.SetIndex(Me._Text2_5, CType(5, Short))
-        Me._Text2_5.Location = New System.Drawing.Point(210, 188)
+        Me._Text2_5.Location = New System.Drawing.Point(204, 188)
         Me._Text2_5.Name = "_Text2_5"
-        Me._Text2_5.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_5.Size = New System.Drawing.Size(56, 20)
         Me._Text2_5.TabIndex = 14
         Me.Label3.SetIndex(Me._Label3_2, CType(2, Short))
-        Me._Label3_2.Location = New System.Drawing.Point(254, 191)
+        Me._Label3_2.Location = New System.Drawing.Point(264, 191)
         Me._Label3_2.Name = "_Label3_2"
-        Me._Label3_2.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_2.Size = New System.Drawing.Size(204, 16)
         Me._Label3_2.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_3, CType(3, Short))
         Me._Label5_3.Location = New System.Drawing.Point(8, 213)
@@ -868,21 +868,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_4, CType(4, Short))
         Me._Label1_4.Location = New System.Drawing.Point(32, 213)
         Me._Label1_4.Name = "_Label1_4"
-        Me._Label1_4.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_4.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_6, CType(6, Short))
-        Me._Text2_6.Location = New System.Drawing.Point(166, 210)
+        Me._Text2_6.Location = New System.Drawing.Point(144, 210)
         Me._Text2_6.Name = "_Text2_6"
-        Me._Text2_6.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_6.Size = New System.Drawing.Size(56, 20)
         Me._Text2_6.TabIndex = 15
         Me.Text2.SetIndex(Me._Text2_7, CType(7, Short))
-        Me._Text2_7.Location = New System.Drawing.Point(210, 210)
+        Me._Text2_7.Location = New System.Drawing.Point(204, 210)
         Me._Text2_7.Name = "_Text2_7"
-        Me._Text2_7.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_7.Size = New System.Drawing.Size(56, 20)
         Me._Text2_7.TabIndex = 16
         Me.Label3.SetIndex(Me._Label3_3, CType(3, Short))
-        Me._Label3_3.Location = New System.Drawing.Point(254, 213)
+        Me._Label3_3.Location = New System.Drawing.Point(264, 213)
         Me._Label3_3.Name = "_Label3_3"
-        Me._Label3_3.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_3.Size = New System.Drawing.Size(204, 16)
         Me._Label3_3.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_4, CType(4, Short))
         Me._Label5_4.Location = New System.Drawing.Point(8, 235)
@@ -892,21 +892,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_5, CType(5, Short))
         Me._Label1_5.Location = New System.Drawing.Point(32, 235)
         Me._Label1_5.Name = "_Label1_5"
-        Me._Label1_5.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_5.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_8, CType(8, Short))
-        Me._Text2_8.Location = New System.Drawing.Point(166, 232)
+        Me._Text2_8.Location = New System.Drawing.Point(144, 232)
         Me._Text2_8.Name = "_Text2_8"
-        Me._Text2_8.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_8.Size = New System.Drawing.Size(56, 20)
         Me._Text2_8.TabIndex = 17
         Me.Text2.SetIndex(Me._Text2_9, CType(9, Short))
-        Me._Text2_9.Location = New System.Drawing.Point(210, 232)
+        Me._Text2_9.Location = New System.Drawing.Point(204, 232)
         Me._Text2_9.Name = "_Text2_9"
-        Me._Text2_9.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_9.Size = New System.Drawing.Size(56, 20)
         Me._Text2_9.TabIndex = 18
         Me.Label3.SetIndex(Me._Label3_4, CType(4, Short))
-        Me._Label3_4.Location = New System.Drawing.Point(254, 235)
+        Me._Label3_4.Location = New System.Drawing.Point(264, 235)
         Me._Label3_4.Name = "_Label3_4"
-        Me._Label3_4.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_4.Size = New System.Drawing.Size(204, 16)
         Me._Label3_4.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_5, CType(5, Short))
         Me._Label5_5.Location = New System.Drawing.Point(8, 257)
@@ -916,21 +916,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_6, CType(6, Short))
         Me._Label1_6.Location = New System.Drawing.Point(32, 257)
         Me._Label1_6.Name = "_Label1_6"
-        Me._Label1_6.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_6.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_10, CType(10, Short))
-        Me._Text2_10.Location = New System.Drawing.Point(166, 254)
+        Me._Text2_10.Location = New System.Drawing.Point(144, 254)
         Me._Text2_10.Name = "_Text2_10"
-        Me._Text2_10.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_10.Size = New System.Drawing.Size(56, 20)
         Me._Text2_10.TabIndex = 19
         Me.Text2.SetIndex(Me._Text2_11, CType(11, Short))
-        Me._Text2_11.Location = New System.Drawing.Point(210, 254)
+        Me._Text2_11.Location = New System.Drawing.Point(204, 254)
         Me._Text2_11.Name = "_Text2_11"
-        Me._Text2_11.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_11.Size = New System.Drawing.Size(56, 20)
         Me._Text2_11.TabIndex = 20
         Me.Label3.SetIndex(Me._Label3_5, CType(5, Short))
-        Me._Label3_5.Location = New System.Drawing.Point(254, 257)
+        Me._Label3_5.Location = New System.Drawing.Point(264, 257)
         Me._Label3_5.Name = "_Label3_5"
-        Me._Label3_5.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_5.Size = New System.Drawing.Size(204, 16)
         Me._Label3_5.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_6, CType(6, Short))
         Me._Label5_6.Location = New System.Drawing.Point(8, 279)
@@ -940,21 +940,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_7, CType(7, Short))
         Me._Label1_7.Location = New System.Drawing.Point(32, 279)
         Me._Label1_7.Name = "_Label1_7"
-        Me._Label1_7.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_7.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_12, CType(12, Short))
-        Me._Text2_12.Location = New System.Drawing.Point(166, 276)
+        Me._Text2_12.Location = New System.Drawing.Point(144, 276)
         Me._Text2_12.Name = "_Text2_12"
-        Me._Text2_12.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_12.Size = New System.Drawing.Size(56, 20)
         Me._Text2_12.TabIndex = 21
         Me.Text2.SetIndex(Me._Text2_13, CType(13, Short))
-        Me._Text2_13.Location = New System.Drawing.Point(210, 276)
+        Me._Text2_13.Location = New System.Drawing.Point(204, 276)
         Me._Text2_13.Name = "_Text2_13"
-        Me._Text2_13.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_13.Size = New System.Drawing.Size(56, 20)
         Me._Text2_13.TabIndex = 22
         Me.Label3.SetIndex(Me._Label3_6, CType(6, Short))
-        Me._Label3_6.Location = New System.Drawing.Point(254, 279)
+        Me._Label3_6.Location = New System.Drawing.Point(264, 279)
         Me._Label3_6.Name = "_Label3_6"
-        Me._Label3_6.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_6.Size = New System.Drawing.Size(204, 16)
         Me._Label3_6.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_7, CType(7, Short))
         Me._Label5_7.Location = New System.Drawing.Point(8, 301)
@@ -964,21 +964,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_8, CType(8, Short))
         Me._Label1_8.Location = New System.Drawing.Point(32, 301)
         Me._Label1_8.Name = "_Label1_8"
-        Me._Label1_8.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_8.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_14, CType(14, Short))
-        Me._Text2_14.Location = New System.Drawing.Point(166, 298)
+        Me._Text2_14.Location = New System.Drawing.Point(144, 298)
         Me._Text2_14.Name = "_Text2_14"
-        Me._Text2_14.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_14.Size = New System.Drawing.Size(56, 20)
         Me._Text2_14.TabIndex = 23
         Me.Text2.SetIndex(Me._Text2_15, CType(15, Short))
-        Me._Text2_15.Location = New System.Drawing.Point(210, 298)
+        Me._Text2_15.Location = New System.Drawing.Point(204, 298)
         Me._Text2_15.Name = "_Text2_15"
-        Me._Text2_15.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_15.Size = New System.Drawing.Size(56, 20)
         Me._Text2_15.TabIndex = 24
         Me.Label3.SetIndex(Me._Label3_7, CType(7, Short))
-        Me._Label3_7.Location = New System.Drawing.Point(254, 301)
+        Me._Label3_7.Location = New System.Drawing.Point(264, 301)
         Me._Label3_7.Name = "_Label3_7"
-        Me._Label3_7.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_7.Size = New System.Drawing.Size(204, 16)
         Me._Label3_7.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_8, CType(8, Short))
         Me._Label5_8.Location = New System.Drawing.Point(8, 323)
@@ -988,21 +988,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_9, CType(9, Short))
         Me._Label1_9.Location = New System.Drawing.Point(32, 323)
         Me._Label1_9.Name = "_Label1_9"
-        Me._Label1_9.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_9.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_16, CType(16, Short))
-        Me._Text2_16.Location = New System.Drawing.Point(166, 320)
+        Me._Text2_16.Location = New System.Drawing.Point(144, 320)
         Me._Text2_16.Name = "_Text2_16"
-        Me._Text2_16.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_16.Size = New System.Drawing.Size(56, 20)
         Me._Text2_16.TabIndex = 25
         Me.Text2.SetIndex(Me._Text2_17, CType(17, Short))
-        Me._Text2_17.Location = New System.Drawing.Point(210, 320)
+        Me._Text2_17.Location = New System.Drawing.Point(204, 320)
         Me._Text2_17.Name = "_Text2_17"
-        Me._Text2_17.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_17.Size = New System.Drawing.Size(56, 20)
         Me._Text2_17.TabIndex = 26
         Me.Label3.SetIndex(Me._Label3_8, CType(8, Short))
-        Me._Label3_8.Location = New System.Drawing.Point(254, 323)
+        Me._Label3_8.Location = New System.Drawing.Point(264, 323)
         Me._Label3_8.Name = "_Label3_8"
-        Me._Label3_8.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_8.Size = New System.Drawing.Size(204, 16)
         Me._Label3_8.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_9, CType(9, Short))
         Me._Label5_9.Location = New System.Drawing.Point(8, 345)
@@ -1012,21 +1012,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_10, CType(10, Short))
         Me._Label1_10.Location = New System.Drawing.Point(32, 345)
         Me._Label1_10.Name = "_Label1_10"
-        Me._Label1_10.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_10.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_18, CType(18, Short))
-        Me._Text2_18.Location = New System.Drawing.Point(166, 342)
+        Me._Text2_18.Location = New System.Drawing.Point(144, 342)
         Me._Text2_18.Name = "_Text2_18"
-        Me._Text2_18.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_18.Size = New System.Drawing.Size(56, 20)
         Me._Text2_18.TabIndex = 27
         Me.Text2.SetIndex(Me._Text2_19, CType(19, Short))
-        Me._Text2_19.Location = New System.Drawing.Point(210, 342)
+        Me._Text2_19.Location = New System.Drawing.Point(204, 342)
         Me._Text2_19.Name = "_Text2_19"
-        Me._Text2_19.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_19.Size = New System.Drawing.Size(56, 20)
         Me._Text2_19.TabIndex = 28
         Me.Label3.SetIndex(Me._Label3_9, CType(9, Short))
-        Me._Label3_9.Location = New System.Drawing.Point(254, 345)
+        Me._Label3_9.Location = New System.Drawing.Point(264, 345)
         Me._Label3_9.Name = "_Label3_9"
-        Me._Label3_9.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_9.Size = New System.Drawing.Size(204, 16)
         Me._Label3_9.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_10, CType(10, Short))
         Me._Label5_10.Location = New System.Drawing.Point(8, 367)
@@ -1036,21 +1036,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_11, CType(11, Short))
         Me._Label1_11.Location = New System.Drawing.Point(32, 367)
         Me._Label1_11.Name = "_Label1_11"
-        Me._Label1_11.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_11.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_20, CType(20, Short))
-        Me._Text2_20.Location = New System.Drawing.Point(166, 364)
+        Me._Text2_20.Location = New System.Drawing.Point(144, 364)
         Me._Text2_20.Name = "_Text2_20"
-        Me._Text2_20.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_20.Size = New System.Drawing.Size(56, 20)
         Me._Text2_20.TabIndex = 29
         Me.Text2.SetIndex(Me._Text2_21, CType(21, Short))
-        Me._Text2_21.Location = New System.Drawing.Point(210, 364)
+        Me._Text2_21.Location = New System.Drawing.Point(204, 364)
         Me._Text2_21.Name = "_Text2_21"
-        Me._Text2_21.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_21.Size = New System.Drawing.Size(56, 20)
         Me._Text2_21.TabIndex = 30
         Me.Label3.SetIndex(Me._Label3_10, CType(10, Short))
-        Me._Label3_10.Location = New System.Drawing.Point(254, 367)
+        Me._Label3_10.Location = New System.Drawing.Point(264, 367)
         Me._Label3_10.Name = "_Label3_10"
-        Me._Label3_10.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_10.Size = New System.Drawing.Size(204, 16)
         Me._Label3_10.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_11, CType(11, Short))
         Me._Label5_11.Location = New System.Drawing.Point(8, 389)
@@ -1060,21 +1060,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_12, CType(12, Short))
         Me._Label1_12.Location = New System.Drawing.Point(32, 389)
         Me._Label1_12.Name = "_Label1_12"
-        Me._Label1_12.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_12.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_22, CType(22, Short))
-        Me._Text2_22.Location = New System.Drawing.Point(166, 386)
+        Me._Text2_22.Location = New System.Drawing.Point(144, 386)
         Me._Text2_22.Name = "_Text2_22"
-        Me._Text2_22.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_22.Size = New System.Drawing.Size(56, 20)
         Me._Text2_22.TabIndex = 31
         Me.Text2.SetIndex(Me._Text2_23, CType(23, Short))
-        Me._Text2_23.Location = New System.Drawing.Point(210, 386)
+        Me._Text2_23.Location = New System.Drawing.Point(204, 386)
         Me._Text2_23.Name = "_Text2_23"
-        Me._Text2_23.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_23.Size = New System.Drawing.Size(56, 20)
         Me._Text2_23.TabIndex = 32
         Me.Label3.SetIndex(Me._Label3_11, CType(11, Short))
-        Me._Label3_11.Location = New System.Drawing.Point(254, 389)
+        Me._Label3_11.Location = New System.Drawing.Point(264, 389)
         Me._Label3_11.Name = "_Label3_11"
-        Me._Label3_11.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_11.Size = New System.Drawing.Size(204, 16)
         Me._Label3_11.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_12, CType(12, Short))
         Me._Label5_12.Location = New System.Drawing.Point(8, 411)
@@ -1084,21 +1084,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_13, CType(13, Short))
         Me._Label1_13.Location = New System.Drawing.Point(32, 411)
         Me._Label1_13.Name = "_Label1_13"
-        Me._Label1_13.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_13.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_24, CType(24, Short))
-        Me._Text2_24.Location = New System.Drawing.Point(166, 408)
+        Me._Text2_24.Location = New System.Drawing.Point(144, 408)
         Me._Text2_24.Name = "_Text2_24"
-        Me._Text2_24.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_24.Size = New System.Drawing.Size(56, 20)
         Me._Text2_24.TabIndex = 33
         Me.Text2.SetIndex(Me._Text2_25, CType(25, Short))
-        Me._Text2_25.Location = New System.Drawing.Point(210, 408)
+        Me._Text2_25.Location = New System.Drawing.Point(204, 408)
         Me._Text2_25.Name = "_Text2_25"
-        Me._Text2_25.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_25.Size = New System.Drawing.Size(56, 20)
         Me._Text2_25.TabIndex = 34
         Me.Label3.SetIndex(Me._Label3_12, CType(12, Short))
-        Me._Label3_12.Location = New System.Drawing.Point(254, 411)
+        Me._Label3_12.Location = New System.Drawing.Point(264, 411)
         Me._Label3_12.Name = "_Label3_12"
-        Me._Label3_12.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_12.Size = New System.Drawing.Size(204, 16)
         Me._Label3_12.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_13, CType(13, Short))
         Me._Label5_13.Location = New System.Drawing.Point(478, 147)
@@ -1108,21 +1108,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_14, CType(14, Short))
         Me._Label1_14.Location = New System.Drawing.Point(502, 147)
         Me._Label1_14.Name = "_Label1_14"
-        Me._Label1_14.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_14.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_26, CType(26, Short))
-        Me._Text2_26.Location = New System.Drawing.Point(636, 144)
+        Me._Text2_26.Location = New System.Drawing.Point(614, 144)
         Me._Text2_26.Name = "_Text2_26"
-        Me._Text2_26.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_26.Size = New System.Drawing.Size(56, 20)
         Me._Text2_26.TabIndex = 35
         Me.Text2.SetIndex(Me._Text2_27, CType(27, Short))
-        Me._Text2_27.Location = New System.Drawing.Point(680, 144)
+        Me._Text2_27.Location = New System.Drawing.Point(674, 144)
         Me._Text2_27.Name = "_Text2_27"
-        Me._Text2_27.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_27.Size = New System.Drawing.Size(56, 20)
         Me._Text2_27.TabIndex = 36
         Me.Label3.SetIndex(Me._Label3_13, CType(13, Short))
-        Me._Label3_13.Location = New System.Drawing.Point(724, 147)
+        Me._Label3_13.Location = New System.Drawing.Point(734, 147)
         Me._Label3_13.Name = "_Label3_13"
-        Me._Label3_13.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_13.Size = New System.Drawing.Size(204, 16)
         Me._Label3_13.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_14, CType(14, Short))
         Me._Label5_14.Location = New System.Drawing.Point(478, 169)
@@ -1132,21 +1132,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_15, CType(15, Short))
         Me._Label1_15.Location = New System.Drawing.Point(502, 169)
         Me._Label1_15.Name = "_Label1_15"
-        Me._Label1_15.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_15.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_28, CType(28, Short))
-        Me._Text2_28.Location = New System.Drawing.Point(636, 166)
+        Me._Text2_28.Location = New System.Drawing.Point(614, 166)
         Me._Text2_28.Name = "_Text2_28"
-        Me._Text2_28.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_28.Size = New System.Drawing.Size(56, 20)
         Me._Text2_28.TabIndex = 37
         Me.Text2.SetIndex(Me._Text2_29, CType(29, Short))
-        Me._Text2_29.Location = New System.Drawing.Point(680, 166)
+        Me._Text2_29.Location = New System.Drawing.Point(674, 166)
         Me._Text2_29.Name = "_Text2_29"
-        Me._Text2_29.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_29.Size = New System.Drawing.Size(56, 20)
         Me._Text2_29.TabIndex = 38
         Me.Label3.SetIndex(Me._Label3_14, CType(14, Short))
-        Me._Label3_14.Location = New System.Drawing.Point(724, 169)
+        Me._Label3_14.Location = New System.Drawing.Point(734, 169)
         Me._Label3_14.Name = "_Label3_14"
-        Me._Label3_14.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_14.Size = New System.Drawing.Size(204, 16)
         Me._Label3_14.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_15, CType(15, Short))
         Me._Label5_15.Location = New System.Drawing.Point(478, 191)
@@ -1156,21 +1156,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_16, CType(16, Short))
         Me._Label1_16.Location = New System.Drawing.Point(502, 191)
         Me._Label1_16.Name = "_Label1_16"
-        Me._Label1_16.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_16.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_30, CType(30, Short))
-        Me._Text2_30.Location = New System.Drawing.Point(636, 188)
+        Me._Text2_30.Location = New System.Drawing.Point(614, 188)
         Me._Text2_30.Name = "_Text2_30"
-        Me._Text2_30.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_30.Size = New System.Drawing.Size(56, 20)
         Me._Text2_30.TabIndex = 39
         Me.Text2.SetIndex(Me._Text2_31, CType(31, Short))
-        Me._Text2_31.Location = New System.Drawing.Point(680, 188)
+        Me._Text2_31.Location = New System.Drawing.Point(674, 188)
         Me._Text2_31.Name = "_Text2_31"
-        Me._Text2_31.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_31.Size = New System.Drawing.Size(56, 20)
         Me._Text2_31.TabIndex = 40
         Me.Label3.SetIndex(Me._Label3_15, CType(15, Short))
-        Me._Label3_15.Location = New System.Drawing.Point(724, 191)
+        Me._Label3_15.Location = New System.Drawing.Point(734, 191)
         Me._Label3_15.Name = "_Label3_15"
-        Me._Label3_15.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_15.Size = New System.Drawing.Size(204, 16)
         Me._Label3_15.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_16, CType(16, Short))
         Me._Label5_16.Location = New System.Drawing.Point(478, 213)
@@ -1180,21 +1180,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_17, CType(17, Short))
         Me._Label1_17.Location = New System.Drawing.Point(502, 213)
         Me._Label1_17.Name = "_Label1_17"
-        Me._Label1_17.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_17.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_32, CType(32, Short))
-        Me._Text2_32.Location = New System.Drawing.Point(636, 210)
+        Me._Text2_32.Location = New System.Drawing.Point(614, 210)
         Me._Text2_32.Name = "_Text2_32"
-        Me._Text2_32.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_32.Size = New System.Drawing.Size(56, 20)
         Me._Text2_32.TabIndex = 41
         Me.Text2.SetIndex(Me._Text2_33, CType(33, Short))
-        Me._Text2_33.Location = New System.Drawing.Point(680, 210)
+        Me._Text2_33.Location = New System.Drawing.Point(674, 210)
         Me._Text2_33.Name = "_Text2_33"
-        Me._Text2_33.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_33.Size = New System.Drawing.Size(56, 20)
         Me._Text2_33.TabIndex = 42
         Me.Label3.SetIndex(Me._Label3_16, CType(16, Short))
-        Me._Label3_16.Location = New System.Drawing.Point(724, 213)
+        Me._Label3_16.Location = New System.Drawing.Point(734, 213)
         Me._Label3_16.Name = "_Label3_16"
-        Me._Label3_16.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_16.Size = New System.Drawing.Size(204, 16)
         Me._Label3_16.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_17, CType(17, Short))
         Me._Label5_17.Location = New System.Drawing.Point(478, 235)
@@ -1204,21 +1204,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_18, CType(18, Short))
         Me._Label1_18.Location = New System.Drawing.Point(502, 235)
         Me._Label1_18.Name = "_Label1_18"
-        Me._Label1_18.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_18.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_34, CType(34, Short))
-        Me._Text2_34.Location = New System.Drawing.Point(636, 232)
+        Me._Text2_34.Location = New System.Drawing.Point(614, 232)
         Me._Text2_34.Name = "_Text2_34"
-        Me._Text2_34.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_34.Size = New System.Drawing.Size(56, 20)
         Me._Text2_34.TabIndex = 43
         Me.Text2.SetIndex(Me._Text2_35, CType(35, Short))
-        Me._Text2_35.Location = New System.Drawing.Point(680, 232)
+        Me._Text2_35.Location = New System.Drawing.Point(674, 232)
         Me._Text2_35.Name = "_Text2_35"
-        Me._Text2_35.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_35.Size = New System.Drawing.Size(56, 20)
         Me._Text2_35.TabIndex = 44
         Me.Label3.SetIndex(Me._Label3_17, CType(17, Short))
-        Me._Label3_17.Location = New System.Drawing.Point(724, 235)
+        Me._Label3_17.Location = New System.Drawing.Point(734, 235)
         Me._Label3_17.Name = "_Label3_17"
-        Me._Label3_17.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_17.Size = New System.Drawing.Size(204, 16)
         Me._Label3_17.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_18, CType(18, Short))
         Me._Label5_18.Location = New System.Drawing.Point(478, 257)
@@ -1228,21 +1228,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_19, CType(19, Short))
         Me._Label1_19.Location = New System.Drawing.Point(502, 257)
         Me._Label1_19.Name = "_Label1_19"
-        Me._Label1_19.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_19.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_36, CType(36, Short))
-        Me._Text2_36.Location = New System.Drawing.Point(636, 254)
+        Me._Text2_36.Location = New System.Drawing.Point(614, 254)
         Me._Text2_36.Name = "_Text2_36"
-        Me._Text2_36.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_36.Size = New System.Drawing.Size(56, 20)
         Me._Text2_36.TabIndex = 45
         Me.Text2.SetIndex(Me._Text2_37, CType(37, Short))
-        Me._Text2_37.Location = New System.Drawing.Point(680, 254)
+        Me._Text2_37.Location = New System.Drawing.Point(674, 254)
         Me._Text2_37.Name = "_Text2_37"
-        Me._Text2_37.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_37.Size = New System.Drawing.Size(56, 20)
         Me._Text2_37.TabIndex = 46
         Me.Label3.SetIndex(Me._Label3_18, CType(18, Short))
-        Me._Label3_18.Location = New System.Drawing.Point(724, 257)
+        Me._Label3_18.Location = New System.Drawing.Point(734, 257)
         Me._Label3_18.Name = "_Label3_18"
-        Me._Label3_18.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_18.Size = New System.Drawing.Size(204, 16)
         Me._Label3_18.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_19, CType(19, Short))
         Me._Label5_19.Location = New System.Drawing.Point(478, 279)
@@ -1252,21 +1252,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_20, CType(20, Short))
         Me._Label1_20.Location = New System.Drawing.Point(502, 279)
         Me._Label1_20.Name = "_Label1_20"
-        Me._Label1_20.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_20.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_38, CType(38, Short))
-        Me._Text2_38.Location = New System.Drawing.Point(636, 276)
+        Me._Text2_38.Location = New System.Drawing.Point(614, 276)
         Me._Text2_38.Name = "_Text2_38"
-        Me._Text2_38.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_38.Size = New System.Drawing.Size(56, 20)
         Me._Text2_38.TabIndex = 47
         Me.Text2.SetIndex(Me._Text2_39, CType(39, Short))
-        Me._Text2_39.Location = New System.Drawing.Point(680, 276)
+        Me._Text2_39.Location = New System.Drawing.Point(674, 276)
         Me._Text2_39.Name = "_Text2_39"
-        Me._Text2_39.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_39.Size = New System.Drawing.Size(56, 20)
         Me._Text2_39.TabIndex = 48
         Me.Label3.SetIndex(Me._Label3_19, CType(19, Short))
-        Me._Label3_19.Location = New System.Drawing.Point(724, 279)
+        Me._Label3_19.Location = New System.Drawing.Point(734, 279)
         Me._Label3_19.Name = "_Label3_19"
-        Me._Label3_19.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_19.Size = New System.Drawing.Size(204, 16)
         Me._Label3_19.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_20, CType(20, Short))
         Me._Label5_20.Location = New System.Drawing.Point(478, 301)
@@ -1276,21 +1276,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_21, CType(21, Short))
         Me._Label1_21.Location = New System.Drawing.Point(502, 301)
         Me._Label1_21.Name = "_Label1_21"
-        Me._Label1_21.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_21.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_40, CType(40, Short))
-        Me._Text2_40.Location = New System.Drawing.Point(636, 298)
+        Me._Text2_40.Location = New System.Drawing.Point(614, 298)
         Me._Text2_40.Name = "_Text2_40"
-        Me._Text2_40.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_40.Size = New System.Drawing.Size(56, 20)
         Me._Text2_40.TabIndex = 49
         Me.Text2.SetIndex(Me._Text2_41, CType(41, Short))
-        Me._Text2_41.Location = New System.Drawing.Point(680, 298)
+        Me._Text2_41.Location = New System.Drawing.Point(674, 298)
         Me._Text2_41.Name = "_Text2_41"
-        Me._Text2_41.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_41.Size = New System.Drawing.Size(56, 20)
         Me._Text2_41.TabIndex = 50
         Me.Label3.SetIndex(Me._Label3_20, CType(20, Short))
-        Me._Label3_20.Location = New System.Drawing.Point(724, 301)
+        Me._Label3_20.Location = New System.Drawing.Point(734, 301)
         Me._Label3_20.Name = "_Label3_20"
-        Me._Label3_20.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_20.Size = New System.Drawing.Size(204, 16)
         Me._Label3_20.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_21, CType(21, Short))
         Me._Label5_21.Location = New System.Drawing.Point(478, 323)
@@ -1300,21 +1300,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_22, CType(22, Short))
         Me._Label1_22.Location = New System.Drawing.Point(502, 323)
         Me._Label1_22.Name = "_Label1_22"
-        Me._Label1_22.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_22.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_42, CType(42, Short))
-        Me._Text2_42.Location = New System.Drawing.Point(636, 320)
+        Me._Text2_42.Location = New System.Drawing.Point(614, 320)
         Me._Text2_42.Name = "_Text2_42"
-        Me._Text2_42.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_42.Size = New System.Drawing.Size(56, 20)
         Me._Text2_42.TabIndex = 51
         Me.Text2.SetIndex(Me._Text2_43, CType(43, Short))
-        Me._Text2_43.Location = New System.Drawing.Point(680, 320)
+        Me._Text2_43.Location = New System.Drawing.Point(674, 320)
         Me._Text2_43.Name = "_Text2_43"
-        Me._Text2_43.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_43.Size = New System.Drawing.Size(56, 20)
         Me._Text2_43.TabIndex = 52
         Me.Label3.SetIndex(Me._Label3_21, CType(21, Short))
-        Me._Label3_21.Location = New System.Drawing.Point(724, 323)
+        Me._Label3_21.Location = New System.Drawing.Point(734, 323)
         Me._Label3_21.Name = "_Label3_21"
-        Me._Label3_21.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_21.Size = New System.Drawing.Size(204, 16)
         Me._Label3_21.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_22, CType(22, Short))
         Me._Label5_22.Location = New System.Drawing.Point(478, 345)
@@ -1324,21 +1324,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_23, CType(23, Short))
         Me._Label1_23.Location = New System.Drawing.Point(502, 345)
         Me._Label1_23.Name = "_Label1_23"
-        Me._Label1_23.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_23.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_44, CType(44, Short))
-        Me._Text2_44.Location = New System.Drawing.Point(636, 342)
+        Me._Text2_44.Location = New System.Drawing.Point(614, 342)
         Me._Text2_44.Name = "_Text2_44"
-        Me._Text2_44.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_44.Size = New System.Drawing.Size(56, 20)
         Me._Text2_44.TabIndex = 53
         Me.Text2.SetIndex(Me._Text2_45, CType(45, Short))
-        Me._Text2_45.Location = New System.Drawing.Point(680, 342)
+        Me._Text2_45.Location = New System.Drawing.Point(674, 342)
         Me._Text2_45.Name = "_Text2_45"
-        Me._Text2_45.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_45.Size = New System.Drawing.Size(56, 20)
         Me._Text2_45.TabIndex = 54
         Me.Label3.SetIndex(Me._Label3_22, CType(22, Short))
-        Me._Label3_22.Location = New System.Drawing.Point(724, 345)
+        Me._Label3_22.Location = New System.Drawing.Point(734, 345)
         Me._Label3_22.Name = "_Label3_22"
-        Me._Label3_22.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_22.Size = New System.Drawing.Size(204, 16)
         Me._Label3_22.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_23, CType(23, Short))
         Me._Label5_23.Location = New System.Drawing.Point(478, 367)
@@ -1348,21 +1348,21 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_24, CType(24, Short))
         Me._Label1_24.Location = New System.Drawing.Point(502, 367)
         Me._Label1_24.Name = "_Label1_24"
-        Me._Label1_24.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_24.Size = New System.Drawing.Size(110, 16)
         Me.Text2.SetIndex(Me._Text2_46, CType(46, Short))
-        Me._Text2_46.Location = New System.Drawing.Point(636, 364)
+        Me._Text2_46.Location = New System.Drawing.Point(614, 364)
         Me._Text2_46.Name = "_Text2_46"
-        Me._Text2_46.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_46.Size = New System.Drawing.Size(56, 20)
         Me._Text2_46.TabIndex = 55
         Me.Text2.SetIndex(Me._Text2_47, CType(47, Short))
-        Me._Text2_47.Location = New System.Drawing.Point(680, 364)
+        Me._Text2_47.Location = New System.Drawing.Point(674, 364)
         Me._Text2_47.Name = "_Text2_47"
-        Me._Text2_47.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_47.Size = New System.Drawing.Size(56, 20)
         Me._Text2_47.TabIndex = 56
         Me.Label3.SetIndex(Me._Label3_23, CType(23, Short))
-        Me._Label3_23.Location = New System.Drawing.Point(724, 367)
+        Me._Label3_23.Location = New System.Drawing.Point(734, 367)
         Me._Label3_23.Name = "_Label3_23"
-        Me._Label3_23.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_23.Size = New System.Drawing.Size(204, 16)
         Me._Label3_23.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Label5.SetIndex(Me._Label5_24, CType(24, Short))
         Me._Label5_24.Location = New System.Drawing.Point(478, 389)
@@ -1372,22 +1372,22 @@ Partial Class transferD
         Me.Label1.SetIndex(Me._Label1_25, CType(25, Short))
         Me._Label1_25.Location = New System.Drawing.Point(502, 389)
         Me._Label1_25.Name = "_Label1_25"
-        Me._Label1_25.Size = New System.Drawing.Size(132, 16)
+        Me._Label1_25.Size = New System.Drawing.Size(110, 16)
         Me._Label1_25.Text = "Kitapçık"
         Me.Text2.SetIndex(Me._Text2_48, CType(48, Short))
-        Me._Text2_48.Location = New System.Drawing.Point(636, 386)
+        Me._Text2_48.Location = New System.Drawing.Point(614, 386)
         Me._Text2_48.Name = "_Text2_48"
-        Me._Text2_48.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_48.Size = New System.Drawing.Size(56, 20)
         Me._Text2_48.TabIndex = 57
         Me.Text2.SetIndex(Me._Text2_49, CType(49, Short))
-        Me._Text2_49.Location = New System.Drawing.Point(680, 386)
+        Me._Text2_49.Location = New System.Drawing.Point(674, 386)
         Me._Text2_49.Name = "_Text2_49"
-        Me._Text2_49.Size = New System.Drawing.Size(40, 20)
+        Me._Text2_49.Size = New System.Drawing.Size(56, 20)
         Me._Text2_49.TabIndex = 58
         Me.Label3.SetIndex(Me._Label3_24, CType(24, Short))
-        Me._Label3_24.Location = New System.Drawing.Point(724, 389)
+        Me._Label3_24.Location = New System.Drawing.Point(734, 389)
         Me._Label3_24.Name = "_Label3_24"
-        Me._Label3_24.Size = New System.Drawing.Size(214, 16)
+        Me._Label3_24.Size = New System.Drawing.Size(204, 16)
         Me._Label3_24.Font = New System.Drawing.Font("Courier New", 8.25!)
         Me.Command5.Location = New System.Drawing.Point(8, 438)
         Me.Command5.Name = "Command5"
@@ -1726,5 +1726,6 @@ Partial Class transferD
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub
+
 
 End Class

@@ -73,10 +73,10 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Return 0
         End Function
 
-        ' DAO type -> declared SQLite type of a new column.
+        ' DAO type -> declared SQLite type of a new column. Yes/No holds no Null, as in Access.
         Friend Function TipAdi(tip As Short, boy As Integer) As String
             Select Case tip
-                Case DataTypeEnum.dbBoolean : Return "BIT"
+                Case DataTypeEnum.dbBoolean : Return "BIT NOT NULL DEFAULT 0"
                 Case DataTypeEnum.dbByte : Return "BYTE"
                 Case DataTypeEnum.dbInteger : Return "SHORT"
                 Case DataTypeEnum.dbLong : Return "LONG"
@@ -204,7 +204,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
 
         Friend Function TabloAdi(ad As String) As String
             Using cmd As New SQLiteCommand("SELECT name FROM sqlite_master WHERE type='table' AND name=@n COLLATE NOCASE", Cn)
-                cmd.Parameters.AddWithValue("@n", ad)
+                cmd.Parameters.AddWithValue("@n", ad.Trim())
                 Return TryCast(cmd.ExecuteScalar(), String)
             End Using
         End Function
@@ -297,7 +297,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
             Get
                 Dim l = Liste()
                 If TypeOf Index Is String Then
-                    Dim t = l.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                    Dim t = l.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index).Trim(), StringComparison.OrdinalIgnoreCase))
                     If t IsNot Nothing Then Return t
                 ElseIf CInt(Index) >= 0 AndAlso CInt(Index) < l.Count Then
                     Return l(CInt(Index))
@@ -416,18 +416,21 @@ Namespace Microsoft.Office.Interop.Access.Dao
     Public Class Fields
         Implements IEnumerable
         Private ReadOnly Liste As List(Of Field)
+        Private ReadOnly Adlar As New Dictionary(Of String, Field)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Ekle As Action(Of Field)
 
         Friend Sub New(liste As List(Of Field), ekle As Action(Of Field))
             Me.Liste = liste
             Me.Ekle = ekle
+            For Each f In liste
+                If Not Adlar.ContainsKey(f.Name) Then Adlar.Add(f.Name, f)
+            Next
         End Sub
 
         Default Public ReadOnly Property Item(Index As Object) As Field
             Get
                 If TypeOf Index Is String Then
-                    Dim f = Liste.FirstOrDefault(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If f IsNot Nothing Then Return f
+                    If Adlar.ContainsKey(CStr(Index)) Then Return Adlar(CStr(Index))
                 ElseIf CInt(Index) >= 0 AndAlso CInt(Index) < Liste.Count Then
                     Return Liste(CInt(Index))
                 End If
@@ -619,6 +622,7 @@ Namespace Microsoft.Office.Interop.Access.Dao
         Private _Index As String
         Private IndexKolon As Integer()
         Private _NoMatch As Boolean
+        Private _Fields As Fields
 
         ' Table-type recordset: all rows of the table in physical order.
         Friend Sub New(db As Database, tablo As String)
@@ -712,7 +716,8 @@ Namespace Microsoft.Office.Interop.Access.Dao
 
         Public ReadOnly Property Fields As Fields
             Get
-                Return New Fields(Alanlar, Nothing)
+                If _Fields Is Nothing Then _Fields = New Fields(Alanlar, Nothing)
+                Return _Fields
             End Get
         End Property
 
@@ -791,27 +796,36 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 End Try
             Next
             Iptal()
-            Dim sirala = If(Comparison.Trim().StartsWith("<"), Enumerable.Range(0, Satirlar.Count).Reverse(), Enumerable.Range(0, Satirlar.Count))
-            For Each i In sirala
-                Dim c = 0
-                For k = 0 To anahtar.Length - 1
-                    c = Karsilastir(Satirlar(i).D(IndexKolon(k)), anahtar(k))
-                    If c <> 0 Then Exit For
-                Next
-                Dim uyar As Boolean
-                Select Case Comparison.Trim()
-                    Case "=" : uyar = (c = 0)
-                    Case ">=" : uyar = (c >= 0)
-                    Case ">" : uyar = (c > 0)
-                    Case "<=" : uyar = (c <= 0)
-                    Case "<" : uyar = (c < 0)
-                End Select
-                If uyar Then
-                    Konum = i
-                    _NoMatch = False
-                    Return
-                End If
-            Next
+            ' Rows are in key order: binary search for the first row at or past the key.
+            Dim karsi = Function(i As Integer) As Integer
+                            For k = 0 To anahtar.Length - 1
+                                Dim c = Karsilastir(Satirlar(i).D(IndexKolon(k)), anahtar(k))
+                                If c <> 0 Then Return c
+                            Next
+                            Return 0
+                        End Function
+            Dim ilk = Function(esitDahil As Boolean) As Integer
+                          Dim alt = 0, ust = Satirlar.Count
+                          While alt < ust
+                              Dim orta = (alt + ust) \ 2
+                              Dim c = karsi(orta)
+                              If c > 0 OrElse (esitDahil AndAlso c = 0) Then ust = orta Else alt = orta + 1
+                          End While
+                          Return alt
+                      End Function
+            Dim yer As Integer
+            Select Case Comparison.Trim()
+                Case "=" : yer = ilk(True) : If yer < Satirlar.Count AndAlso karsi(yer) <> 0 Then yer = -1
+                Case ">=" : yer = ilk(True)
+                Case ">" : yer = ilk(False)
+                Case "<=" : yer = ilk(False) - 1
+                Case Else : yer = ilk(True) - 1
+            End Select
+            If yer >= 0 AndAlso yer < Satirlar.Count Then
+                Konum = yer
+                _NoMatch = False
+                Return
+            End If
             _NoMatch = True
             Konum = Satirlar.Count
         End Sub
@@ -859,20 +873,24 @@ Namespace Microsoft.Office.Interop.Access.Dao
                 Else
                     Db.Calistir("INSERT INTO " & Tirnak(Tablo) & " (" & String.Join(", ", kolonlar.Select(Function(i) Tirnak(Alanlar(i).Name))) & ") VALUES (" & String.Join(", ", kolonlar.Select(Function(i, j) "@p" & j)) & ")", degerler)
                 End If
-                Dim s As New Satir With {.Id = Db.Cn.LastInsertRowId, .D = Tampon}
-                If IndexKolon Is Nothing Then
-                    Satirlar.Add(s)
-                Else
-                    Dim yer = Satirlar.FindIndex(Function(x) AnahtarKarsilastir(x, s) > 0)
-                    Satirlar.Insert(If(yer < 0, Satirlar.Count, yer), s)
-                End If
+                Yerlestir(New Satir With {.Id = Db.Cn.LastInsertRowId, .D = Tampon})
             ElseIf kolonlar.Count > 0 Then
                 Db.Calistir("UPDATE " & Tirnak(Tablo) & " SET " & String.Join(", ", kolonlar.Select(Function(i, j) Tirnak(Alanlar(i).Name) & " = @p" & j)) & " WHERE rowid = " & Satirlar(Konum).Id, degerler)
                 Satirlar(Konum).D = Tampon
+                If IndexKolon IsNot Nothing Then
+                    Satirlar.RemoveAt(Konum)
+                    Yerlestir(simdiki)
+                End If
             End If
             Db.ExcelDegisti = True
             Tampon = Nothing
             Konum = If(simdiki Is Nothing, Satirlar.Count, Satirlar.IndexOf(simdiki))
+        End Sub
+
+        ' A written row goes to its key place under an index, else to the end.
+        Private Sub Yerlestir(s As Satir)
+            Dim yer = If(IndexKolon Is Nothing, -1, Satirlar.FindIndex(Function(x) AnahtarKarsilastir(x, s) > 0))
+            Satirlar.Insert(If(yer < 0, Satirlar.Count, yer), s)
         End Sub
 
         Public Sub Delete()

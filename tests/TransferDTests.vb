@@ -74,3 +74,29 @@ Public Class TransferDTests
         Assert.Equal("", Module1.DosAdisi)
     End Sub
 End Class
+
+' Ana's "Optik Form Bildirimi": a form type saved to Kod_001/Kod_003/Kod_004 and read back by ComboSec.
+Public Class OptikFormTests
+    <Fact>
+    Public Sub SavedFormTypeIsReloadedOnOpen()
+        Dim db = TransferDTests.Hazirla()
+        Dim rs = db.OpenRecordset("Kod_003")
+        rs.AddNew() : rs.Fields("Sec_Kod").Value = "1" : rs.Update()
+        Using a As New Ana()
+            GetType(Ana).GetMethod("CreateKod004", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(a, Nothing)
+        End Using
+        Using f As New OptikForm()
+            f.Show()
+            Assert.Equal({"1", "Numara", "4", "10"}, {f.ComboBox26.Text, f.ComboBo1.Text, f.TextBo1.Text, f.TextBo2.Text})
+            f.ComboBo3.Text = "Sınıf" : f.TextBo3.Text = "2" : f.ComboBox3.Text = "2" : f.CheckBox3.Checked = True : f.TextBox1.Text = "Deneme Formu"
+            f.Button1.PerformClick()
+        End Using
+        Using f As New OptikForm()
+            f.Show()
+            Assert.Equal({"Sınıf", "2", "2", "Deneme Formu"}, {f.ComboBo3.Text, f.TextBo3.Text, f.ComboBox3.Text, f.TextBox1.Text})
+            Assert.True(f.CheckBox3.Checked)
+        End Using
+        rs = db.OpenRecordset("select * from Kod_004 where Sec_Kod='1'")
+        Assert.Equal("Deneme Formu", rs.Fields("Sec_Ad").Value)
+    End Sub
+End Class

@@ -277,6 +277,7 @@ Partial Friend Class transferD
             Text2(i * 2).Visible = Uzunluk(i + 1) <> 0 Or i = 24
             Text2(i * 2 + 1).Visible = Uzunluk(i + 1) <> 0 Or i = 24
             Label1(i + 1).Visible = Uzunluk(i + 1) <> 0 Or i = 24
+            Label5(i).Visible = Uzunluk(i + 1) <> 0 Or i = 24
             Text2(i * 2).BackColor = {Color.LightBlue, Color.LightGreen, Color.LightPink, Color.Khaki, Color.Plum, Color.PaleTurquoise}(i Mod 6)
             Text2(i * 2 + 1).BackColor = Text2(i * 2).BackColor
         Next

@@ -55,6 +55,19 @@ Public Class TransferDTests
     End Sub
 
     <Fact>
+    Public Sub RulerClicksWriteColumnsIntoChosenPair()
+        Hazirla()
+        Dim olay = Function(t As Type, ad As String) t.GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Using f = Ac()
+            olay(GetType(Control), "OnMouseClick").Invoke(f.Text2(3), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            For Each i In {6, 4, 13}
+                olay(GetType(Control), "OnClick").Invoke(f.Label6(i), {EventArgs.Empty})
+            Next
+            Assert.Equal({"5", "14", "CEVAP     "}, {f.Text2(2).Text, f.Text2(3).Text, f.Label3(1).Text})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetAnswerKeyStoresFirstRecordAndDropsItFromFile()
         Dim db = Hazirla()
         Dim t As New Timer With {.Interval = 200}

@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports LanteLix
 
 Public Class BabaJobsTests
@@ -166,7 +165,7 @@ Public Class BabaJobsTests
         Dim klasor = Path.Combine(Kok, "Temalar")
         Directory.CreateDirectory(klasor)
         For Each ad In {"1.png", "2.png"}
-            Using bmp As New Bitmap(4, 4) : bmp.Save(Path.Combine(klasor, ad)) : End Using
+            Using bmp As New Drawing.Bitmap(4, 4) : bmp.Save(Path.Combine(klasor, ad)) : End Using
         Next
         IniYaz(1)
         Try

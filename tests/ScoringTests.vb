@@ -1,15 +1,14 @@
 Imports System.Data.SQLite
-Imports System.Reflection
 Imports LanteLix
 
 ''' <summary>Shared steps of the Baba job tests: private members, modal answers, a saved exam.</summary>
 Friend Module BabaAdim
     Friend Function Al(o As Object, ad As String) As Object
-        Return o.GetType().GetField(ad, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(o)
+        Return o.GetType().GetField(ad, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase).GetValue(o)
     End Function
 
     Friend Function Cagir(o As Object, ad As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
+        Return o.GetType().GetMethod(ad, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o, args)
     End Function
 
     ''' <summary>Runs the job and answers each modal window it opens (a file dialog gets dosya, the first other eylem); returns the captions and texts of the rest.</summary>
@@ -25,7 +24,7 @@ Friend Module BabaAdim
                                    ElseIf eylem IsNot Nothing Then
                                        Dim e = eylem : eylem = Nothing : e(f)
                                    Else
-                                       gorulen.Add(f.Text & "|" & Convert.ToString(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
+                                       gorulen.Add(f.Text & "|" & Convert.ToString(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)))
                                        f.DialogResult = sonuc
                                    End If
                                Next

@@ -68,7 +68,7 @@ Partial Friend Class Ana
             gecstr = List4.SelectedItems(gecint).ToString
             ' The first four characters are the exam number, used both as the S_NO key and in the
             ' table name "oss" plus that number.
-            gecstr = Mid(List4.SelectedItems(gecint).ToString, 1, 4)
+            gecstr = Trim(Mid(List4.SelectedItems(gecint).ToString, 1, 4))
 
             ' With no active exam there is nothing to protect, so every selected exam is deleted.
             If IsNothing(SinavNo) Then

@@ -35,4 +35,13 @@ Partial Friend Class Ana
 
     End Sub
 
+    ' The 3rd and 4th sort keys offer the previous box's captions minus its choice.
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged, ComboBox3.SelectedIndexChanged
+        Dim sonraki As ComboBox = If(sender Is ComboBox2, ComboBox3, ComboBox4)
+        sonraki.Items.Clear()
+        For Each s In sender.Items
+            If s <> sender.Text Then sonraki.Items.Add(s)
+        Next
+    End Sub
+
 End Class

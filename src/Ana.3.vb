@@ -7,6 +7,7 @@ Partial Class Ana
         ' checks below only work when Err.Clear runs right before the guarded read or call.
         On Error Resume Next
         SinavDosyaAdi = "sinav.accdb"
+        ChDir(My.Application.Info.DirectoryPath)
         Dim dosyame As String = ""
         ' The first line of donem.ini, when present and not empty, replaces the default exam file
         ' name.
@@ -26,7 +27,6 @@ Partial Class Ana
         OnKirmizi = 255
         OnMavi = 255
         OnYesil = 255
-        ChDir(My.Application.Info.DirectoryPath)
         '''''''''http://www.vbforums.com/showthread.php?133634-RESOLVED-Selecting-a-drive-letter-based-on-installation-folder
         Dim sDriveLtr As String = Strings.Left(My.Application.Info.DirectoryPath, 1)
         ' ChDir does not switch the current drive, so the drive letter of the program folder is

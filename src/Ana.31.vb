@@ -141,9 +141,10 @@ Partial Friend Class Ana
                     VeriBulundu = True
                 End If
             End If
-            ' The 002 rows are written from DilKarsiligi before the assignments below. They carry
-            ' whatever the array held when the method was entered.
+            ' The 002 rows are written from the built-in English texts, before the assignments
+            ' below.
             If VeriBulundu = False Then
+                dilkarsiligisub(1)
                 For i = 1 To 264
                     .AddNew()
                     .Fields("Sec_Kod").Value = "002"

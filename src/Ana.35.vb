@@ -15,9 +15,9 @@ Partial Friend Class Ana
 
         Dim le As Integer
 
-        ' Fills the built-in texts first. The Diller rows read below then overwrite slots from 1
-        ' upward.
-        dilkarsiligisub(KullanilanDil)
+        ' Fills the built-in English texts (1) for language 002 first. The Diller rows read below
+        ' then overwrite slots from 1 upward.
+        dilkarsiligisub(If(KullanilanDil = "002", 1, 0))
 
         ' Slots are filled by row position in Sec_No order, not by the Sec_No value. A gap or
         ' duplicate in Sec_No shifts every later label by one slot.
@@ -238,12 +238,12 @@ Partial Friend Class Ana
                     ' Exams with a null S_NO are skipped. They have no table to copy from.
                     If Not System.DBNull.Value.Equals(rsSabit.Fields("S_NO").Value) Then
                         S_no = rsSabit.Fields("S_NO").Value
-                        ' Short numbers are padded with trailing spaces to 4 characters, so "12"
-                        ' opens table "oss12  ". Longer numbers stay as they are.
+                        ' Short numbers are padded with trailing spaces to 4 characters for
+                        ' rezerve5; the table is "oss" plus the number without the padding.
                         If Len(S_no) < 4 Then
                             S_no = S_no & Space(4 - Len(S_no))
                         End If
-                        rsOssG = dbsOss.OpenRecordset("oss" & S_no)
+                        rsOssG = dbsOss.OpenRecordset("oss" & Trim(S_no))
                         ' The combined table is opened again for each exam. Rows are only appended
                         ' to it.
                         rsOssGenel = dbsOss.OpenRecordset("ossgenel")

@@ -120,6 +120,7 @@ Partial Friend Class Ana
 		'----------------------------------------------------------------------------------------------------
 		On Error Resume Next
 		Dim AccessTableDef As TableDef
+		Dim AccessIndex As DAO.Index
 		Dim I As Integer
 		Dim T As Boolean
 		Dim Grup As Database
@@ -139,6 +140,13 @@ Partial Friend Class Ana
 	            .Fields.Append(.CreateField("Yorum", DAO.DataTypeEnum.dbText, 250))
 	        End With
 	        Grup.TableDefs.Append(AccessTableDef)
+	        ' frmYorum seeks a comment by lesson and score threshold through this index.
+	        With AccessTableDef
+	            AccessIndex = .CreateIndex("Sec_Kod")
+	            AccessIndex.Fields.Append(.CreateField("Dersadi"))
+	            AccessIndex.Fields.Append(.CreateField("SoruNo"))
+	            .Indexes.Append(AccessIndex)
+	        End With
 		End If
         Err.Clear()
 		AccessTableDef = Nothing

@@ -396,9 +396,8 @@ Public Class frmSiralama
 
             With Sinav_Set
                 .MoveFirst()
-                ' Both counters start at zero for each metric. The first row takes rank 1 only
-                ' when its value differs from wozelpuan.
-                wsirasay = 0 : wtoplamsirasay = 0
+                ' Both counters and the previous value start afresh for each metric.
+                wsirasay = 0 : wtoplamsirasay = 0 : wozelpuan = -9999
                 While Not .EOF
                     .Edit()
                     wtoplamsirasay = wtoplamsirasay + 1

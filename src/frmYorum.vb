@@ -1,8 +1,8 @@
 Imports Microsoft.Office.Interop
 
 ''' <summary>
-''' Lists the records of the Kod_999 table in the grid and deletes the row whose first cell is
-''' selected.
+''' Lists the records of the Kod_999 table in the grid, saves edited rows and deletes the
+''' selected row.
 ''' </summary>
 Public Class frmYorum
     Dim dbsOss As Microsoft.Office.Interop.Access.Dao.Database
@@ -24,6 +24,7 @@ Public Class frmYorum
         DGV1.Columns(2).Width = 400
         YeniSatirmi = False
         DGVSatNo = -1
+        KategoriYukle()
     End Sub
 
 
@@ -89,6 +90,33 @@ Public Class frmYorum
         EskiDeger3 = DGV1.Rows(e.RowIndex).Cells(2).Value
     End Sub
 
+    ''' <summary>
+    ''' Saves the edited row. A new row is added once its lesson and number are both given; an
+    ''' existing row is found by its old lesson and number.
+    ''' </summary>
+    Private Sub DGV1_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV1.CellEndEdit
+        On Error Resume Next
+        Dim satir As DataGridViewRow = DGV1.Rows(e.RowIndex)
+        With rsAna
+            .Index = "Sec_Kod"
+            If YeniSatirmi = True Then
+                If Trim(satir.Cells(0).Value) = "" Or Trim(satir.Cells(1).Value) = "" Then Exit Sub
+                .Seek("=", satir.Cells(0).Value, satir.Cells(1).Value)
+                If Not .NoMatch Then MsgBox("Aynı kod verilmiş") : Exit Sub
+                .AddNew()
+            Else
+                .Seek("=", EskiDeger1, EskiDeger2)
+                If .NoMatch Then Exit Sub
+                .Edit()
+            End If
+            For i = 0 To 2
+                .Fields(i).Value = satir.Cells(i).Value
+            Next
+            .Update()
+            DGVSatNo = -1
+        End With
+    End Sub
+
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Me.Close()
     End Sub
@@ -99,7 +127,7 @@ Public Class frmYorum
             With rsAna
                 Dim vAranacak As String = Trim(DGV1.Rows(DGV1.CurrentCell.RowIndex).Cells(0).Value)
                 .MoveFirst()
-                .Seek("=", vAranacak)
+                .Seek("=", vAranacak, Trim(DGV1.Rows(DGV1.CurrentCell.RowIndex).Cells(1).Value))
                 If .NoMatch Then
                 Else
                     .Delete()

@@ -238,12 +238,12 @@ Partial Friend Class Ana
                     ' Exams with a null S_NO are skipped. They have no table to copy from.
                     If Not System.DBNull.Value.Equals(rsSabit.Fields("S_NO").Value) Then
                         S_no = rsSabit.Fields("S_NO").Value
-                        ' Short numbers are padded with trailing spaces to 4 characters for
-                        ' rezerve5; the table is "oss" plus the number without the padding.
+                        ' Short numbers are padded with trailing spaces to 4 characters, so "12"
+                        ' opens table "oss12  ". Longer numbers stay as they are.
                         If Len(S_no) < 4 Then
                             S_no = S_no & Space(4 - Len(S_no))
                         End If
-                        rsOssG = dbsOss.OpenRecordset("oss" & Trim(S_no))
+                        rsOssG = dbsOss.OpenRecordset("oss" & S_no)
                         ' The combined table is opened again for each exam. Rows are only appended
                         ' to it.
                         rsOssGenel = dbsOss.OpenRecordset("ossgenel")

@@ -244,7 +244,7 @@ Public Class frmSiralama
         ' extra score. Its field name is then read as a column of the exam table, so Kod_001 field
         ' names must match exam-table column names.
         For J = 1 To Kod_001_Set.Fields.Count - 1
-            If InStr(Kod_001_Set.Fields(J).Value, "Score") > 0 Then
+            If InStr(Kod_001_Set.Fields(J).Value & "", "Score") > 0 Then
                 wyssvarmi = True : wyssfieldadi = Kod_001_Set.Fields(J).Name
                 Exit For
             End If

@@ -1,0 +1,215 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+Imports System.Threading
+Imports ClosedXML.Excel
+Imports LanteLix
+
+''' <summary>
+''' Runs Ana (the /ana main window) on one UI thread of its own, since default instances are per
+''' thread, on a period file of its own (tjsinav.accdb, named in donem.ini) holding one scored exam
+''' "91" of four students. Modal dialogs are answered: a message box by the button named in Yanit
+''' (else its first), any other modal form by Eylem (else it is closed).
+''' </summary>
+Public Class AnaOturumu
+    Implements IDisposable
+    Public Shared Yanit As String = ""
+    Public Shared Eylem As Action(Of Form)
+    ' The folder beside the program as Ana sees it (the entry program's, the runner's in a test run).
+    Public ReadOnly Klasor As String = AppDomain.CurrentDomain.BaseDirectory
+    Private Esik As Control
+    Private ReadOnly Hazir As New ManualResetEvent(False)
+
+    Public Sub New()
+        Dim t As New Thread(AddressOf Calis) With {.IsBackground = True}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Hazir.WaitOne()
+        Yap(AddressOf Baslat)
+    End Sub
+
+    Private Sub Calis()
+        Esik = New Control()
+        Esik.CreateControl()
+        Dim zaman As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler zaman.Tick, AddressOf Cevapla
+        zaman.Start()
+        Hazir.Set()
+        Application.Run()
+    End Sub
+
+    Private Sub Cevapla(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim b = f.Controls.Cast(Of Control).Where(Function(c) TypeOf c Is Button)
+                Dim secilen = If(b.FirstOrDefault(Function(c) c.Text = Yanit), b.First())
+                CType(secilen, Button).PerformClick()
+            ElseIf Eylem IsNot Nothing Then
+                Eylem(f)
+            Else
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Runs the action on Ana's thread and hands back its exception.</summary>
+    Public Sub Yap(a As Action)
+        Dim hata As Exception = Nothing
+        Esik.Invoke(Sub()
+                        Try
+                            a()
+                            Application.DoEvents()
+                        Catch ex As Exception
+                            hata = ex
+                        End Try
+                    End Sub)
+        If hata IsNot Nothing Then Throw New Exception(hata.Message, hata)
+    End Sub
+
+    ' Ana's default instance on its thread.
+    Friend Ana As Ana
+
+    ''' <summary>Calls one of Ana's (or a form's) own methods or handlers by name.</summary>
+    Public Shared Sub Cagir(nesne As Object, ad As String, ParamArray a() As Object)
+        nesne.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(nesne, a)
+    End Sub
+
+    ''' <summary>Raises a control's Click, so the handler joined to it runs.</summary>
+    Public Shared Sub Tikla(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Public Function Sql(komut As String, Optional dosya As String = "tjsinav.accdb") As Object
+        Using cn As New SQLiteConnection("Data Source=" & Path.Combine(Klasor, dosya))
+            cn.Open()
+            Using cmd As New SQLiteCommand(komut, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Sub Baslat()
+        Dim bos = Path.Combine(Path.GetDirectoryName(GetType(AnaOturumu).Assembly.Location), "sinavbos.accdb")
+        File.Copy(bos, Path.Combine(Klasor, "tjsinav.accdb"), True)
+        File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
+        File.WriteAllText(Path.Combine(Klasor, "donem.ini"), "tjsinav.accdb" & vbCrLf)
+        Ana = Global.LanteLix.My.MyProject.Forms.Ana
+        Ana.Show()
+        Ana.ilkgecis = 0
+        File.Delete(Path.Combine(Klasor, "donem.ini"))
+        ' Form type 1, its list layout, code file 1 for Alan03, and exam 91 scored for 4 students.
+        Sql("INSERT INTO Kod_001 (Sec_Kod, Alan01, Alan01U, Alan02, Alan02U, Alan03, Alan03U) VALUES ('1', 'Adı Soyadı', '20', 'Sınıf', '3', 'Okul', '2')")
+        Sql("INSERT INTO Kod_003 (Sec_Kod, Alan03) VALUES ('1', '1')")
+        Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 01 Net', 'Ders 01 Puan', 'Sıralama 1')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY, kitda) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4, 0)")
+        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
+        Cagir(Ana, "CreateTableDefX", "oss91")
+        For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
+            Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
+        Next
+        Sql("UPDATE oss91 SET s_no = '91', Alan03 = '01', E_KT = 'A', Dogru1 = 'ABCDE', Alan24 = DersNet1, tt = DersPuan1")
+        Sec("91")
+    End Sub
+
+    ''' <summary>Picks the exam in the exam picker (Sınav No Değiştir, then OK).</summary>
+    Public Sub Sec(no As String)
+        Ana.sinavdegis.PerformClick()
+        Ana.Combo12.Text = Ana.Combo12.Items.Cast(Of String).First(Function(s) s.StartsWith(no & " "))
+        Tikla(Ana.Command44)
+    End Sub
+
+    ''' <summary>Runs a job and returns the workbook the Excel stand-in wrote for it.</summary>
+    Public Function Excel(is_ As Action) As XLWorkbook
+        Dim kl = Path.Combine(Path.GetTempPath(), "LanteLix-Excel")
+        Dim once = Now.AddSeconds(-1)
+        Yap(is_)
+        Dim son = New DirectoryInfo(kl).GetFiles("*.xlsx").Where(Function(f) f.LastWriteTime >= once).OrderBy(Function(f) f.LastWriteTime).Last()
+        Return New XLWorkbook(son.FullName)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Yap(Sub() Ana.Close())
+    End Sub
+End Class
+
+Public Class AnaJobsTests
+    Implements IClassFixture(Of AnaOturumu)
+    Private ReadOnly O As AnaOturumu
+
+    Public Sub New(o As AnaOturumu)
+        Me.O = o
+    End Sub
+
+    <Fact>
+    Public Sub ExamPickerSetsTheExamAndItsType()
+        O.Yap(Sub() O.Sec("91"))
+        Assert.Equal("91", SinavNo)
+        Assert.Equal("1", SinavTipNo)
+        Assert.Contains("91", O.Ana.Text)
+    End Sub
+
+    Private Function Sira(alan As String) As String
+        Return O.Sql("SELECT group_concat(" & alan & ") FROM (SELECT " & alan & " FROM oss91 ORDER BY Alan01)")
+    End Function
+
+    <Fact>
+    Public Sub RankingGivesTiedOrDenseRanksOverallAndWithinClass()
+        For Each secim In {"1", "2"}
+            O.Yap(Sub()
+                      O.Ana.SiralamaToolStripMenuItem.PerformClick()
+                      Assert.False(O.Ana.sinav.Enabled)
+                      Dim f = Global.LanteLix.My.MyProject.Forms.frmSiralama
+                      f.ComboBox0.Text = "Sınıf"
+                      If secim = "1" Then f.RadioButton1.Checked = True Else f.RadioButton2.Checked = True
+                      AnaOturumu.Tikla(f.Button1)
+                      f.Close()
+                  End Sub)
+            ' Ali, Can, Ece 90 and Naz 80; classes A (Ali, Can) and B (Ece, Naz).
+            Assert.Equal(If(secim = "1", "1,1,1,4", "1,1,1,2"), Sira("sira11"))
+            Assert.Equal("1,1,1,2", Sira("sira12"))
+            Assert.Equal("90,90,90,80", Sira("toppuan"))
+        Next
+        Assert.True(O.Ana.sinav.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub SortKeysCascadeLeavingOutEarlierPicks()
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  O.Ana.List3.SelectedIndex = 0
+                  O.Ana.ComboBox2.SelectedIndex = 0
+                  O.Ana.ComboBox3.SelectedIndex = 0
+                  Dim secilen = {O.Ana.Combo2.Text, O.Ana.ComboBox2.Text, O.Ana.ComboBox3.Text}
+                  Assert.Equal(O.Ana.ComboBox2.Items.Count - 2, O.Ana.ComboBox4.Items.Count)
+                  Assert.Empty(O.Ana.ComboBox4.Items.Cast(Of String).Intersect(secilen))
+                  AnaOturumu.Tikla(O.Ana.Command5)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CommentsAreAddedEditedAndDeleted()
+        O.Yap(Sub()
+                  O.Ana.ToolStripMenuItem2.PerformClick()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  For Each h In {({0, "TURKCE"}), ({1, "50"}), ({2, "Orta"}), ({2, "İyi"})}
+                      f.DGV1.CurrentCell = f.DGV1(h(0), 0)
+                      f.DGV1.BeginEdit(False)
+                      f.DGV1.EditingControl.Text = h(1)
+                      f.DGV1.EndEdit()
+                  Next
+              End Sub)
+        Assert.Equal("TURKCE|50|İyi", O.Sql("SELECT Dersadi || '|' || SoruNo || '|' || Yorum FROM Kod_999"))
+        O.Yap(Sub()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  f.Close()
+                  f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  f.Show()
+                  Assert.Equal("İyi", f.DGV1(2, 0).Value)
+                  f.DGV1.CurrentCell = f.DGV1(0, 0)
+                  AnaOturumu.Tikla(f.Button2)
+                  f.Close()
+              End Sub)
+        Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM Kod_999"))
+    End Sub
+End Class

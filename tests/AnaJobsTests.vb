@@ -101,7 +101,7 @@ Public Class AnaOturumu
         Sql("INSERT INTO Kod_001 (Sec_Kod, Alan01, Alan01U, Alan02, Alan02U, Alan03, Alan03U) VALUES ('1', 'Adı Soyadı', '20', 'Sınıf', '3', 'Okul', '2')")
         Sql("INSERT INTO Kod_003 (Sec_Kod, Alan03) VALUES ('1', '1')")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
-        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 01 Net', 'Ders 01 Puan', 'Sıralama 1')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
         Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY, kitda) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4, 0)")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
         Cagir(Ana, "CreateTableDefX", "oss91")
@@ -211,5 +211,111 @@ Public Class AnaJobsTests
                   f.Close()
               End Sub)
         Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM Kod_999"))
+    End Sub
+
+    <Fact>
+    Public Sub ExamDeleteDropsTheExamItsTableAndKeys()
+        O.Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
+        O.Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
+        O.Sql("CREATE TABLE oss92 (s_no TEXT)")
+        O.Yap(Sub()
+                  O.Ana.sinavsil.PerformClick()
+                  Assert.DoesNotContain(O.Ana.List4.Items.Cast(Of String), Function(s) s.StartsWith("91 "))
+                  O.Ana.List4.SelectedIndex = O.Ana.List4.FindString("92 ")
+                  AnaOturumu.Tikla(O.Ana.Button1)
+                  AnaOturumu.Tikla(O.Ana.Button2)
+              End Sub)
+        Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM sabit WHERE S_NO = '92'") + O.Sql("SELECT COUNT(*) FROM Cevap WHERE S_No = '92'") + O.Sql("SELECT COUNT(*) FROM sqlite_master WHERE name = 'oss92'"))
+    End Sub
+
+    <Fact>
+    Public Sub CompactKeepsTheOriginalAsBackupAndReopens()
+        O.Yap(Sub() O.Ana.dosduz.PerformClick())
+        Assert.True(File.Exists(Path.Combine(O.Klasor, "yedek.accdb")))
+        Assert.Equal(5L, O.Sql("SELECT COUNT(*) FROM Kod_004"))
+        Assert.Equal(4L, O.Sql("SELECT COUNT(*) FROM oss91"))
+        Assert.True(O.Ana.sinav.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub PeriodSwitchMakesANewPeriodFromTheTemplateAndComesBack()
+        Dim yeni = Path.Combine(O.Klasor, "2026-2027sinav.accdb")
+        File.Delete(yeni)
+        AnaOturumu.Yanit = "Yes"
+        Try
+            O.Yap(Sub()
+                      O.Ana.ComboBox9.Text = "2026-2027"
+                      AnaOturumu.Tikla(O.Ana.Button20)
+                      Assert.Equal("2026-2027sinav.accdb", SinavDosyaAdi)
+                      Assert.Equal("2026-2027sinav.accdb", File.ReadAllLines(Path.Combine(O.Klasor, "donem.ini"))(0))
+                      Assert.Equal("", SinavNo)
+                      O.Ana.ComboBox9.Text = "tj"
+                      AnaOturumu.Tikla(O.Ana.Button20)
+                      O.Sec("91")
+                  End Sub)
+            Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM sabit", "2026-2027sinav.accdb"))
+            Assert.Equal("tjsinav.accdb", SinavDosyaAdi)
+        Finally
+            AnaOturumu.Yanit = ""
+            File.Delete(Path.Combine(O.Klasor, "donem.ini"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListLayoutGetsAColumnAdded()
+        AnaOturumu.Eylem = Sub(f)
+                               Dim l As ListeForm = f
+                               l.List3.SelectedIndex = l.List3.FindString("1 - ")
+                               l.List4.SelectedIndex = l.List4.FindStringExact("Ders 1 Doğru")
+                               AnaOturumu.Tikla(l.Button1)
+                               AnaOturumu.Tikla(l.Button3)
+                               AnaOturumu.Tikla(l.Button4)
+                           End Sub
+        Try
+            O.Yap(Sub() O.Ana._Toolbar1_Button3.PerformClick())
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+        Assert.Equal("Sıralama 1|Ders 1 Doğru|0", O.Sql("SELECT Alan06 || '|' || Alan07 || '|' || Alan08 FROM Kod_002 WHERE Sec_Kod = '1'"))
+    End Sub
+
+    <Fact>
+    Public Sub CodeTableGetsARowAdded()
+        O.Yap(Sub()
+                  O.Ana.grupgir.PerformClick()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmKategori
+                  Dim y = f.DGV1.Rows.Count - 1
+                  For Each h In {({0, "02"}), ({1, "Şube"})}
+                      f.DGV1.CurrentCell = f.DGV1(h(0), y)
+                      f.DGV1.BeginEdit(False)
+                      f.DGV1.EditingControl.Text = h(1)
+                      f.DGV1.EndEdit()
+                  Next
+                  f.Close()
+              End Sub)
+        Assert.Equal("Şube", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '02'"))
+    End Sub
+
+    <Fact>
+    Public Sub ColourPickerSetsTheFirstColour()
+        O.Yap(Sub()
+                  AnaOturumu.Tikla(O.Ana.Button7)
+                  AnaOturumu.Tikla(Global.LanteLix.My.MyProject.Forms.RenkSec.Controls("Butt6"))
+              End Sub)
+        Assert.Equal(6, BirinciRenk)
+    End Sub
+
+    <Fact>
+    Public Sub LanguageButtonsSwitchCaptionsAndSaveTheChoice()
+        AnaOturumu.Eylem = Sub(f) AnaOturumu.Tikla(CType(f, GenSabit).Command1)
+        Try
+            O.Yap(Sub() O.Ana.ToolStripButton2.PerformClick())
+            Assert.Equal("Exam", O.Ana.sinav.Text)
+            Assert.Equal("002", File.ReadAllLines(Path.Combine(O.Klasor, "sinav.ini"))(9))
+            O.Yap(Sub() O.Ana.ToolStripButton1.PerformClick())
+            Assert.Equal("Sınav", O.Ana.sinav.Text)
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
     End Sub
 End Class

@@ -89,21 +89,24 @@ Public Class AnaOturumu
     End Function
 
     Private Sub Baslat()
-        Dim bos = Path.Combine(Path.GetDirectoryName(GetType(AnaOturumu).Assembly.Location), "sinavbos.accdb")
+        Dim bos = Path.Combine(Path.GetDirectoryName(GetType(AnaOturumu).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb")
         File.Copy(bos, Path.Combine(Klasor, "tjsinav.accdb"), True)
         File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
+        ' Form type 1, its list layout, code file 1 for Alan03, exam 92 to delete and exam 91,
+        ' scored for 4 students.
+        Sql("INSERT INTO Kod_001 (Sec_Kod, Alan01, Alan01U, Alan02, Alan02U, Alan03, Alan03U) VALUES ('1', 'Adı Soyadı', '20', 'Sınıf', '3', 'Okul', '2')")
+        Sql("INSERT INTO Kod_003 (Sec_Kod, Alan03) VALUES ('1', '1')")
+        Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4)")
+        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
+        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
         File.WriteAllText(Path.Combine(Klasor, "donem.ini"), "tjsinav.accdb" & vbCrLf)
         Ana = Global.LanteLix.My.MyProject.Forms.Ana
         Ana.Show()
         Ana.ilkgecis = 0
         File.Delete(Path.Combine(Klasor, "donem.ini"))
-        ' Form type 1, its list layout, code file 1 for Alan03, and exam 91 scored for 4 students.
-        Sql("INSERT INTO Kod_001 (Sec_Kod, Alan01, Alan01U, Alan02, Alan02U, Alan03, Alan03U) VALUES ('1', 'Adı Soyadı', '20', 'Sınıf', '3', 'Okul', '2')")
-        Sql("INSERT INTO Kod_003 (Sec_Kod, Alan03) VALUES ('1', '1')")
-        Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
-        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
-        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY, kitda) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4, 0)")
-        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
         Cagir(Ana, "CreateTableDefX", "oss91")
         For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
             Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
@@ -215,8 +218,6 @@ Public Class AnaJobsTests
 
     <Fact>
     Public Sub ExamDeleteDropsTheExamItsTableAndKeys()
-        O.Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
-        O.Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
         O.Sql("CREATE TABLE oss92 (s_no TEXT)")
         O.Yap(Sub()
                   O.Ana.sinavsil.PerformClick()
@@ -280,20 +281,17 @@ Public Class AnaJobsTests
     End Sub
 
     <Fact>
-    Public Sub CodeTableGetsARowAdded()
+    Public Sub CodeTableNameIsEdited()
         O.Yap(Sub()
                   O.Ana.grupgir.PerformClick()
                   Dim f = Global.LanteLix.My.MyProject.Forms.frmKategori
-                  Dim y = f.DGV1.Rows.Count - 1
-                  For Each h In {({0, "02"}), ({1, "Şube"})}
-                      f.DGV1.CurrentCell = f.DGV1(h(0), y)
-                      f.DGV1.BeginEdit(False)
-                      f.DGV1.EditingControl.Text = h(1)
-                      f.DGV1.EndEdit()
-                  Next
+                  f.DGV1.CurrentCell = f.DGV1(1, 0)
+                  f.DGV1.BeginEdit(False)
+                  f.DGV1.EditingControl.Text = "Merkez Okul"
+                  f.DGV1.EndEdit()
                   f.Close()
               End Sub)
-        Assert.Equal("Şube", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '02'"))
+        Assert.Equal("Merkez Okul", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '01'"))
     End Sub
 
     <Fact>

@@ -235,7 +235,11 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public ReadOnly Property PageSetup As New PageSetup(Me)
+        Public ReadOnly Property PageSetup As PageSetup
+            Get
+                Return New PageSetup(Me)
+            End Get
+        End Property
 
         Public ReadOnly Property Cells(Optional row As Object = Nothing, Optional column As Object = Nothing) As XRange
             Get

@@ -94,8 +94,12 @@ Public Class AnaOturumu
         File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
         ' Form type 1, its list layout, code file 1 for Alan03, exam 92 to delete and exam 91,
         ' scored for 4 students.
-        Sql("INSERT INTO Kod_001 (Sec_Kod, Alan01, Alan01U, Alan02, Alan02U, Alan03, Alan03U) VALUES ('1', 'Adı Soyadı', '20', 'Sınıf', '3', 'Okul', '2')")
-        Sql("INSERT INTO Kod_003 (Sec_Kod, Alan03) VALUES ('1', '1')")
+        ' Rows of the template are filled with "0", as ListeForm seeds Kod_002; OptikForm edits them.
+        Sql("INSERT INTO Kod_001 (Sec_Kod) VALUES ('1')")
+        Sql("UPDATE Kod_001 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0', Alan{i:00}U = '0'")))
+        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '20', Alan02 = 'Sınıf', Alan02U = '3', Alan03 = 'Okul', Alan03U = '2'")
+        Sql("INSERT INTO Kod_003 (Sec_Kod) VALUES ('1')")
+        Sql("UPDATE Kod_003 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0'")) & ", Alan03 = '1'")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
         Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4)")
@@ -315,5 +319,31 @@ Public Class AnaJobsTests
         Finally
             AnaOturumu.Eylem = Nothing
         End Try
+    End Sub
+
+    <Theory>
+    <InlineData("Command12")>
+    <InlineData("Button11")>
+    <InlineData("Button15")>
+    <InlineData("Button19")>
+    <InlineData("Button13")>
+    <InlineData("Button14")>
+    <InlineData("Button4")>
+    <InlineData("Button5")>
+    <InlineData("Button3")>
+    <InlineData("Button21")>
+    Public Sub ZZDump(b As String)
+        Dim wb = O.Excel(Sub()
+                             O.Ana.karneliste.PerformClick()
+                             O.Ana.List3.SelectedIndex = 0
+                             O.Ana.TextBox3.Text = "1" : O.Ana.TextBox4.Text = "4"
+                             AnaOturumu.Tikla(O.Ana.Controls.Find(b, True)(0))
+                         End Sub)
+        For Each ws In wb.Worksheets
+            Console.WriteLine("== " & b & " sheet " & ws.Name)
+            For Each r In ws.RowsUsed().Take(20)
+                Console.WriteLine(String.Join(" | ", r.CellsUsed().Select(Function(c) c.Address.ToStringRelative() & "=" & c.GetFormattedString())))
+            Next
+        Next
     End Sub
 End Class

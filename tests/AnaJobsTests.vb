@@ -102,7 +102,8 @@ Public Class AnaOturumu
         Sql("UPDATE Kod_003 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0'")) & ", Alan03 = '1'")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
-        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, Ders1, Soru1, Kat1, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 'TURKCE', 5, 20, 4)")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 4)")
+        Sql("UPDATE sabit SET " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"Ders{i} = '', Soru{i} = 0, Kat{i} = 0")) & ", Ders1 = 'TURKCE', Soru1 = 5, Kat1 = 20")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
         Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
@@ -111,12 +112,25 @@ Public Class AnaOturumu
         Ana.Show()
         Ana.ilkgecis = 0
         File.Delete(Path.Combine(Klasor, "donem.ini"))
+        ' The columns the start adds, as frmSABITLER saves them.
+        Sql("UPDATE sabit SET kitda = 0, " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"aKat{i} = 0, aKat{i + 12} = 0, coklu{i} = 0")))
         Cagir(Ana, "CreateTableDefX", "oss91")
         For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
             Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
         Next
         Sql("UPDATE oss91 SET s_no = '91', Alan03 = '01', E_KT = 'A', Dogru1 = 'ABCDE', Alan24 = DersNet1, tt = DersPuan1")
         Sec("91")
+        Sirala("1")
+    End Sub
+
+    ''' <summary>Ranks exam 91 through Sıralama, grouped by class; 1 tied, 2 dense ranks.</summary>
+    Public Sub Sirala(secim As String)
+        Ana.SiralamaToolStripMenuItem.PerformClick()
+        Dim f = Global.LanteLix.My.MyProject.Forms.frmSiralama
+        f.ComboBox0.Text = "Sınıf"
+        If secim = "1" Then f.RadioButton1.Checked = True Else f.RadioButton2.Checked = True
+        Tikla(f.Button1)
+        f.Close()
     End Sub
 
     ''' <summary>Picks the exam in the exam picker (Sınav No Değiştir, then OK).</summary>
@@ -162,16 +176,13 @@ Public Class AnaJobsTests
 
     <Fact>
     Public Sub RankingGivesTiedOrDenseRanksOverallAndWithinClass()
+        O.Yap(Sub()
+                  O.Ana.SiralamaToolStripMenuItem.PerformClick()
+                  Assert.False(O.Ana.sinav.Enabled)
+                  Global.LanteLix.My.MyProject.Forms.frmSiralama.Close()
+              End Sub)
         For Each secim In {"1", "2"}
-            O.Yap(Sub()
-                      O.Ana.SiralamaToolStripMenuItem.PerformClick()
-                      Assert.False(O.Ana.sinav.Enabled)
-                      Dim f = Global.LanteLix.My.MyProject.Forms.frmSiralama
-                      f.ComboBox0.Text = "Sınıf"
-                      If secim = "1" Then f.RadioButton1.Checked = True Else f.RadioButton2.Checked = True
-                      AnaOturumu.Tikla(f.Button1)
-                      f.Close()
-                  End Sub)
+            O.Yap(Sub() O.Sirala(secim))
             ' Ali, Can, Ece 90 and Naz 80; classes A (Ali, Can) and B (Ece, Naz).
             Assert.Equal(If(secim = "1", "1,1,1,4", "1,1,1,2"), Sira("sira11"))
             Assert.Equal("1,1,1,2", Sira("sira12"))

@@ -102,6 +102,7 @@ Public Class AnaOturumu
         Sql("UPDATE Kod_003 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0'")) & ", Alan03 = '1'")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01) VALUES ('2', '1', 'Kısa', 'Adı Soyadı')")
         Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 4)")
         Sql("UPDATE sabit SET " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"Ders{i} = '', Soru{i} = 0, Kat{i} = 0")) & ", Ders1 = 'TURKCE', Soru1 = 5, Kat1 = 20")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
@@ -115,6 +116,7 @@ Public Class AnaOturumu
         ' The columns the start adds, as frmSABITLER saves them.
         Sql("UPDATE sabit SET kitda = 0, " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"aKat{i} = 0, aKat{i + 12} = 0, coklu{i} = 0")))
         Cagir(Ana, "CreateTableDefX", "oss91")
+        Cagir(Ana, "CreateTableFre")
         For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
             Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
         Next
@@ -181,7 +183,7 @@ Public Class AnaJobsTests
                   Assert.False(O.Ana.sinav.Enabled)
                   Global.LanteLix.My.MyProject.Forms.frmSiralama.Close()
               End Sub)
-        For Each secim In {"1", "2"}
+        For Each secim In {"2", "1"}
             O.Yap(Sub() O.Sirala(secim))
             ' Ali, Can, Ece 90 and Naz 80; classes A (Ali, Can) and B (Ece, Naz).
             Assert.Equal(If(secim = "1", "1,1,1,4", "1,1,1,2"), Sira("sira11"))
@@ -195,7 +197,7 @@ Public Class AnaJobsTests
     Public Sub SortKeysCascadeLeavingOutEarlierPicks()
         O.Yap(Sub()
                   O.Ana.karneliste.PerformClick()
-                  O.Ana.List3.SelectedIndex = 0
+                  O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
                   O.Ana.ComboBox2.SelectedIndex = 0
                   O.Ana.ComboBox3.SelectedIndex = 0
                   Dim secilen = {O.Ana.Combo2.Text, O.Ana.ComboBox2.Text, O.Ana.ComboBox3.Text}
@@ -281,7 +283,7 @@ Public Class AnaJobsTests
     Public Sub ListLayoutGetsAColumnAdded()
         AnaOturumu.Eylem = Sub(f)
                                Dim l As ListeForm = f
-                               l.List3.SelectedIndex = l.List3.FindString("1 - ")
+                               l.List3.SelectedIndex = l.List3.FindString("2 - ")
                                l.List4.SelectedIndex = l.List4.FindStringExact("Ders 1 Doğru")
                                AnaOturumu.Tikla(l.Button1)
                                AnaOturumu.Tikla(l.Button3)
@@ -292,7 +294,7 @@ Public Class AnaJobsTests
         Finally
             AnaOturumu.Eylem = Nothing
         End Try
-        Assert.Equal("Sıralama 1|Ders 1 Doğru|0", O.Sql("SELECT Alan06 || '|' || Alan07 || '|' || Alan08 FROM Kod_002 WHERE Sec_Kod = '1'"))
+        Assert.Equal("Adı Soyadı|Ders 1 Doğru|0", O.Sql("SELECT Alan01 || '|' || Alan02 || '|' || Alan03 FROM Kod_002 WHERE Sec_Kod = '2'"))
     End Sub
 
     <Fact>
@@ -332,29 +334,115 @@ Public Class AnaJobsTests
         End Try
     End Sub
 
-    <Theory>
-    <InlineData("Command12")>
-    <InlineData("Button11")>
-    <InlineData("Button15")>
-    <InlineData("Button19")>
-    <InlineData("Button13")>
-    <InlineData("Button14")>
-    <InlineData("Button4")>
-    <InlineData("Button5")>
-    <InlineData("Button3")>
-    <InlineData("Button21")>
-    Public Sub ZZDump(b As String)
-        Dim wb = O.Excel(Sub()
-                             O.Ana.karneliste.PerformClick()
-                             O.Ana.List3.SelectedIndex = 0
-                             O.Ana.TextBox3.Text = "1" : O.Ana.TextBox4.Text = "4"
-                             AnaOturumu.Tikla(O.Ana.Controls.Find(b, True)(0))
-                         End Sub)
-        For Each ws In wb.Worksheets
-            Console.WriteLine("== " & b & " sheet " & ws.Name)
-            For Each r In ws.RowsUsed().Take(20)
-                Console.WriteLine(String.Join(" | ", r.CellsUsed().Select(Function(c) c.Address.ToStringRelative() & "=" & c.GetFormattedString())))
-            Next
+    Private Function Rapor(dugme As String, Optional hazirla As Action = Nothing) As XLWorkbook
+        Return O.Excel(Sub()
+                           O.Ana.karneliste.PerformClick()
+                           O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
+                           If hazirla IsNot Nothing Then hazirla()
+                           AnaOturumu.Tikla(O.Ana.Controls.Find(dugme, True)(0))
+                       End Sub)
+    End Function
+
+    ' The cells of a sheet as "A1=text" lines.
+    Private Shared Function Hucreler(ws As IXLWorksheet) As String
+        Return String.Join(vbLf, ws.CellsUsed().Select(Function(c) c.Address.ToStringRelative() & "=" & c.GetFormattedString()))
+    End Function
+
+    <Fact>
+    Public Sub ListAndSpecialListWriteTheLayoutRows()
+        Dim liste = Hucreler(Rapor("Command12").Worksheet(1))
+        For Each h In {"A10=Naz", "B10=B", "D10=3.75", "E10=80.00", "F10=4", "E11=87.50"}
+            Assert.Contains(h, liste)
         Next
+        Dim ozel = Hucreler(Rapor("Button11").Worksheet(1))
+        For Each h In {"A6=Naz", "B6=B", "D6=3.75", "E6=80.00", "F6=4"}
+            Assert.Contains(h, ozel)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FastListSavesAWorkbookBesideTheProgram()
+        Dim once = Now.AddSeconds(-1)
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
+                  AnaOturumu.Tikla(O.Ana.Button15)
+              End Sub)
+        Dim dosya = New DirectoryInfo(O.Klasor).GetFiles("Deneme *.xlsx").Single(Function(f) f.LastWriteTime >= once)
+        Dim ws = New XLWorkbook(dosya.FullName).Worksheet(1)
+        dosya.Delete()
+        Assert.Equal({"Ali", "Can", "Ece", "Naz"}, ws.Column(1).CellsUsed().Skip(1).Select(Function(c) c.GetString()))
+    End Sub
+
+    <Fact>
+    Public Sub PerGroupListPutsEachClassOnItsOwnSheet()
+        Dim wb = Rapor("Button19", Sub() O.Ana.Combo2.Text = "Sınıf")
+        Dim a = Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("A")))
+        Assert.Contains("A7=Ali", a) : Assert.Contains("A8=Can", a) : Assert.DoesNotContain("Ece", a)
+        Assert.Contains("A8=Naz", Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("B"))))
+    End Sub
+
+    <Theory>
+    <InlineData("Button13", "TOPLAM PUAN")>
+    <InlineData("Button14", "ORTALAMA PUAN")>
+    Public Sub ReportCardsOnePerStudentInTheRange(dugme As String, baslik As String)
+        Dim kart = Hucreler(Rapor(dugme, Sub()
+                                             O.Ana.TextBox3.Text = "1"
+                                             O.Ana.TextBox4.Text = "4"
+                                         End Sub).Worksheet(1))
+        Assert.Equal(4, kart.Split(vbLf).Count(Function(l) l.EndsWith("=" & baslik)))
+        Assert.Contains("=Naz", kart)
+    End Sub
+
+    <Fact>
+    Public Sub AnswerKeysAndGroupAverages()
+        Assert.Contains("B4=TURKCE" & vbLf & "A5=Soru No" & vbLf & "B5=A" & vbLf & "A6=1" & vbLf & "B6=A", Hucreler(Rapor("Button4").Worksheet("Cevaplar")))
+        ' Averages by class (Alan02): A 90, B 85.
+        Dim ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
+        Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=90.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=85.00", ort)
+    End Sub
+
+    <Fact>
+    Public Sub QuestionAnalysisWritesFrequenciesAndAWorkbook()
+        Dim once = Now.AddSeconds(-1)
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  AnaOturumu.Tikla(O.Ana.Button3)
+              End Sub)
+        ' Booklet A, lesson 1: 5 questions; Naz left question 5 at A (key E).
+        Assert.Equal(5L, O.Sql("SELECT COUNT(*) FROM Frekans"))
+        Assert.Equal(1.0, O.Sql("SELECT A FROM Frekans WHERE SoruNo = 5"))
+        Assert.True(File.GetLastWriteTime(Path.Combine(O.Klasor, "Deneme", "DenemeTURKCEA.xlsx")) >= once)
+    End Sub
+
+    <Fact>
+    Public Sub AllExamHistoryOfOneStudent()
+        AnaOturumu.Eylem = Sub(f)
+                               f.Controls.OfType(Of TextBox).First().Text = "Naz"
+                               CType(f.AcceptButton, Button).PerformClick()
+                           End Sub
+        Try
+            Dim gecmis = Hucreler(Rapor("Button21").Worksheet(1))
+            Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=80.00", gecmis) : Assert.Contains("G7=91", gecmis)
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StudentsButtonOpensTheStudentListThatSaves()
+        AnaOturumu.Eylem = Sub(f)
+                               For Each a In {"txtNo=501", "txtAd=Deniz", "txtSoyad=Kaya"}
+                                   CType(f.GetType().GetField(a.Split("="c)(0), BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), TextBox).Text = a.Split("="c)(1)
+                               Next
+                               AnaOturumu.Cagir(f, "Kaydet", Nothing, EventArgs.Empty)
+                               f.Close()
+                           End Sub
+        Try
+            O.Yap(Sub() O.Ana.ToolStripButton4.PerformClick())
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+        Assert.Equal("Deniz Kaya", O.Sql("SELECT Sec_AdSoyad FROM Ogrenciler WHERE Sec_Kod = '501'", GenelSinavDillerV97.DbYolu))
     End Sub
 End Class

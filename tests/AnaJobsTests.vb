@@ -143,10 +143,10 @@ Public Class AnaOturumu
     End Sub
 
     ''' <summary>Runs a job and returns the workbook the Excel stand-in wrote for it.</summary>
-    Public Function Excel(is_ As Action) As XLWorkbook
+    Public Function Excel(isi As Action) As XLWorkbook
         Dim kl = Path.Combine(Path.GetTempPath(), "LanteLix-Excel")
         Dim once = Now.AddSeconds(-1)
-        Yap(is_)
+        Yap(isi)
         Dim son = New DirectoryInfo(kl).GetFiles("*.xlsx").Where(Function(f) f.LastWriteTime >= once).OrderBy(Function(f) f.LastWriteTime).Last()
         Return New XLWorkbook(son.FullName)
     End Function

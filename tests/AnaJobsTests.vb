@@ -17,12 +17,13 @@ Public Class AnaOturumu
     ' The folder beside the program as Ana sees it (the entry program's, the runner's in a test run).
     Public ReadOnly Klasor As String = AppDomain.CurrentDomain.BaseDirectory
     Private Esik As Control
+    Private ReadOnly Ui As Thread
     Private ReadOnly Hazir As New ManualResetEvent(False)
 
     Public Sub New()
-        Dim t As New Thread(AddressOf Calis) With {.IsBackground = True}
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
+        Ui = New Thread(AddressOf Calis) With {.IsBackground = True}
+        Ui.SetApartmentState(ApartmentState.STA)
+        Ui.Start()
         Hazir.WaitOne()
         Yap(AddressOf Baslat)
     End Sub
@@ -151,8 +152,13 @@ Public Class AnaOturumu
         Return New XLWorkbook(son.FullName)
     End Function
 
+    ' Ends the thread's message loop, so it takes no X events of later tests.
     Public Sub Dispose() Implements IDisposable.Dispose
-        Yap(Sub() Ana.Close())
+        Esik.Invoke(Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) Not x.InvokeRequired).ToList() : f.Dispose() : Next
+                        Application.ExitThread()
+                    End Sub)
+        Ui.Join()
     End Sub
 End Class
 

@@ -18,6 +18,7 @@ Public Class AnaOturumu
     Public ReadOnly Klasor As String = AppDomain.CurrentDomain.BaseDirectory
     Private Esik As Control
     Private ReadOnly Ui As Thread
+    Private Bitti As Boolean
     Private ReadOnly Hazir As New ManualResetEvent(False)
 
     Public Sub New()
@@ -35,7 +36,10 @@ Public Class AnaOturumu
         AddHandler zaman.Tick, AddressOf Cevapla
         zaman.Start()
         Hazir.Set()
-        Application.Run()
+        Do Until Bitti
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
     End Sub
 
     Private Sub Cevapla(sender As Object, e As EventArgs)
@@ -152,13 +156,17 @@ Public Class AnaOturumu
         Return New XLWorkbook(son.FullName)
     End Function
 
-    ' Ends the thread's message loop, so it takes no X events of later tests.
+    ' Ends the thread's message loop, so it takes no X events of later tests, and removes the files.
     Public Sub Dispose() Implements IDisposable.Dispose
         Esik.Invoke(Sub()
                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) Not x.InvokeRequired).ToList() : f.Dispose() : Next
-                        Application.ExitThread()
+                        Bitti = True
                     End Sub)
         Ui.Join()
+        For Each d In {"tjsinav.accdb", "sinavbos.accdb", "yedek.accdb", "2026-2027sinav.accdb"}
+            File.Delete(Path.Combine(Klasor, d))
+        Next
+        Directory.Delete(Path.Combine(Klasor, "Deneme"), True)
     End Sub
 End Class
 

@@ -1,5 +1,5 @@
-' Stand-in for Microsoft Excel as the program drives it late bound (CreateObject("Excel.Application"),
-' Type.GetTypeFromProgID + Activator): Application, Workbooks, Workbook, Sheets, Worksheet, Range and
+' Stand-in for Microsoft Excel as the program drives it late bound (CreateObject("Excel.Application")
+' finds it by its ProgId): Application, Workbooks, Workbook, Sheets, Worksheet, Range and
 ' the members the program calls, kept in ClosedXML workbooks. Workbooks.Open reads a real .xlsx and
 ' SaveAs writes one. Excel itself is a program on the user's screen: a workbook it is left showing
 ' unsaved is written to <temp>/LanteLix-Excel/BookN.xlsx (path printed on standard error) when the job
@@ -25,7 +25,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ActiveChart As Chart
 
         Shared Sub New()
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Instances.ToList().ForEach(Sub(a) a.Show(False))
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Instances.ToList().ForEach(Sub(a) a.Show())
         End Sub
 
         Public Sub New()
@@ -40,19 +40,21 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
             Set(value As Boolean)
                 userCtl = value
-                If value Then Show(True)
+                If value Then Show()
             End Set
         End Property
 
-        ' Stands for the screen: every shown workbook never saved is written to the temp folder.
-        Private Sub Show(again As Boolean)
+        ' Stands for the screen: every shown workbook never saved is written to the temp folder (again
+        ' at exit, so the file holds what the job wrote last); its path is printed the first time.
+        Private Sub Show()
             If Not (Visible OrElse userCtl) Then Return
             For Each book In Workbooks.Open_
-                If book.FullName <> "" OrElse (book.Shown <> "" AndAlso Not again) Then Continue For
-                If book.Shown = "" Then book.Shown = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LanteLix-Excel", book.Name & ".xlsx")
+                If book.FullName <> "" Then Continue For
+                Dim first = book.Shown = ""
+                If first Then book.Shown = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LanteLix-Excel", book.Name & ".xlsx")
                 Directory.CreateDirectory(System.IO.Path.GetDirectoryName(book.Shown))
                 book.Write(book.Shown)
-                Console.Error.WriteLine(book.Shown)
+                If first Then Console.Error.WriteLine(book.Shown)
             Next
         End Sub
 
@@ -141,9 +143,10 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Friend Sub Write(fileName As String)
-            Using stream = File.Create(fileName)
-                X.SaveAs(stream)
-            End Using
+            ' ClosedXML keeps the stream of a save as the source of the next one: it stays open.
+            Dim stream As New MemoryStream()
+            X.SaveAs(stream)
+            File.WriteAllBytes(fileName, stream.ToArray())
         End Sub
 
         Public Sub SaveAs(Filename As String, Optional FileFormat As Object = Nothing)
@@ -426,7 +429,7 @@ Namespace Microsoft.Office.Interop.Excel
         Private Shared Sub Put(c As IXLCell, v As Object)
             Dim s = TryCast(v, String), d As Double
             If s IsNot Nothing AndAlso s.Length > 1 AndAlso s.StartsWith("=") Then c.FormulaA1 = s.Substring(1) : Return
-            If s IsNot Nothing AndAlso c.Style.NumberFormat.Format <> "@" AndAlso Double.TryParse(s, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.CurrentCulture, d) Then v = d
+            If s IsNot Nothing AndAlso c.Style.NumberFormat.Format <> "@" AndAlso Double.TryParse(s, NumberStyles.Float, CultureInfo.CurrentCulture, d) Then v = d
             c.Value = XLCellValue.FromObject(If(TypeOf v Is DBNull, Nothing, v))
         End Sub
 
@@ -514,9 +517,16 @@ Namespace Microsoft.Office.Interop.Excel
             If R.RowCount() > 1 OrElse R.ColumnCount() > 1 Then R.Merge()
         End Sub
 
+        ' Fits the range's columns to their used cells.
         Public Sub AutoFit()
-            Dim last = Math.Min(R.RangeAddress.LastAddress.RowNumber, If(Sheet.X.LastRowUsed()?.RowNumber(), 1))
-            For Each col In R.Columns() : col.WorksheetColumn().AdjustToContents(Row, Math.Max(Row, last)) : Next
+            Dim used = Sheet.X.RangeUsed()
+            If used Is Nothing Then Return
+            Dim a = R.RangeAddress, u = used.RangeAddress
+            Dim top = Math.Max(Row, u.FirstAddress.RowNumber), bottom = Math.Min(a.LastAddress.RowNumber, u.LastAddress.RowNumber)
+            If top > bottom Then Return
+            For c = Math.Max(Column, u.FirstAddress.ColumnNumber) To Math.Min(a.LastAddress.ColumnNumber, u.LastAddress.ColumnNumber)
+                Sheet.X.Column(c).AdjustToContents(top, bottom)
+            Next
         End Sub
     End Class
 

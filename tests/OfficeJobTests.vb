@@ -24,18 +24,19 @@ Public Class OfficeSinavi
         File.WriteAllLines(txt, {"0001Ali YilmazAABCDEEDCBA", "0002Ayse Kaya AABCDAEDCBE", "0003Can Demir AABC  EDC  ",
                                  "0004Ece Sahin AEDCBAABCDE", "0005Efe Aydin ABBBBBCCCCC", "0006Nur Celik A          "})
         File.WriteAllLines(csv, {"No;Sinif", "0001;9A", "0002;9B", "0003;9A", "0004;9C", "0005;9B", "0006;9A"})
-        Dim b As New Baba()
-        Module1.SinavNo = No
-        frmSabitlerModernOnizleme.LastSelectedFormNo = 4
-        Ekran.Cagir(b, "BuildTransferPreview")
-        DirectCast(Ekran.Alan(b, "txtTransferTxt"), TextBox).Text = txt
-        ' The external-field dialog: student number from ALAN01, CSV key "No", class from "Sinif".
-        Ekran.Calistir(Sub() Ekran.Cagir(b, "TransferDegerlendir", Nothing, EventArgs.Empty), csv,
-                       Sub(f)
-                           Dim kutular = Ekran.Denetimler(Of ComboBox)(f)
-                           kutular(0).SelectedIndex = 0 : kutular(1).SelectedIndex = 0 : kutular(2).SelectedIndex = 1
-                           Ekran.Denetimler(Of Button)(f).First(Function(x) x.Text.StartsWith("Eşleştir")).PerformClick()
-                       End Sub)
+        Using b As New Baba()
+            Module1.SinavNo = No
+            frmSabitlerModernOnizleme.LastSelectedFormNo = 4
+            Ekran.Cagir(b, "BuildTransferPreview")
+            DirectCast(Ekran.Alan(b, "txtTransferTxt"), TextBox).Text = txt
+            ' The external-field dialog: student number from ALAN01, CSV key "No", class from "Sinif".
+            Ekran.Calistir(Sub() Ekran.Cagir(b, "TransferDegerlendir", Nothing, EventArgs.Empty), csv,
+                           Sub(f)
+                               Dim kutular = Ekran.Denetimler(Of ComboBox)(f)
+                               kutular(0).SelectedIndex = 0 : kutular(1).SelectedIndex = 0 : kutular(2).SelectedIndex = 1
+                               Ekran.Denetimler(Of Button)(f).First(Function(x) x.Text.StartsWith("Eşleştir")).PerformClick()
+                           End Sub)
+        End Using
     End Sub
 
     Public Shared Sub Sql(text As String, ParamArray values() As Object)
@@ -57,10 +58,10 @@ End Class
 
 ' Runs a job as a user would: a timer answers the dialogs it opens (a file dialog gets the given file,
 ' a message box is noted and closed, any other modal form goes to formda).
-Public Module Ekran
-    Public ReadOnly Mesajlar As New List(Of String)
+Public NotInheritable Class Ekran
+    Public Shared ReadOnly Mesajlar As New List(Of String)
 
-    Public Sub Calistir(isi As Action, Optional dosya As String = Nothing, Optional formda As Action(Of Form) = Nothing)
+    Public Shared Sub Calistir(isi As Action, Optional dosya As String = Nothing, Optional formda As Action(Of Form) = Nothing)
         Dim goruldu As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
@@ -83,7 +84,7 @@ Public Module Ekran
         End Using
     End Sub
 
-    Public Function Alan(o As Object, ad As String) As Object
+    Public Shared Function Alan(o As Object, ad As String) As Object
         Dim t = o.GetType()
         Do Until t Is Nothing OrElse t.GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) IsNot Nothing
             t = t.BaseType
@@ -91,16 +92,16 @@ Public Module Ekran
         Return t.GetField(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
     End Function
 
-    Public Function Cagir(o As Object, ad As String, ParamArray args() As Object) As Object
+    Public Shared Function Cagir(o As Object, ad As String, ParamArray args() As Object) As Object
         Return o.GetType().GetMethod(ad, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, args)
     End Function
 
-    Public Function Denetimler(Of T As Control)(c As Control) As List(Of T)
+    Public Shared Function Denetimler(Of T As Control)(c As Control) As List(Of T)
         Dim sonuc = c.Controls.OfType(Of T)().ToList()
         For Each alt As Control In c.Controls : sonuc.AddRange(Denetimler(Of T)(alt)) : Next
         Return sonuc
     End Function
-End Module
+End Class
 
 Public Class OfficeJobTests
     Implements IClassFixture(Of OfficeSinavi)
@@ -199,6 +200,17 @@ Public Class OfficeJobTests
         Assert.Equal("%PDF", File.ReadAllText(pdf).Substring(0, 4))
         Using d = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
             Assert.True(d.PageCount >= 6)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GemBoxDenemeBelgesiPdfOlur()
+        Dim pdf = Yeni("HelloWorld.pdf")
+        Using f As New frmDeneme()
+            Ekran.Cagir(f, "Button1_Click", Nothing, EventArgs.Empty)
+        End Using
+        Using d = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(1, d.PageCount)
         End Using
     End Sub
 

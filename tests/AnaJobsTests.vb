@@ -44,7 +44,7 @@ Public Class AnaOturumu
 
     Private Sub Cevapla(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Modal OrElse Not f.Visible Then Continue For
+            If Not f.Modal OrElse Not f.Visible OrElse f.InvokeRequired Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim b = f.Controls.Cast(Of Control).Where(Function(c) TypeOf c Is Button)
                 Dim secilen = If(b.FirstOrDefault(Function(c) c.Text = Yanit), b.First())

@@ -15,9 +15,9 @@ Partial Friend Class Ana
 
         Dim le As Integer
 
-        ' Fills the built-in texts first. The Diller rows read below then overwrite slots from 1
-        ' upward.
-        dilkarsiligisub(KullanilanDil)
+        ' Fills the built-in English texts (1) for language 002 first. The Diller rows read below
+        ' then overwrite slots from 1 upward.
+        dilkarsiligisub(If(KullanilanDil = "002", 1, 0))
 
         ' Slots are filled by row position in Sec_No order, not by the Sec_No value. A gap or
         ' duplicate in Sec_No shifts every later label by one slot.

@@ -1,0 +1,462 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+Imports System.Threading
+Imports ClosedXML.Excel
+Imports LanteLix
+
+''' <summary>
+''' Runs Ana (the /ana main window) on one UI thread of its own, since default instances are per
+''' thread, on a period file of its own (tjsinav.accdb, named in donem.ini) holding one scored exam
+''' "91" of four students. Modal dialogs are answered: a message box by the button named in Yanit
+''' (else its first), any other modal form by Eylem (else it is closed).
+''' </summary>
+Public Class AnaOturumu
+    Implements IDisposable
+    Public Shared Yanit As String = ""
+    Public Shared Eylem As Action(Of Form)
+    ' The folder beside the program as Ana sees it (the entry program's, the runner's in a test run).
+    Public ReadOnly Klasor As String = AppDomain.CurrentDomain.BaseDirectory
+    Private Esik As Control
+    Private ReadOnly Ui As Thread
+    Private Bitti As Boolean
+    Private ReadOnly Hazir As New ManualResetEvent(False)
+
+    Public Sub New()
+        Ui = New Thread(AddressOf Calis) With {.IsBackground = True}
+        Ui.SetApartmentState(ApartmentState.STA)
+        Ui.Start()
+        Hazir.WaitOne()
+        Yap(AddressOf Baslat)
+    End Sub
+
+    Private Sub Calis()
+        Esik = New Control()
+        Esik.CreateControl()
+        Dim zaman As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler zaman.Tick, AddressOf Cevapla
+        zaman.Start()
+        Hazir.Set()
+        Do Until Bitti
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Private Sub Cevapla(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal OrElse Not f.Visible OrElse f.InvokeRequired Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim b = f.Controls.Cast(Of Control).Where(Function(c) TypeOf c Is Button)
+                Dim secilen = If(b.FirstOrDefault(Function(c) c.Text = Yanit), b.First())
+                CType(secilen, Button).PerformClick()
+            ElseIf Eylem IsNot Nothing Then
+                Eylem(f)
+            Else
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Runs the action on Ana's thread and hands back its exception.</summary>
+    Public Sub Yap(a As Action)
+        Dim hata As Exception = Nothing
+        Esik.Invoke(Sub()
+                        Try
+                            a()
+                            Application.DoEvents()
+                        Catch ex As Exception
+                            hata = ex
+                        End Try
+                    End Sub)
+        If hata IsNot Nothing Then Throw New Exception(hata.Message, hata)
+    End Sub
+
+    ' Ana's default instance on its thread.
+    Friend Ana As Ana
+
+    ''' <summary>Calls one of Ana's (or a form's) own methods or handlers by name.</summary>
+    Public Shared Sub Cagir(nesne As Object, ad As String, ParamArray a() As Object)
+        nesne.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(nesne, a)
+    End Sub
+
+    ''' <summary>Raises a control's Click, so the handler joined to it runs.</summary>
+    Public Shared Sub Tikla(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Public Function Sql(komut As String, Optional dosya As String = "tjsinav.accdb") As Object
+        Using cn As New SQLiteConnection("Data Source=" & Path.Combine(Klasor, dosya))
+            cn.Open()
+            Using cmd As New SQLiteCommand(komut, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Sub Baslat()
+        Dim bos = Path.Combine(Path.GetDirectoryName(GetType(AnaOturumu).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb")
+        File.Copy(bos, Path.Combine(Klasor, "tjsinav.accdb"), True)
+        File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
+        ' Form type 1, its list layout, code file 1 for Alan03, exam 92 to delete and exam 91,
+        ' scored for 4 students.
+        ' Rows of the template are filled with "0", as ListeForm seeds Kod_002; OptikForm edits them.
+        Sql("INSERT INTO Kod_001 (Sec_Kod) VALUES ('1')")
+        Sql("UPDATE Kod_001 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0', Alan{i:00}U = '0'")))
+        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '20', Alan02 = 'Sınıf', Alan02U = '3', Alan03 = 'Okul', Alan03U = '2'")
+        Sql("INSERT INTO Kod_003 (Sec_Kod) VALUES ('1')")
+        Sql("UPDATE Kod_003 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0'")) & ", Alan03 = '1'")
+        Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
+        Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01) VALUES ('2', '1', 'Kısa', 'Adı Soyadı')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 4)")
+        Sql("UPDATE sabit SET " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"Ders{i} = '', Soru{i} = 0, Kat{i} = 0")) & ", Ders1 = 'TURKCE', Soru1 = 5, Kat1 = 20")
+        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
+        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
+        File.WriteAllText(Path.Combine(Klasor, "donem.ini"), "tjsinav.accdb" & vbCrLf)
+        Ana = Global.LanteLix.My.MyProject.Forms.Ana
+        Ana.Show()
+        Ana.ilkgecis = 0
+        File.Delete(Path.Combine(Klasor, "donem.ini"))
+        ' The columns the start adds, as frmSABITLER saves them.
+        Sql("UPDATE sabit SET kitda = 0, " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"aKat{i} = 0, aKat{i + 12} = 0, coklu{i} = 0")))
+        Cagir(Ana, "CreateTableDefX", "oss91")
+        Cagir(Ana, "CreateTableFre")
+        For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
+            Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
+        Next
+        Sql("UPDATE oss91 SET s_no = '91', Alan03 = '01', E_KT = 'A', Dogru1 = 'ABCDE', Alan24 = DersNet1, tt = DersPuan1")
+        Sec("91")
+        Sirala("1")
+    End Sub
+
+    ''' <summary>Ranks exam 91 through Sıralama, grouped by class; 1 tied, 2 dense ranks.</summary>
+    Public Sub Sirala(secim As String)
+        Ana.SiralamaToolStripMenuItem.PerformClick()
+        Dim f = Global.LanteLix.My.MyProject.Forms.frmSiralama
+        f.ComboBox0.Text = "Sınıf"
+        If secim = "1" Then f.RadioButton1.Checked = True Else f.RadioButton2.Checked = True
+        Tikla(f.Button1)
+        f.Close()
+    End Sub
+
+    ''' <summary>Picks the exam in the exam picker (Sınav No Değiştir, then OK).</summary>
+    Public Sub Sec(no As String)
+        Ana.sinavdegis.PerformClick()
+        Ana.Combo12.Text = Ana.Combo12.Items.Cast(Of String).First(Function(s) s.StartsWith(no & " "))
+        Tikla(Ana.Command44)
+    End Sub
+
+    ''' <summary>Runs a job and returns the workbook the Excel stand-in wrote for it.</summary>
+    Public Function Excel(isi As Action) As XLWorkbook
+        Dim kl = Path.Combine(Path.GetTempPath(), "LanteLix-Excel")
+        Dim once = Now.AddSeconds(-1)
+        Yap(isi)
+        Dim son = New DirectoryInfo(kl).GetFiles("*.xlsx").Where(Function(f) f.LastWriteTime >= once).OrderBy(Function(f) f.LastWriteTime).Last()
+        Return New XLWorkbook(son.FullName)
+    End Function
+
+    ' Ends the thread's message loop, so it takes no X events of later tests, and removes the files.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Esik.Invoke(Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) Not x.InvokeRequired).ToList() : f.Dispose() : Next
+                        Bitti = True
+                    End Sub)
+        Ui.Join()
+        For Each d In {"tjsinav.accdb", "sinavbos.accdb", "yedek.accdb", "2026-2027sinav.accdb"}
+            File.Delete(Path.Combine(Klasor, d))
+        Next
+        Directory.Delete(Path.Combine(Klasor, "Deneme"), True)
+    End Sub
+End Class
+
+Public Class AnaJobsTests
+    Implements IClassFixture(Of AnaOturumu)
+    Private ReadOnly O As AnaOturumu
+
+    Public Sub New(o As AnaOturumu)
+        Me.O = o
+    End Sub
+
+    <Fact>
+    Public Sub ExamPickerSetsTheExamAndItsType()
+        O.Yap(Sub() O.Sec("91"))
+        Assert.Equal("91", SinavNo)
+        Assert.Equal("1", SinavTipNo)
+        Assert.Contains("91", O.Ana.Text)
+    End Sub
+
+    Private Function Sira(alan As String) As String
+        Return O.Sql("SELECT group_concat(" & alan & ") FROM (SELECT " & alan & " FROM oss91 ORDER BY Alan01)")
+    End Function
+
+    <Fact>
+    Public Sub RankingGivesTiedOrDenseRanksOverallAndWithinClass()
+        O.Yap(Sub()
+                  O.Ana.SiralamaToolStripMenuItem.PerformClick()
+                  Assert.False(O.Ana.sinav.Enabled)
+                  Global.LanteLix.My.MyProject.Forms.frmSiralama.Close()
+              End Sub)
+        For Each secim In {"2", "1"}
+            O.Yap(Sub() O.Sirala(secim))
+            ' Ali, Can, Ece 90 and Naz 80; classes A (Ali, Can) and B (Ece, Naz).
+            Assert.Equal(If(secim = "1", "1,1,1,4", "1,1,1,2"), Sira("sira11"))
+            Assert.Equal("1,1,1,2", Sira("sira12"))
+            Assert.Equal("90,90,90,80", Sira("toppuan"))
+        Next
+        Assert.True(O.Ana.sinav.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub SortKeysCascadeLeavingOutEarlierPicks()
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
+                  O.Ana.ComboBox2.SelectedIndex = 0
+                  O.Ana.ComboBox3.SelectedIndex = 0
+                  Dim secilen = {O.Ana.Combo2.Text, O.Ana.ComboBox2.Text, O.Ana.ComboBox3.Text}
+                  Assert.Equal(O.Ana.ComboBox2.Items.Count - 2, O.Ana.ComboBox4.Items.Count)
+                  Assert.Empty(O.Ana.ComboBox4.Items.Cast(Of String).Intersect(secilen))
+                  AnaOturumu.Tikla(O.Ana.Command5)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CommentsAreAddedEditedAndDeleted()
+        O.Yap(Sub()
+                  O.Ana.ToolStripMenuItem2.PerformClick()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  For Each h In {({0, "TURKCE"}), ({1, "50"}), ({2, "Orta"}), ({2, "İyi"})}
+                      f.DGV1.CurrentCell = f.DGV1(h(0), 0)
+                      f.DGV1.BeginEdit(False)
+                      f.DGV1.EditingControl.Text = h(1)
+                      f.DGV1.EndEdit()
+                  Next
+              End Sub)
+        Assert.Equal("TURKCE|50|İyi", O.Sql("SELECT Dersadi || '|' || SoruNo || '|' || Yorum FROM Kod_999"))
+        O.Yap(Sub()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  f.Close()
+                  f = Global.LanteLix.My.MyProject.Forms.frmYorum
+                  f.Show()
+                  Assert.Equal("İyi", f.DGV1(2, 0).Value)
+                  f.DGV1.CurrentCell = f.DGV1(0, 0)
+                  AnaOturumu.Tikla(f.Button2)
+                  f.Close()
+              End Sub)
+        Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM Kod_999"))
+    End Sub
+
+    <Fact>
+    Public Sub ExamDeleteDropsTheExamItsTableAndKeys()
+        O.Sql("CREATE TABLE oss92 (s_no TEXT)")
+        O.Yap(Sub()
+                  O.Ana.sinavsil.PerformClick()
+                  Assert.DoesNotContain(O.Ana.List4.Items.Cast(Of String), Function(s) s.StartsWith("91 "))
+                  O.Ana.List4.SelectedIndex = O.Ana.List4.FindString("92 ")
+                  AnaOturumu.Tikla(O.Ana.Button1)
+                  AnaOturumu.Tikla(O.Ana.Button2)
+              End Sub)
+        Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM sabit WHERE S_NO = '92'") + O.Sql("SELECT COUNT(*) FROM Cevap WHERE S_No = '92'") + O.Sql("SELECT COUNT(*) FROM sqlite_master WHERE name = 'oss92'"))
+    End Sub
+
+    <Fact>
+    Public Sub CompactKeepsTheOriginalAsBackupAndReopens()
+        O.Yap(Sub() O.Ana.dosduz.PerformClick())
+        Assert.True(File.Exists(Path.Combine(O.Klasor, "yedek.accdb")))
+        Assert.Equal(5L, O.Sql("SELECT COUNT(*) FROM Kod_004"))
+        Assert.Equal(4L, O.Sql("SELECT COUNT(*) FROM oss91"))
+        Assert.True(O.Ana.sinav.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub PeriodSwitchMakesANewPeriodFromTheTemplateAndComesBack()
+        Dim yeni = Path.Combine(O.Klasor, "2026-2027sinav.accdb")
+        File.Delete(yeni)
+        AnaOturumu.Yanit = "Yes"
+        Try
+            O.Yap(Sub()
+                      O.Ana.ComboBox9.Text = "2026-2027"
+                      AnaOturumu.Tikla(O.Ana.Button20)
+                      Assert.Equal("2026-2027sinav.accdb", SinavDosyaAdi)
+                      Assert.Equal("2026-2027sinav.accdb", File.ReadAllLines(Path.Combine(O.Klasor, "donem.ini"))(0))
+                      Assert.Equal("", SinavNo)
+                      O.Ana.ComboBox9.Text = "tj"
+                      AnaOturumu.Tikla(O.Ana.Button20)
+                      O.Sec("91")
+                  End Sub)
+            Assert.Equal(0L, O.Sql("SELECT COUNT(*) FROM sabit", "2026-2027sinav.accdb"))
+            Assert.Equal("tjsinav.accdb", SinavDosyaAdi)
+        Finally
+            AnaOturumu.Yanit = ""
+            File.Delete(Path.Combine(O.Klasor, "donem.ini"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListLayoutGetsAColumnAdded()
+        AnaOturumu.Eylem = Sub(f)
+                               Dim l As ListeForm = f
+                               l.List3.SelectedIndex = l.List3.FindString("2 - ")
+                               l.List4.SelectedIndex = l.List4.FindStringExact("Ders 1 Doğru")
+                               AnaOturumu.Tikla(l.Button1)
+                               AnaOturumu.Tikla(l.Button3)
+                               AnaOturumu.Tikla(l.Button4)
+                           End Sub
+        Try
+            O.Yap(Sub() O.Ana._Toolbar1_Button3.PerformClick())
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+        Assert.Equal("Adı Soyadı|Ders 1 Doğru|0", O.Sql("SELECT Alan01 || '|' || Alan02 || '|' || Alan03 FROM Kod_002 WHERE Sec_Kod = '2'"))
+    End Sub
+
+    <Fact>
+    Public Sub CodeTableNameIsEdited()
+        O.Yap(Sub()
+                  O.Ana.grupgir.PerformClick()
+                  Dim f = Global.LanteLix.My.MyProject.Forms.frmKategori
+                  f.DGV1.CurrentCell = f.DGV1(1, 0)
+                  f.DGV1.BeginEdit(False)
+                  f.DGV1.EditingControl.Text = "Merkez Okul"
+                  f.DGV1.EndEdit()
+                  f.Close()
+              End Sub)
+        Assert.Equal("Merkez Okul", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '01'"))
+    End Sub
+
+    <Fact>
+    Public Sub ColourPickerSetsTheFirstColour()
+        O.Yap(Sub()
+                  AnaOturumu.Tikla(O.Ana.Button7)
+                  AnaOturumu.Tikla(Global.LanteLix.My.MyProject.Forms.RenkSec.Controls("Butt6"))
+              End Sub)
+        Assert.Equal(6, BirinciRenk)
+    End Sub
+
+    <Fact>
+    Public Sub LanguageButtonsSwitchCaptionsAndSaveTheChoice()
+        AnaOturumu.Eylem = Sub(f) AnaOturumu.Tikla(CType(f, GenSabit).Command1)
+        Try
+            O.Yap(Sub() O.Ana.ToolStripButton2.PerformClick())
+            Assert.Equal("Exam", O.Ana.sinav.Text)
+            Assert.Equal("002", File.ReadAllLines(Path.Combine(O.Klasor, "sinav.ini"))(9))
+            O.Yap(Sub() O.Ana.ToolStripButton1.PerformClick())
+            Assert.Equal("Sınav", O.Ana.sinav.Text)
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+    End Sub
+
+    Private Function Rapor(dugme As String, Optional hazirla As Action = Nothing) As XLWorkbook
+        Return O.Excel(Sub()
+                           O.Ana.karneliste.PerformClick()
+                           O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
+                           If hazirla IsNot Nothing Then hazirla()
+                           AnaOturumu.Tikla(O.Ana.Controls.Find(dugme, True)(0))
+                       End Sub)
+    End Function
+
+    ' The cells of a sheet as "A1=text" lines.
+    Private Shared Function Hucreler(ws As IXLWorksheet) As String
+        Return String.Join(vbLf, ws.CellsUsed().Select(Function(c) c.Address.ToStringRelative() & "=" & c.GetFormattedString()))
+    End Function
+
+    <Fact>
+    Public Sub ListAndSpecialListWriteTheLayoutRows()
+        Dim liste = Hucreler(Rapor("Command12").Worksheet(1))
+        For Each h In {"A10=Naz", "B10=B", "D10=3.75", "E10=80.00", "F10=4", "E11=87.50"}
+            Assert.Contains(h, liste)
+        Next
+        Dim ozel = Hucreler(Rapor("Button11").Worksheet(1))
+        For Each h In {"A6=Naz", "B6=B", "D6=3.75", "E6=80.00", "F6=4"}
+            Assert.Contains(h, ozel)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FastListSavesAWorkbookBesideTheProgram()
+        Dim once = Now.AddSeconds(-1)
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("1 - ")
+                  AnaOturumu.Tikla(O.Ana.Button15)
+              End Sub)
+        Dim dosya = New DirectoryInfo(O.Klasor).GetFiles("Deneme *.xlsx").Single(Function(f) f.LastWriteTime >= once)
+        Dim ws = New XLWorkbook(dosya.FullName).Worksheet(1)
+        dosya.Delete()
+        Assert.Equal({"Ali", "Can", "Ece", "Naz"}, ws.Column(1).CellsUsed().Skip(1).Select(Function(c) c.GetString()))
+    End Sub
+
+    <Fact>
+    Public Sub PerGroupListPutsEachClassOnItsOwnSheet()
+        Dim wb = Rapor("Button19", Sub() O.Ana.Combo2.Text = "Sınıf")
+        Dim a = Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("A")))
+        Assert.Contains("A7=Ali", a) : Assert.Contains("A8=Can", a) : Assert.DoesNotContain("Ece", a)
+        Assert.Contains("A8=Naz", Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("B"))))
+    End Sub
+
+    <Theory>
+    <InlineData("Button13", "TOPLAM PUAN")>
+    <InlineData("Button14", "ORTALAMA PUAN")>
+    Public Sub ReportCardsOnePerStudentInTheRange(dugme As String, baslik As String)
+        Dim kart = Hucreler(Rapor(dugme, Sub()
+                                             O.Ana.TextBox3.Text = "1"
+                                             O.Ana.TextBox4.Text = "4"
+                                         End Sub).Worksheet(1))
+        Assert.Equal(4, kart.Split(vbLf).Count(Function(l) l.EndsWith("=" & baslik)))
+        Assert.Contains("=Naz", kart)
+    End Sub
+
+    <Fact>
+    Public Sub AnswerKeysAndGroupAverages()
+        Assert.Contains("B4=TURKCE" & vbLf & "A5=Soru No" & vbLf & "B5=A" & vbLf & "A6=1" & vbLf & "B6=A", Hucreler(Rapor("Button4").Worksheet("Cevaplar")))
+        ' Averages by class (Alan02): A 90, B 85.
+        Dim ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
+        Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=90.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=85.00", ort)
+    End Sub
+
+    <Fact>
+    Public Sub QuestionAnalysisWritesFrequenciesAndAWorkbook()
+        Dim once = Now.AddSeconds(-1)
+        O.Yap(Sub()
+                  O.Ana.karneliste.PerformClick()
+                  AnaOturumu.Tikla(O.Ana.Button3)
+              End Sub)
+        ' Booklet A, lesson 1: 5 questions; Naz left question 5 at A (key E).
+        Assert.Equal(5L, O.Sql("SELECT COUNT(*) FROM Frekans"))
+        Assert.Equal(1.0, O.Sql("SELECT A FROM Frekans WHERE SoruNo = 5"))
+        Assert.True(File.GetLastWriteTime(Path.Combine(O.Klasor, "Deneme", "DenemeTURKCEA.xlsx")) >= once)
+    End Sub
+
+    <Fact>
+    Public Sub AllExamHistoryOfOneStudent()
+        AnaOturumu.Eylem = Sub(f)
+                               f.Controls.OfType(Of TextBox).First().Text = "Naz"
+                               CType(f.AcceptButton, Button).PerformClick()
+                           End Sub
+        Try
+            Dim gecmis = Hucreler(Rapor("Button21").Worksheet(1))
+            Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=80.00", gecmis) : Assert.Contains("G7=91", gecmis)
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StudentsButtonOpensTheStudentListThatSaves()
+        AnaOturumu.Eylem = Sub(f)
+                               For Each a In {"txtNo=501", "txtAd=Deniz", "txtSoyad=Kaya"}
+                                   CType(f.GetType().GetField(a.Split("="c)(0), BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), TextBox).Text = a.Split("="c)(1)
+                               Next
+                               AnaOturumu.Cagir(f, "Kaydet", Nothing, EventArgs.Empty)
+                               f.Close()
+                           End Sub
+        Try
+            O.Yap(Sub() O.Ana.ToolStripButton4.PerformClick())
+        Finally
+            AnaOturumu.Eylem = Nothing
+        End Try
+        Assert.Equal("Deniz Kaya", O.Sql("SELECT Sec_AdSoyad FROM Ogrenciler WHERE Sec_Kod = '501'", GenelSinavDillerV97.DbYolu))
+    End Sub
+End Class

@@ -384,3 +384,38 @@ CREATE TABLE "Kod_104" (
   "Sec_Ad" TEXT(255) COLLATE NOCASE
 );
 CREATE INDEX "Kod_104_Sec_Kod" ON "Kod_104" ("Sec_Kod");
+
+-- Question analysis (Hesapla) empties this table, or builds it again after dropping it.
+CREATE TABLE "Frekans" (
+  "Kitap" TEXT(1) COLLATE NOCASE,
+  "SozelSayisal" TEXT(255) COLLATE NOCASE,
+  "SoruNo" SINGLE,
+  "Dogru" TEXT(1) COLLATE NOCASE,
+  "A" SINGLE,
+  "B" SINGLE,
+  "C" SINGLE,
+  "D" SINGLE,
+  "E" SINGLE,
+  "bos" SINGLE,
+  "gecersiz" SINGLE,
+  "yuzdeA" SINGLE,
+  "yuzdeB" SINGLE,
+  "yuzdeC" SINGLE,
+  "yuzdeD" SINGLE,
+  "yuzdeE" SINGLE,
+  "yuzdeBos" SINGLE,
+  "yuzdeGec" SINGLE,
+  "Grup" TEXT(255) COLLATE NOCASE,
+  "Zorluk" SINGLE,
+  "Ayirici" SINGLE,
+  "ZorUst" SINGLE,
+  "AyiriciUstUst" SINGLE,
+  "AyiriciUstAlt" SINGLE
+);
+CREATE INDEX "Frekans_Kitap" ON "Frekans" ("Kitap", "SozelSayisal", "SoruNo");
+
+-- Form types 1-5, which the optical form editor (OptikForm) edits in place.
+INSERT INTO "Kod_001" ("Sec_Kod") VALUES ('1'), ('2'), ('3'), ('4'), ('5');
+UPDATE "Kod_001" SET "Alan01" = '0', "Alan01U" = '0', "Alan02" = '0', "Alan02U" = '0', "Alan03" = '0', "Alan03U" = '0', "Alan04" = '0', "Alan04U" = '0', "Alan05" = '0', "Alan05U" = '0', "Alan06" = '0', "Alan06U" = '0', "Alan07" = '0', "Alan07U" = '0', "Alan08" = '0', "Alan08U" = '0', "Alan09" = '0', "Alan09U" = '0', "Alan10" = '0', "Alan10U" = '0', "Alan11" = '0', "Alan11U" = '0', "Alan12" = '0', "Alan12U" = '0', "Alan13" = '0', "Alan13U" = '0', "Alan14" = '0', "Alan14U" = '0', "Alan15" = '0', "Alan15U" = '0', "Alan16" = '0', "Alan16U" = '0', "Alan17" = '0', "Alan17U" = '0', "Alan18" = '0', "Alan18U" = '0', "Alan19" = '0', "Alan19U" = '0', "Alan20" = '0', "Alan20U" = '0', "Alan21" = '0', "Alan21U" = '0', "Alan22" = '0', "Alan22U" = '0', "Alan23" = '0', "Alan23U" = '0', "Alan24" = '0', "Alan24U" = '0', "Alan25" = '0', "Alan25U" = '0', "Alan26" = '0', "Alan26U" = '0', "Alan27" = '0', "Alan27U" = '0', "Alan28" = '0', "Alan28U" = '0', "Alan29" = '0', "Alan29U" = '0', "Alan30" = '0', "Alan30U" = '0';
+INSERT INTO "Kod_003" ("Sec_Kod") VALUES ('1'), ('2'), ('3'), ('4'), ('5');
+UPDATE "Kod_003" SET "Alan01" = '0', "Alan02" = '0', "Alan03" = '0', "Alan04" = '0', "Alan05" = '0', "Alan06" = '0', "Alan07" = '0', "Alan08" = '0', "Alan09" = '0', "Alan10" = '0', "Alan11" = '0', "Alan12" = '0', "Alan13" = '0', "Alan14" = '0', "Alan15" = '0', "Alan16" = '0', "Alan17" = '0', "Alan18" = '0', "Alan19" = '0', "Alan20" = '0', "Alan21" = '0', "Alan22" = '0', "Alan23" = '0', "Alan24" = '0', "Alan25" = '0', "Alan26" = '0', "Alan27" = '0', "Alan28" = '0', "Alan29" = '0', "Alan30" = '0';

@@ -99,12 +99,8 @@ Public Class AnaOturumu
         File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
         ' Form type 1, its list layout, code file 1 for Alan03, exam 92 to delete and exam 91,
         ' scored for 4 students.
-        ' Rows of the template are filled with "0", as ListeForm seeds Kod_002; OptikForm edits them.
-        Sql("INSERT INTO Kod_001 (Sec_Kod) VALUES ('1')")
-        Sql("UPDATE Kod_001 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0', Alan{i:00}U = '0'")))
-        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '20', Alan02 = 'Sınıf', Alan02U = '3', Alan03 = 'Okul', Alan03U = '2'")
-        Sql("INSERT INTO Kod_003 (Sec_Kod) VALUES ('1')")
-        Sql("UPDATE Kod_003 SET " & String.Join(", ", Enumerable.Range(1, 30).Select(Function(i) $"Alan{i:00} = '0'")) & ", Alan03 = '1'")
+        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '20', Alan02 = 'Sınıf', Alan02U = '3', Alan03 = 'Okul', Alan03U = '2' WHERE Sec_Kod = '1'")
+        Sql("UPDATE Kod_003 SET Alan03 = '1' WHERE Sec_Kod = '1'")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01) VALUES ('2', '1', 'Kısa', 'Adı Soyadı')")

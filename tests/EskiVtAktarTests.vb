@@ -21,8 +21,7 @@ Public Class EskiVtAktarTests
         End Using
         Dim db = Module1.AccessDatabaseEngine.OpenDatabase(dosya)
         Dim rs = db.OpenRecordset("Kod_001")
-        rs.AddNew()
-        rs.Fields("Sec_Kod").Value = "1"
+        rs.Index = "Sec_Kod" : rs.Seek("=", "1") : rs.Edit()
         rs.Fields("Alan01").Value = "Ogrenci No"
         rs.Fields("Alan01U").Value = "6"
         rs.Fields("Alan02").Value = "Adi Soyadi"

@@ -20,7 +20,7 @@ Public Class TransferDTests
         Dim rs = db.OpenRecordset("sabit")
         rs.AddNew() : rs.Fields("S_NO").Value = "1" : rs.Fields("B").Value = 2 : rs.Update()
         rs = db.OpenRecordset("Kod_001")
-        rs.AddNew() : rs.Fields("Sec_Kod").Value = "1"
+        rs.Index = "Sec_Kod" : rs.Seek("=", "1") : rs.Edit()
         rs.Fields(1).Value = "Numara" : rs.Fields(2).Value = "4" : rs.Fields(3).Value = "Adı Soyadı" : rs.Fields(4).Value = "10"
         rs.Update()
         File.WriteAllLines(Optik, {"0000CEVAP     AABCDEEDCBA"}.Concat(Enumerable.Range(1, 10).Select(Function(i) (1000 + i) & "OGRENCI " & Format(i, "00") & "AABCDAEDCBE")))
@@ -93,8 +93,6 @@ Public Class OptikFormTests
     <Fact>
     Public Sub SavedFormTypeIsReloadedOnOpen()
         Dim db = TransferDTests.Hazirla()
-        Dim rs = db.OpenRecordset("Kod_003")
-        rs.AddNew() : rs.Fields("Sec_Kod").Value = "1" : rs.Update()
         Using a As New Ana()
             GetType(Ana).GetMethod("CreateKod004", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(a, Nothing)
         End Using
@@ -109,7 +107,7 @@ Public Class OptikFormTests
             Assert.Equal({"Sınıf", "2", "2", "Deneme Formu"}, {f.ComboBo3.Text, f.TextBo3.Text, f.ComboBox3.Text, f.TextBox1.Text})
             Assert.True(f.CheckBox3.Checked)
         End Using
-        rs = db.OpenRecordset("select * from Kod_004 where Sec_Kod='1'")
+        Dim rs = db.OpenRecordset("select * from Kod_004 where Sec_Kod='1'")
         Assert.Equal("Deneme Formu", rs.Fields("Sec_Ad").Value)
     End Sub
 End Class

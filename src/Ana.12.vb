@@ -63,7 +63,7 @@ Partial Friend Class Ana
         FirstTarih = Format(Now, "dd.MM.yyyy")
         tkontrol = FirstTarih
 
-        If CDate(tkontrol) < CDate("28.06.2008") Then
+        If Date.ParseExact(tkontrol, "dd.MM.yyyy", Nothing) < #6/28/2008# Then
             MsgBox("Sistem tarihini kontrol ediniz")
             End
         End If

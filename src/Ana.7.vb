@@ -706,6 +706,9 @@ Cooklum:
 ' and restore the cursor and menu.
 seKWXz:
         rsOssSinav = Nothing
+        ' rsSabit and rsCevap held queries above; Sınav Sil seeks on them as the tables.
+        rsSabit = dbsOss.OpenRecordset("sabit")
+        rsCevap = dbsOss.OpenRecordset("Cevap")
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         menuGel()

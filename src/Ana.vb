@@ -41,10 +41,9 @@ Partial Friend Class Ana
     Dim YuzdeSayac As Double
     Dim ekle As Object
     ''' <summary>
-    ''' In VB.NET the As clause covers every name before it, so DosyaAdi and Aranacak are both
-    ''' String. In VB6 the first would have been a Variant.
+    ''' The reader file's name is Module1.DosyaAdi, which transferD reads.
     ''' </summary>
-    Dim DosyaAdi, Aranacak As String
+    Dim Aranacak As String
     Dim problem As Short
     Dim Ilkara As Short
     Dim WebVar As Short

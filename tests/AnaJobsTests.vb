@@ -97,16 +97,12 @@ Public Class AnaOturumu
         Dim bos = Path.Combine(Path.GetDirectoryName(GetType(AnaOturumu).Assembly.Location), "..", "..", "..", "..", "src", "bin", "Debug", "net48", "sinavbos.accdb")
         File.Copy(bos, Path.Combine(Klasor, "tjsinav.accdb"), True)
         File.Copy(bos, Path.Combine(Klasor, "sinavbos.accdb"), True)
-        ' Form type 1, its list layout, code file 1 for Alan03, exam 92 to delete and exam 91,
-        ' scored for 4 students.
-        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '20', Alan02 = 'Sınıf', Alan02U = '3', Alan03 = 'Okul', Alan03U = '2' WHERE Sec_Kod = '1'")
+        ' Form type 1 (name, class, school), its list layouts, code file 1 for Alan03, exam 92 to delete.
+        Sql("UPDATE Kod_001 SET Alan01 = 'Adı Soyadı', Alan01U = '3', Alan02 = 'Sınıf', Alan02U = '1', Alan03 = 'Okul', Alan03U = '2' WHERE Sec_Kod = '1'")
         Sql("UPDATE Kod_003 SET Alan03 = '1' WHERE Sec_Kod = '1'")
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01) VALUES ('2', '1', 'Kısa', 'Adı Soyadı')")
-        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama, DER_ADI, SinavTipi, B, DY) VALUES ('91', '01.02.2026', 'Deneme', 'Kurum', '1', 1, 4)")
-        Sql("UPDATE sabit SET " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"Ders{i} = '', Soru{i} = 0, Kat{i} = 0")) & ", Ders1 = 'TURKCE', Soru1 = 5, Kat1 = 20")
-        Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('91', 'ABCDE')")
         Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
         File.WriteAllText(Path.Combine(Klasor, "donem.ini"), "tjsinav.accdb" & vbCrLf)
@@ -114,16 +110,62 @@ Public Class AnaOturumu
         Ana.Show()
         Ana.ilkgecis = 0
         File.Delete(Path.Combine(Klasor, "donem.ini"))
-        ' The columns the start adds, as frmSABITLER saves them.
-        Sql("UPDATE sabit SET kitda = 0, " & String.Join(", ", Enumerable.Range(1, 12).Select(Function(i) $"aKat{i} = 0, aKat{i + 12} = 0, coklu{i} = 0")))
-        Cagir(Ana, "CreateTableDefX", "oss91")
+        ' Exam 91 (DY 4, TURKCE 5 questions x 20) defined in Sabitler and scored for 4 students.
+        Tanimla("91", "4", {"TURKCE", "5", "20", "0", "0", False, "ABCDE"})
+        Degerlendir("AliA01AABCDE", "CanA01AABCDE", "EceB01AABCDE", "NazB01AABCDA")
         Cagir(Ana, "CreateTableFre")
-        For Each o In {"'Ali', 'A', 'ABCDE', 5, 0, 5, 90", "'Can', 'A', 'ABCDE', 5, 0, 5, 90", "'Ece', 'B', 'ABCDE', 5, 0, 5, 90", "'Naz', 'B', 'ABCDA', 4, 1, 3.75, 80"}
-            Sql("INSERT INTO oss91 (Alan01, Alan02, OgrCev1, DersDog1, DersYan1, DersNet1, DersPuan1) VALUES (" & o & ")")
-        Next
-        Sql("UPDATE oss91 SET s_no = '91', Alan03 = '01', E_KT = 'A', Dogru1 = 'ABCDE', Alan24 = DersNet1, tt = DersPuan1")
-        Sec("91")
         Sirala("1")
+    End Sub
+
+    ''' <summary>Picks exam no (a new one is typed in), then enters in Sabitler DY and per lesson the
+    ''' grid row (name, questions, weight, penalty, threshold, multi-answer, key of booklet A; more
+    ''' keys after it are booklets B...).</summary>
+    Public Sub Tanimla(no As String, dy As String, ParamArray dersler()() As Object)
+        Sec(no)
+        Eylem = Sub(f)
+                    Dim s As frmSABITLER = f
+                    s.txtTarih.Text = "01.02.2026" : s.txtKurum.Text = "Kurum" : s.txtAciklama.Text = "Deneme"
+                    s.txtDY.Text = dy : s.txtB.Text = dersler.Length : s.cmbTip.Text = "1"
+                    For k = 0 To dersler.Max(Function(d) d.Length) - 7
+                        s.cmbKitapcik.SelectedIndex = k
+                        For r = 0 To dersler.Length - 1
+                            For c = 0 To 6
+                                s.Grid1.Rows(r).Cells(c).Value = dersler(r)(If(c = 6, 6 + k, c))
+                            Next
+                        Next
+                        s.Command1.PerformClick()
+                    Next
+                    s.Command3.PerformClick()
+                End Sub
+        Try
+            Ana.sabit.PerformClick()
+        Finally
+            Eylem = Nothing
+        End Try
+    End Sub
+
+    ''' <summary>Scores the current exam through Değerlendirme: a reader file of these lines is picked
+    ''' in the file dialog, and transferD lays out its fields and transfers it.</summary>
+    Public Sub Degerlendir(ParamArray satirlar() As String)
+        Dim dosya = Path.Combine(Klasor, "optik.txt")
+        File.WriteAllLines(dosya, satirlar)
+        Eylem = Sub(f)
+                    If TypeOf f Is transferD Then
+                        ' Xvfb has no window manager to activate the dialog, which loads the file.
+                        Cagir(f, "OnActivated", EventArgs.Empty)
+                        CType(f, transferD).Command5.PerformClick()
+                        CType(f, transferD).Command2.PerformClick()
+                    Else
+                        Dim d = Ekran.Alan(f, "owner")
+                        CType(Ekran.Alan(d, "fileNameComboBox"), ComboBox).Text = dosya
+                        CType(Ekran.Alan(d, "openSaveButton"), Button).PerformClick()
+                    End If
+                End Sub
+        Try
+            Ana.degerlendirme.PerformClick()
+        Finally
+            Eylem = Nothing
+        End Try
     End Sub
 
     ''' <summary>Ranks exam 91 through Sıralama, grouped by class; 1 tied, 2 dense ranks.</summary>
@@ -139,7 +181,7 @@ Public Class AnaOturumu
     ''' <summary>Picks the exam in the exam picker (Sınav No Değiştir, then OK).</summary>
     Public Sub Sec(no As String)
         Ana.sinavdegis.PerformClick()
-        Ana.Combo12.Text = Ana.Combo12.Items.Cast(Of String).First(Function(s) s.StartsWith(no & " "))
+        Ana.Combo12.Text = If(Ana.Combo12.Items.Cast(Of String).FirstOrDefault(Function(s) s.StartsWith(no & " ")), no)
         Tikla(Ana.Command44)
     End Sub
 
@@ -159,7 +201,7 @@ Public Class AnaOturumu
                         Bitti = True
                     End Sub)
         Ui.Join()
-        For Each d In {"tjsinav.accdb", "sinavbos.accdb", "yedek.accdb", "2026-2027sinav.accdb"}
+        For Each d In {"tjsinav.accdb", "sinavbos.accdb", "yedek.accdb", "2026-2027sinav.accdb", "optik.txt", "Deg1.ini"}
             File.Delete(Path.Combine(Klasor, d))
         Next
         Directory.Delete(Path.Combine(Klasor, "Deneme"), True)
@@ -195,10 +237,10 @@ Public Class AnaJobsTests
               End Sub)
         For Each secim In {"2", "1"}
             O.Yap(Sub() O.Sirala(secim))
-            ' Ali, Can, Ece 90 and Naz 80; classes A (Ali, Can) and B (Ece, Naz).
+            ' Ali, Can, Ece 100 and Naz 75; classes A (Ali, Can) and B (Ece, Naz).
             Assert.Equal(If(secim = "1", "1,1,1,4", "1,1,1,2"), Sira("sira11"))
             Assert.Equal("1,1,1,2", Sira("sira12"))
-            Assert.Equal("90,90,90,80", Sira("toppuan"))
+            Assert.Equal("100,100,100,75", Sira("toppuan"))
         Next
         Assert.True(O.Ana.sinav.Enabled)
     End Sub
@@ -361,11 +403,11 @@ Public Class AnaJobsTests
     <Fact>
     Public Sub ListAndSpecialListWriteTheLayoutRows()
         Dim liste = Hucreler(Rapor("Command12").Worksheet(1))
-        For Each h In {"A10=Naz", "B10=B", "D10=3.75", "E10=80.00", "F10=4", "E11=87.50"}
+        For Each h In {"A10=Naz", "B10=B", "D10=3.75", "E10=75.00", "F10=4", "E11=93.75"}
             Assert.Contains(h, liste)
         Next
         Dim ozel = Hucreler(Rapor("Button11").Worksheet(1))
-        For Each h In {"A6=Naz", "B6=B", "D6=3.75", "E6=80.00", "F6=4"}
+        For Each h In {"A6=Naz", "B6=B", "D6=3.75", "E6=75.00", "F6=4"}
             Assert.Contains(h, ozel)
         Next
     End Sub
@@ -407,9 +449,9 @@ Public Class AnaJobsTests
     <Fact>
     Public Sub AnswerKeysAndGroupAverages()
         Assert.Contains("B4=TURKCE" & vbLf & "A5=Soru No" & vbLf & "B5=A" & vbLf & "A6=1" & vbLf & "B6=A", Hucreler(Rapor("Button4").Worksheet("Cevaplar")))
-        ' Averages by class (Alan02): A 90, B 85.
+        ' Averages by class (Alan02): A 100, B 87.5.
         Dim ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
-        Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=90.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=85.00", ort)
+        Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=100.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=87.50", ort)
     End Sub
 
     <Fact>
@@ -433,7 +475,7 @@ Public Class AnaJobsTests
                            End Sub
         Try
             Dim gecmis = Hucreler(Rapor("Button21").Worksheet(1))
-            Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=80.00", gecmis) : Assert.Contains("G7=91", gecmis)
+            Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=75.00", gecmis) : Assert.Contains("G7=91", gecmis)
         Finally
             AnaOturumu.Eylem = Nothing
         End Try

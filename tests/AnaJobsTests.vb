@@ -224,9 +224,30 @@ Public Class AnaJobsTests
         Assert.Contains("91", O.Ana.Text)
     End Sub
 
-    Private Function Sira(alan As String) As String
-        Return O.Sql("SELECT group_concat(" & alan & ") FROM (SELECT " & alan & " FROM oss91 ORDER BY Alan01)")
+    Private Function Sira(alan As String, Optional tablo As String = "oss91") As String
+        Return O.Sql("SELECT group_concat(" & alan & ") FROM (SELECT * FROM " & tablo & " ORDER BY Alan01)")
     End Function
+
+    <Fact>
+    Public Sub ScoringWritesEachSheetWithItsNetAndPoints()
+        ' Exam 91 (DY 4, 20 points a net) as Değerlendirme scored it: Naz has 4 right and 1 wrong.
+        Assert.Equal("A|ABCDE|5|0|5|100|5,A|ABCDE|5|0|5|100|5,A|ABCDE|5|0|5|100|5,A|ABCDa|4|1|3.75|75|3.75", Sira("E_KT || '|' || OgrCev1 || '|' || DersDog1 || '|' || DersYan1 || '|' || DersNet1 || '|' || tt || '|' || Alan24"))
+    End Sub
+
+    <Fact>
+    Public Sub ScoringTakesEachSheetsBookletElseTheBestFitAndMultiAnswers()
+        ' Exam 93, DY 0 (10 points a right answer, 2.5 off a wrong one). MAT: booklet A ABCD, B DCBA;
+        ' FEN: two multi-answer questions, AB and C. Oya marks booklet B; Tan none, so B fits best (kept as L).
+        Try
+            O.Yap(Sub()
+                      O.Tanimla("93", "0", {"MAT", "4", "10", "2.5", "0", False, "ABCD", "DCBA"}, {"FEN", "2", "10", "2.5", "0", True, "AB;C", "AB;C"})
+                      O.Degerlendir("OyaA01BDCBA""AB""""C""", "TanA01 DCBB""A""""D""")
+                  End Sub)
+            Assert.Equal("Oya|B|DCBA|4|0|40|AB;C|2|0|20|60,Tan|L|DCBb|3|1|27.5|A;d|0.5|1|2.5|30", Sira("Alan01 || '|' || E_KT || '|' || OgrCev1 || '|' || DersDog1 || '|' || DersYan1 || '|' || DersPuan1 || '|' || OgrCev2 || '|' || DersDog2 || '|' || DersYan2 || '|' || DersPuan2 || '|' || tt", "oss93"))
+        Finally
+            O.Yap(Sub() O.Sec("91"))
+        End Try
+    End Sub
 
     <Fact>
     Public Sub RankingGivesTiedOrDenseRanksOverallAndWithinClass()

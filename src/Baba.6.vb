@@ -142,11 +142,12 @@ Partial Public Class Baba
         Dim yerlestirTransferAltAlan As MethodInvoker = Sub()
                                                              Dim alanGenisligi = pnlTransferAlt.ClientSize.Width - 28
                                                              Dim altY = 14
-                                                             lblTransferStatus.SetBounds(14, altY, Math.Max(260, alanGenisligi - 128), 38)
-                                                             btnDegerlendir.SetBounds(pnlTransferAlt.ClientSize.Width - 116, altY, 102, 38)
                                                              Dim denetimAraligi = 10
-                                                             Dim kullanilabilirGenislik = Math.Max(280, btnDegerlendir.Left - lblTransferStatus.Right - denetimAraligi - 28)
                                                              Dim denetimGenisligi = 132
+                                                             ' The status text leaves room for the four buttons between it and Değerlendir.
+                                                             lblTransferStatus.SetBounds(14, altY, Math.Max(260, alanGenisligi - 128 - 4 * (denetimGenisligi + denetimAraligi)), 38)
+                                                             btnDegerlendir.SetBounds(pnlTransferAlt.ClientSize.Width - 116, altY, 102, 38)
+                                                             Dim kullanilabilirGenislik = Math.Max(280, btnDegerlendir.Left - lblTransferStatus.Right - denetimAraligi - 28)
                                                              btnSonraki.SetBounds(lblTransferStatus.Right + denetimAraligi, altY, denetimGenisligi, 38)
                                                              btnOnceki.SetBounds(btnSonraki.Right + denetimAraligi, altY, denetimGenisligi, 38)
                                                              btnCevapAnahtariAta.SetBounds(btnOnceki.Right + denetimAraligi, altY, denetimGenisligi, 38)

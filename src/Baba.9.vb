@@ -308,19 +308,20 @@ Partial Public Class Baba
         End If
 
         Try
+            ' Cleared before Close, so its FormClosed does not send the next page to the welcome page.
+            currentChild = Nothing
             If Not child.IsDisposed Then
                 child.Close()
             End If
             If child.IsDisposed Then
-                If Object.ReferenceEquals(currentChild, child) Then
-                    currentChild = Nothing
-                End If
                 pnlTop.Visible = True
                 Return True
             End If
 
+            currentChild = child
             Return False
         Catch ex As Exception
+            currentChild = child
             MessageBox.Show(D(289, "Açık çalışma sayfası kapatılamadı.") & Environment.NewLine & ex.Message, D(9, "Hata"))
             Return False
         End Try

@@ -204,6 +204,19 @@ Public Class BabaJobsTests
     End Sub
 
     <Fact>
+    Public Sub PageOpenedFromAnotherPageStaysShown()
+        Module1.SinavNo = Tek("8105", "Mat:1", "A")
+        Using b As New Baba()
+            Assert.NotEqual(IntPtr.Zero, b.Handle)
+            Cagir(b, "btnSabitler_Click", b, EventArgs.Empty)
+            Assert.NotEqual(IntPtr.Zero, DirectCast(Al(b, "currentChild"), Form).Handle)
+            Cagir(b, "btnKonuMadde_Click", b, EventArgs.Empty)
+            Application.DoEvents()
+            Assert.Equal("konumadde", Al(b, "currentPage"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MissingReaderProgramsAreReported()
         Using b As New Baba()
             Assert.Contains("SekOku.exe - isimli dosya bulunamadı", Assert.Single(Yanitla(Sub() Cagir(b, "btnSekOku_Click", b, EventArgs.Empty))))

@@ -107,4 +107,18 @@ Public Class AnaFormsTests
             Assert.Equal({XLColor.FromIndex(22), XLColor.FromIndex(57)}, {s.Cell(4, 1).Style.Fill.BackgroundColor, s.Cell(6, 1).Style.Fill.BackgroundColor})
         End Using
     End Sub
+    <Fact>
+    Public Sub ResimlerKlasordekiResimleriTiklandikcaSiraylaGosterir()
+        ResimKlasor = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(ResimKlasor)
+        For Each en In {10, 20}
+            Using b As New Drawing.Bitmap(en, 5) : b.Save(Path.Combine(ResimKlasor, en & ".png")) : End Using
+        Next
+        Using f As New frmImage()
+            f.Show()
+            Dim ilk = f.PictureBox1.Image.Width
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.PictureBox1, {EventArgs.Empty})
+            Assert.Equal({10, 20}, {ilk, f.PictureBox1.Image.Width}.OrderBy(Function(x) x))
+        End Using
+    End Sub
 End Class

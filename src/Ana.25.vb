@@ -333,7 +333,7 @@ Partial Friend Class Ana
                     Next
                     mo = mo + (L - 1)
                 Else
-                    extap.Cells(Es10 - 1, i).Value = AlanAdi(i)
+                    extap.Cells(Es10 - 1, i + mo).Value = AlanAdi(i)
                 End If
 
             End If

@@ -599,6 +599,7 @@ Geri:
                                 .BottomMargin = 27
                             End With
 
+                            yy = 0 : yx = 0 : sr = ""
                             For i = 0 To k
                                 If mxdusey(i) <> "" Then
                                     ws.Cells(w - 1, i).Value = yazi(i)

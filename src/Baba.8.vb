@@ -192,7 +192,7 @@ Partial Public Class Baba
             gercekAlanNo += 1
             Dim etiket = If(aliases.ContainsKey(i + 1), aliases(i + 1), String.Empty).Trim().ToUpperInvariant()
             Dim alanName = "ALAN" & gercekAlanNo.ToString("00")
-            If numaraAlani.Length = 0 AndAlso (etiket.Contains("NUMARA") OrElse etiket.Contains("ADAY NO") OrElse etiket.Contains("ÖĞRENCİ NO") OrElse etiket.Contains("TC NO")) Then numaraAlani = alanName
+            If numaraAlani.Length = 0 AndAlso (etiket.Contains("NUMARA") OrElse etiket.Contains("ADAY NO") OrElse etiket.Contains("ÖĞRENCİ NO") OrElse etiket.Contains("ÖĞRENCI NO") OrElse etiket.Contains("TC NO")) Then numaraAlani = alanName
             If adAlani.Length = 0 AndAlso (etiket.Contains("AD SOYAD") OrElse etiket.Contains("ADI SOYADI") OrElse etiket = "ADI" OrElse etiket = "AD") Then adAlani = alanName
             If soyadAlani.Length = 0 AndAlso (etiket = "SOYADI" OrElse etiket = "SOYAD") Then soyadAlani = alanName
         Next

@@ -412,6 +412,17 @@ Public NotInheritable Class GenelSinavDillerV97
                         pTxt.Value = k.Value
                         c.ExecuteNonQuery()
                     Next
+                    ' Language 002 gets the built-in English texts 1-264 under the same numbers;
+                    ' Module1's table is left as it was.
+                    c.CommandText = "INSERT OR IGNORE INTO Diller(Sec_Kod,Sec_No,Sec_Ad) VALUES('002',@no,@txt)"
+                    Dim onceki = CType(DilKarsiligi.Clone(), String())
+                    dilkarsiligisub(1)
+                    For i = 1 To 264
+                        pNo.Value = i.ToString("D3")
+                        pTxt.Value = DilKarsiligi(i)
+                        c.ExecuteNonQuery()
+                    Next
+                    DilKarsiligi = onceki
                 End Using
                 tx.Commit()
             End Using

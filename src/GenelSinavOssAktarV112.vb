@@ -77,7 +77,7 @@ Public NotInheritable Class GenelSinavOssAktarV112
     Private Shared Function AsNum(v As Object) As Object
         If v Is Nothing OrElse Convert.IsDBNull(v) Then Return DBNull.Value
         Dim d As Double
-        If Double.TryParse(AsText(v), NumberStyles.Any, CultureInfo.InvariantCulture, d) Then Return d
+        If Double.TryParse(AsText(v), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return d
         If Double.TryParse(AsText(v), NumberStyles.Any, CultureInfo.GetCultureInfo("tr-TR"), d) Then Return d
         Return DBNull.Value
     End Function

@@ -281,7 +281,7 @@ Public Class ListeForm
         List3.Items.Clear()
         List4.Items.Clear()
         ListBox1.Items.Clear()
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click

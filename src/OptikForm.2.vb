@@ -130,7 +130,7 @@ LOOP_1:
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>

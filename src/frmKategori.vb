@@ -83,6 +83,9 @@ Public Class frmKategori
 
     Private Sub DGV1_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGV1.CellEndEdit
         On Error Resume Next
+        ' A grid that ends the edit before the typed value reaches the new row (Mono) is answered
+        ' once the row holds it.
+        If DGV1.Rows(e.RowIndex).IsNewRow AndAlso sender Is DGV1 Then Me.BeginInvoke(New DataGridViewCellEventHandler(AddressOf DGV1_CellEndEdit), Me, e) : Exit Sub
         Dim aranan As String
         If YeniSatirmi = True Then
             If e.ColumnIndex = 0 Then

@@ -68,7 +68,7 @@ Public Class frmKopyala
     End Sub
 
     Private Sub Command45_Click(sender As System.Object, e As System.EventArgs) Handles Command45.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Command44_Click(sender As System.Object, e As System.EventArgs) Handles Command44.Click
@@ -245,7 +245,7 @@ Public Class frmKopyala
         dbsOss = Nothing
         ' This flag is set only after a copy run. Cancel hides the form without setting it.
         Nereden = "Kopyala"
-        Me.Hide()
+        Me.Close()
     End Sub
 
 End Class

@@ -150,6 +150,11 @@ Public Class frmSABITLER
         rs = dbs.OpenRecordset("sabit")
         rs.Index = "S_NO"
         rs.Seek("=", SinavNo)
+        ' A new exam starts empty.
+        txtDY.Text = "" : chkPuanlama.Checked = False : chkTablo.Checked = False
+        For i As Integer = 1 To 12
+            Grid1.Rows(i - 1).Cells(5).Value = False
+        Next
         If Not rs.NoMatch Then
             txtDY.Text = rs.Fields("DY").Value & ""
             chkPuanlama.Checked = (Val(rs.Fields("Puanlama").Value & "") = 1)

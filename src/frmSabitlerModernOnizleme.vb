@@ -468,7 +468,7 @@ Public Class frmSabitlerModernOnizleme
                                    End Sub
         AddHandler numDy.Validating, Sub(sender As Object, e As System.ComponentModel.CancelEventArgs)
                                          Dim girilen As Integer
-                                         If Not (Integer.TryParse(numDy.Text.Trim(), girilen) AndAlso girilen >= 0) OrElse girilen > 10 Then numDy.Value = 0
+                                         If Not (Integer.TryParse(numDy.Text.Trim(), girilen) AndAlso girilen >= 0) OrElse girilen > 10 Then numDy.Value = 0 Else numDy.Value = girilen
                                      End Sub
         AddField(runBox, 2, 0, D(35, ""), numDy, 35)
         Dim options As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoScroll = True, .Padding = New Padding(8, 8, 0, 0)}

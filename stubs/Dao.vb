@@ -103,7 +103,11 @@ Namespace Microsoft.Office.Interop.Access.Dao
                     Case DataTypeEnum.dbSingle : Return CSng(v)
                     Case DataTypeEnum.dbDouble : Return CDbl(v)
                     Case DataTypeEnum.dbCurrency : Return CDec(v)
-                    Case DataTypeEnum.dbDate : Return CDate(v)
+                    Case DataTypeEnum.dbDate
+                        ' A text is read as a date, as Access reads the program's dd.MM.yyyy.
+                        Dim t As Date
+                        If TypeOf v Is String AndAlso Date.TryParseExact(CStr(v).Trim(), "dd.MM.yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, t) Then Return t
+                        Return CDate(v)
                 End Select
             Catch ex As Exception
                 Throw Hata(3421, "Data type conversion error.")

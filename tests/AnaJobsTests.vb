@@ -103,7 +103,7 @@ Public Class AnaOturumu
         Sql("INSERT INTO Kod_101 (Sec_Kod, Sec_Ad) VALUES ('01', 'Merkez')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03, Alan04, Alan05, Alan06) VALUES ('1', '1', 'Liste', 'Adı Soyadı', 'Sınıf', 'Kod karşılığı 1', 'Ders 1 Net', 'Ders 1 Puan', 'Sıralama 1')")
         Sql("INSERT INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01) VALUES ('2', '1', 'Kısa', 'Adı Soyadı')")
-        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '01.01.2026', 'Sil')")
+        Sql("INSERT INTO sabit (S_NO, TARIH, Aciklama) VALUES ('92', '2026-01-01 00:00:00', 'Sil')")
         Sql("INSERT INTO Cevap (S_No, Sozel01_A) VALUES ('92', 'AAAAA')")
         File.WriteAllText(Path.Combine(Klasor, "donem.ini"), "tjsinav.accdb" & vbCrLf)
         Ana = Global.LanteLix.My.MyProject.Forms.Ana

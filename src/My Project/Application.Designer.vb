@@ -23,8 +23,8 @@ Namespace My
                 Me.MainForm = Global.LanteLix.My.MyProject.Forms.Ana
             Else
                 Me.MainForm = New Global.LanteLix.Baba()
+                Global.LanteLix.GenelSinavButonTemasi.Baslat()
             End If
-            Global.LanteLix.GenelSinavButonTemasi.Baslat()
         End Sub
     End Class
 

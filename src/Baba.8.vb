@@ -190,7 +190,8 @@ Partial Public Class Baba
         For i = 0 To 24
             If uzunluklar(i) <= 0 Then Continue For
             gercekAlanNo += 1
-            Dim etiket = If(aliases.ContainsKey(i + 1), aliases(i + 1), String.Empty).Trim().ToUpperInvariant()
+            ' Mono's invariant upper case leaves the dotless ı, which .NET makes I.
+            Dim etiket = If(aliases.ContainsKey(i + 1), aliases(i + 1), String.Empty).Trim().ToUpperInvariant().Replace("ı"c, "I"c)
             Dim alanName = "ALAN" & gercekAlanNo.ToString("00")
             If numaraAlani.Length = 0 AndAlso (etiket.Contains("NUMARA") OrElse etiket.Contains("ADAY NO") OrElse etiket.Contains("ÖĞRENCİ NO") OrElse etiket.Contains("ÖĞRENCI NO") OrElse etiket.Contains("TC NO")) Then numaraAlani = alanName
             If adAlani.Length = 0 AndAlso (etiket.Contains("AD SOYAD") OrElse etiket.Contains("ADI SOYADI") OrElse etiket = "ADI" OrElse etiket = "AD") Then adAlani = alanName

@@ -32,7 +32,13 @@ Public Class BabaJobsTests
             Assert.Equal("8101", Module1.SinavNo)
             Cagir(s, "LoadExam", "8101")
             Assert.Equal("Mat", DirectCast(Al(s, "dersler"), DataTable).Rows(0)("Ders"))
+            ' Saved again with its keys, and a DY typed into the box (it counts when the box is left).
+            Dim dy = DirectCast(Al(s, "numDy"), NumericUpDown)
+            dy.Controls(1).Text = "4"
+            GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dy, {New ComponentModel.CancelEventArgs()})
+            Assert.Empty(Yanitla(Sub() Cagir(s, "SaveClicked", s, EventArgs.Empty)))
         End Using
+        Assert.Equal("4|ABC", Sorgu("SELECT CAST(s.DY AS INTEGER) || '|' || c.Cevaplar FROM Sinavlar s JOIN CevapAnahtarlari c USING(SinavNo) WHERE SinavNo='8101'"))
         Using p As New frmDBSPuan()
             Assert.Empty(Yanitla(Sub() Cagir(p, "FormShown", p, EventArgs.Empty)))
             DirectCast(Al(p, "grid"), DataGridView).Rows(1).Cells("A").Value = "2.5"
@@ -63,6 +69,20 @@ Public Class BabaJobsTests
         End Using
         Assert.Equal("DCBA", Sorgu("SELECT Cevaplar FROM CevapAnahtarlari WHERE SinavNo='8102' AND Kitapcik='B'"))
         Assert.Equal(3.0, Sorgu("SELECT ToplamDogru FROM SinavOgrenciSonuclari WHERE SinavNo='8102'"))
+    End Sub
+
+    <Fact>
+    Public Sub SheetWithoutItsBookletsKeyIsReportedWithNumberAndName()
+        OptikFormKur(3)
+        Tek("8106", "Mat:1", "A")
+        Dim rapor As DataTable = Nothing
+        Using b = Degerlendirme("8106", {"ALICE001CA"})
+            Yanitla(Sub() Cagir(b, "TransferDegerlendir", b, EventArgs.Empty), eylem:=Sub(f)
+                                                                                       rapor = DirectCast(f.Controls(0).Controls.OfType(Of DataGridView)().Single().DataSource, DataTable)
+                                                                                       f.Close()
+                                                                                   End Sub)
+        End Using
+        Assert.Equal(New Object() {"001", "ALICE"}, {rapor.Rows(0)(1), rapor.Rows(0)(2)})
     End Sub
 
     <Fact>
@@ -135,6 +155,7 @@ Public Class BabaJobsTests
             Using b As New Baba()
                 Assert.Equal("001", Module1.KullanilanDil)
                 Cagir(b, "DilKoduUygula", "002")
+                Assert.Equal("  Preferences", b.btnGenelSabitler.Text)
             End Using
             Assert.Equal("002", File.ReadAllLines(Path.Combine(Kok, "sinav.ini"))(9))
             Assert.Equal("002", Module1.KullanilanDil)

@@ -45,6 +45,7 @@ Public Class EskiVtAktarTests
             rs.Fields("DersDog1").Value = 10 + i
             rs.Fields("DersYan1").Value = 2
             rs.Fields("tt").Value = 55.5
+            rs.Fields("Alan24").Value = "7,5"
             rs.Update()
         Next
         db.Close()
@@ -70,6 +71,8 @@ Public Class EskiVtAktarTests
             Dim sinav = "(SELECT SinavNo FROM _EskiSinavKaynaklari WHERE KaynakDosya='" & dosya & "')"
             Assert.Equal(3, say("SELECT COUNT(*) FROM SinavOgrenciSonuclari WHERE SinavNo=" & sinav))
             Assert.Equal(12, say("SELECT Dogru FROM SinavOgrenciDersSonuclari WHERE SatirNo=2 AND DersNo=1 AND SinavNo=" & sinav))
+            ' Ana keeps nets as text with the decimal comma.
+            Assert.Equal(7.5, New SQLiteCommand("SELECT ToplamNet FROM SinavOgrenciSonuclari WHERE SatirNo=1 AND SinavNo=" & sinav, cn).ExecuteScalar())
         End Using
     End Sub
 End Class

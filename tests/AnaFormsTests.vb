@@ -43,7 +43,7 @@ Public Class AnaFormsTests
         Using f As New frmSABITLER()
             f.Show()
             f.txtKurum.Text = "Kurum" : f.txtDY.Text = "4" : f.txtB.Text = "2" : f.txtAciklama.Text = "Deneme" : f.cmbTip.Text = "1"
-            f.chkKitda.Checked = True
+            f.chkKitda.Checked = True : f.chkPuanlama.Checked = True : f.chkTablo.Checked = True
             Dim dersler = {New Object() {"Türkçe", "3", "2", "0,5", "30", True, "abg"}, New Object() {"Matematik", "4", "1", "0", "0", False, "abcd"}}
             For r = 0 To 1
                 For c = 0 To 6
@@ -51,6 +51,10 @@ Public Class AnaFormsTests
                 Next
             Next
             f.Command1.PerformClick()
+            ' A new exam opens empty in the same window.
+            SinavNo = "8" : f.Hide() : f.Show()
+            Assert.Equal(New Object() {"", False, False, False}, {f.txtDY.Text, f.chkPuanlama.Checked, f.chkTablo.Checked, f.Grid1.Rows(0).Cells(5).Value})
+            SinavNo = "7"
         End Using
         ToplamDersSay = 0 : Dersimiz(1, 1) = ""
         Dim g As New frmSABITLER()

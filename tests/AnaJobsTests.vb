@@ -218,7 +218,15 @@ Public Class AnaJobsTests
 
     <Fact>
     Public Sub ExamPickerSetsTheExamAndItsType()
-        O.Yap(Sub() O.Sec("91"))
+        ' Listed by date, newest first: 91 (typed as 01.02.2026 in Sabitler) above 94 of 15.01.2026.
+        O.Sql("INSERT INTO sabit (S_NO, TARIH) VALUES ('94', '2026-01-15 00:00:00')")
+        Try
+            O.Yap(Sub() O.Sec("91"))
+        Finally
+            O.Sql("DELETE FROM sabit WHERE S_NO = '94'")
+        End Try
+        Dim liste = O.Ana.Combo12.Items.Cast(Of String).ToList()
+        Assert.True(liste.FindIndex(Function(x) x.StartsWith("91 ")) < liste.FindIndex(Function(x) x.StartsWith("94 ")))
         Assert.Equal("91", SinavNo)
         Assert.Equal("1", SinavTipNo)
         Assert.Contains("91", O.Ana.Text)
@@ -368,20 +376,30 @@ Public Class AnaJobsTests
             AnaOturumu.Eylem = Nothing
         End Try
         Assert.Equal("Adı Soyadı|Ders 1 Doğru|0", O.Sql("SELECT Alan01 || '|' || Alan02 || '|' || Alan03 FROM Kod_002 WHERE Sec_Kod = '2'"))
+        Assert.True(O.Ana.Enabled)
     End Sub
 
     <Fact>
-    Public Sub CodeTableNameIsEdited()
+    Public Sub CodeTableNameIsEditedAndANewCodeAdded()
+        Dim yaz = Sub(sutun As Integer, satir As Integer, deger As String)
+                      Dim f = Global.LanteLix.My.MyProject.Forms.frmKategori
+                      f.DGV1.CurrentCell = f.DGV1(sutun, satir)
+                      f.DGV1.BeginEdit(False)
+                      f.DGV1.EditingControl.Text = deger
+                      f.DGV1.EndEdit()
+                  End Sub
         O.Yap(Sub()
                   O.Ana.grupgir.PerformClick()
-                  Dim f = Global.LanteLix.My.MyProject.Forms.frmKategori
-                  f.DGV1.CurrentCell = f.DGV1(1, 0)
-                  f.DGV1.BeginEdit(False)
-                  f.DGV1.EditingControl.Text = "Merkez Okul"
-                  f.DGV1.EndEdit()
-                  f.Close()
+                  yaz(1, 0, "Merkez Okul")
+              End Sub)
+        ' The code typed on the new row, then its name.
+        O.Yap(Sub() yaz(0, 1, "02"))
+        O.Yap(Sub()
+                  yaz(1, 1, "Şube")
+                  Global.LanteLix.My.MyProject.Forms.frmKategori.Close()
               End Sub)
         Assert.Equal("Merkez Okul", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '01'"))
+        Assert.Equal("Şube", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '02'"))
     End Sub
 
     <Fact>
@@ -431,6 +449,12 @@ Public Class AnaJobsTests
         For Each h In {"A6=Naz", "B6=B", "D6=3.75", "E6=75.00", "F6=4"}
             Assert.Contains(h, ozel)
         Next
+        ' A field after the answer grid (questions 1-5 in B-F) is captioned over its own column.
+        O.Sql("INSERT OR REPLACE INTO Kod_002 (Sec_Kod, SinavTipi, ListeAdi, Alan01, Alan02, Alan03) VALUES ('3', '1', 'Cevaplı', 'Adı Soyadı', 'Ders 1 Öğrenci Cevapları', 'Sınıf')")
+        ozel = Hucreler(Rapor("Button11", Sub() O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("3 - ")).Worksheet(1))
+        For Each h In {"F2=5", "G2=Sınıf", "G6=B"}
+            Assert.Contains(h, ozel)
+        Next
     End Sub
 
     <Fact>
@@ -452,7 +476,9 @@ Public Class AnaJobsTests
         Dim wb = Rapor("Button19", Sub() O.Ana.Combo2.Text = "Sınıf")
         Dim a = Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("A")))
         Assert.Contains("A7=Ali", a) : Assert.Contains("A8=Can", a) : Assert.DoesNotContain("Ece", a)
-        Assert.Contains("A8=Naz", Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("B"))))
+        ' The lesson band stands over the lesson's columns on every sheet.
+        Dim b = Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("B")))
+        Assert.Contains("A8=Naz", b) : Assert.Contains("D5=TURKCE", a) : Assert.Contains("D5=TURKCE", b)
     End Sub
 
     <Theory>

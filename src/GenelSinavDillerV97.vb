@@ -388,8 +388,8 @@ Public NotInheritable Class GenelSinavDillerV97
     End Function
 
     ''' <summary>
-    ''' Creates the table if needed and adds any missing built-in Turkish rows. It can be called
-    ''' repeatedly without changing existing rows.
+    ''' Creates the table if needed and adds any missing built-in Turkish and English rows. It can
+    ''' be called repeatedly without changing existing rows.
     ''' </summary>
     Public Shared Sub IlkKurulumuHazirla()
         Using cn = Baglanti()

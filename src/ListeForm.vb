@@ -316,8 +316,8 @@ Public Class ListeForm
     End Function
 
     ''' <summary>
-    ''' Captions are set on every activation, because the form is hidden rather than closed and Load
-    ''' does not run again.
+    ''' Captions are set on every activation, because the dialog is closed, not disposed, and shown
+    ''' again.
     ''' </summary>
     Private Sub ListeForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Me.Text = DilKarsiligi(31)

@@ -243,7 +243,7 @@ Public Class frmKopyala
 
         dbsOss.Close()
         dbsOss = Nothing
-        ' This flag is set only after a copy run. Cancel hides the form without setting it.
+        ' This flag is set only after a copy run. Cancel closes the form without setting it.
         Nereden = "Kopyala"
         Me.Close()
     End Sub

@@ -29,6 +29,7 @@ Partial Friend Class Ana
         Dim totalDegisken As Single
         Dim ayiricibas As Single
         Dim j1 As Long = 1
+        Dim sira(10) As Integer
         zorlukE = 0
         A = 0
         B = 0
@@ -51,11 +52,11 @@ Partial Friend Class Ana
             Next
             rs2 = Nothing
             Err.Clear()
-            ' When the drop fails, the table is kept and emptied row by row. When it succeeds,
-            ' CreateTableFre builds it again.
+            ' When the drop fails but the table opens, it is kept and emptied row by row.
+            ' Otherwise CreateTableFre builds it.
             dbsOss.TableDefs.Delete("Frekans")
-            If Err.Number <> 0 Then
-                rs2 = dbsOss.OpenRecordset("Frekans")
+            If Err.Number <> 0 Then rs2 = dbsOss.OpenRecordset("Frekans")
+            If Not rs2 Is Nothing Then
                 With rs2
                     If (.EOF And .BOF) = True Then
                         'Bir ise bir sey yapma
@@ -98,9 +99,9 @@ Partial Friend Class Ana
             Err.Clear()
             rs2 = dbsOss.OpenRecordset("Frekans")
             rs2.Index = "Kitap"
-            ' The second pass depends on this order. Rows with one E_KT value come together,
-            ' highest tt first, so a row's position within its run is its rank for the 27% groups.
-            cliste = "select * from oss" & SinavNo & " order by E_KT, tt DESC"
+            ' The second pass depends on this order. Rows come highest tt first, so counting the
+            ' rows of each booklet slot gives a row's rank for the 27% groups.
+            cliste = "select * from oss" & SinavNo & " order by tt DESC"
             rsOssSinav = dbsOss.OpenRecordset(cliste)
             ' Err was cleared before both Frekans and the exam table were opened, so a failure of
             ' either one ends here.
@@ -378,16 +379,15 @@ Partial Friend Class Ana
                     ayiriciadet(8) = H - zorlukadet(8) + 1
                     zorlukadet(9) = Int(BOS * 0.27)
                     ayiriciadet(9) = BOS - zorlukadet(9) + 1
-                    ' yanlis is the student's rank within the current E_Kt run and goes back to 1
-                    ' when the code changes.
+                    ' yanlis is the student's rank among the rows of its booklet slot, counted in
+                    ' sira, so K–R rows share the ranks of A–H.
                     yanlis = 1
                     While Not .EOF
                         YuzdeSayac += 1
                         ilerleme()
                         KitapO = .Fields("E_Kt").Value
                         While Not .EOF
-                            ' Relies on the order by E_KT: the run ends at the first row with
-                            ' another code.
+                            ' The run ends at the first row with another code.
                             If KitapO <> .Fields("E_Kt").Value Then Exit While
                             Select Case KitapO
                                 Case "K"
@@ -427,6 +427,8 @@ Partial Friend Class Ana
                                 Case Else
                                     zorlukE = 9
                             End Select
+                            sira(zorlukE) += 1
+                            yanlis = sira(zorlukE)
                             For i = 1 To ToplamDersSay
                                 For j = 1 To Dersimiz(2, i)
                                     hoiid = ""

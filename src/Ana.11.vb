@@ -116,6 +116,7 @@ Partial Friend Class Ana
 		End With
 		' Reopened on the whole table after the list is built, so later code gets the table rather
 		' than the sorted query.
+		rsSabit.Close()
 		rsSabit = dbsOss.OpenRecordset("sabit")
 		Frame13.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(ArkaKirmizi, ArkaYesil, ArkaMavi))
 		Frame13.ForeColor = System.Drawing.ColorTranslator.FromOle(RGB(OnKirmizi, OnYesil, OnMavi))

@@ -49,6 +49,7 @@ Partial Friend Class Ana
         End With
         'index 1 seçiliyor çünkü boş olmamalı
         Combo2.SelectedIndex = 1
+        rs.Close()
         rs = Nothing
     End Sub
 
@@ -119,6 +120,8 @@ Partial Friend Class Ana
                                     Loop
                                 End With
                             End If
+                            rsPuanTablo.Close()
+                            rsPuanTablo = Nothing
                             'Kayıt Silinsin
                             .Delete()
 
@@ -168,6 +171,7 @@ Partial Friend Class Ana
                                         Loop
                                     End With
                                 End If
+                                rsPuanTablo.Close()
                                 rsPuanTablo = Nothing
                                 'Kayıt Silinsin
                                 .Delete()

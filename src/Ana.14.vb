@@ -110,6 +110,7 @@ Partial Friend Class Ana
         ' catches that. rsBolum24 has no other use here.
         If IsNothing(rsBolum24) Then
             MsgBox(DilKarsiligi(170))
+            dsb.Close()
             Exit Sub
         End If
 
@@ -128,6 +129,7 @@ Partial Friend Class Ana
         With rsThemes
             If (.EOF And .BOF) Then
                 MsgBox(DilKarsiligi(177))
+                dsb.Close()
                 Exit Sub
             Else
                 .MoveFirst()
@@ -562,6 +564,7 @@ Partial Friend Class Ana
                                 End If
                             End If
                             Ders24 = ""
+                            ilkcol1 = 0
                         End If
                     Else
                         If Ders24 <> "" Then
@@ -575,6 +578,7 @@ Partial Friend Class Ana
                         End If
 
                         Ders24 = ""
+                        ilkcol1 = 0
                     End If
                 End If
             Next iRow
@@ -663,11 +667,14 @@ Partial Friend Class Ana
             rsThemes = dsb.OpenRecordset("select * from oss" + SinavNo)
 
             ' Keys are used in order and the first empty one ends the list, so Field3 is ignored
-            ' when Field2 is empty. A caption with no field maps to "zz", and only the first key
-            ' has that value cleared.
+            ' when Field2 is empty. A caption with no field maps to "zz", which the first key
+            ' has cleared. Later keys that name no column of the table are cleared too.
             If Field1 = "zz" Then
                 Field1 = ""
             End If
+            If Not AlanVarmi(rsThemes, Field2) Then Field2 = ""
+            If Not AlanVarmi(rsThemes, Field3) Then Field3 = ""
+            If Not AlanVarmi(rsThemes, Field4) Then Field4 = ""
 
 
             If Field1 = "" Then
@@ -1095,9 +1102,18 @@ eeeeeeeeeee:
 
         rsBolum24 = Nothing
         rsThemes = Nothing
-        ' The database is closed only on this path; the early exits above return before reaching
-        ' it.
+        ' The database is closed here. The exits for a missing exam table or Kod_002 row close it
+        ' themselves before returning.
         dsb.Close()
 
     End Sub
+
+    Private Function AlanVarmi(ByVal rs As DAO.Recordset, ByVal Ad As String) As Boolean
+        Dim f As Integer
+        If Ad = "" Then Return False
+        For f = 0 To rs.Fields.Count - 1
+            If StrComp(rs.Fields(f).Name, Ad, CompareMethod.Text) = 0 Then Return True
+        Next f
+        Return False
+    End Function
 End Class

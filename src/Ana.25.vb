@@ -64,6 +64,7 @@ Partial Friend Class Ana
 
         If IsNothing(ksbul) Then
             MsgBox(DilKarsiligi(170))
+            dbs.Close()
             Exit Sub
         End If
 
@@ -249,6 +250,7 @@ Partial Friend Class Ana
                 kats = .Fields("ListeAdi").Value
             Else
                 MsgBox(DilKarsiligi(177))
+                dbs.Close()
                 Exit Sub
 
             End If
@@ -284,7 +286,7 @@ Partial Friend Class Ana
             Sutunlar(i + 468) = "R" & Chr(64 + i)
         Next
 
-        If SinavNo = "" Then MsgBox(DilKarsiligi(178)) : Exit Sub
+        If SinavNo = "" Then MsgBox(DilKarsiligi(178)) : dbs.Close() : Exit Sub
         Err.Clear()
         If Err.Number > 0 Then
             MsgBox(DilKarsiligi(170))

@@ -293,6 +293,9 @@ Partial Friend Class Ana
             End If
 
             Rs_oss = DB.OpenRecordset("select * from oss" + SinavNo)
+            If Not AlanVarmi(Rs_oss, T1) Then T1 = ""
+            If Not AlanVarmi(Rs_oss, T2) Then T2 = ""
+            If Not AlanVarmi(Rs_oss, T3) Then T3 = ""
 
 
             If ABC = "" Then

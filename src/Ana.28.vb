@@ -294,6 +294,9 @@ Atla4:
             ' when ComboBox2 is empty. In the SQL, DESC attaches only to the last listed column,
             ' and earlier keys stay ascending.
             rs2 = ds.OpenRecordset("select * from oss" + SinavNo)  ''sınavların olduğu tablo
+            If Not AlanVarmi(rs2, Yer2Sira) Then Yer2Sira = ""
+            If Not AlanVarmi(rs2, Yer3Sira) Then Yer3Sira = ""
+            If Not AlanVarmi(rs2, Yer4Sira) Then Yer4Sira = ""
             If Yer1Sira = "" Then
                 rs2 = ds.OpenRecordset("select * from oss" + SinavNo)  ''sınavların olduğu tablo
             ElseIf Yer2Sira = "" Then

@@ -506,6 +506,9 @@ Partial Class Ana
 
 
         Kay_Dib1 = veritabani.OpenRecordset("select * from oss" + SinavNo)
+        If Not AlanVarmi(Kay_Dib1, s2) Then s2 = ""
+        If Not AlanVarmi(Kay_Dib1, s3) Then s3 = ""
+        If Not AlanVarmi(Kay_Dib1, s7) Then s7 = ""
 
         If s1 = "" Then
             Kay_Dib1 = veritabani.OpenRecordset("select * from oss" + SinavNo)

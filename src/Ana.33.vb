@@ -53,6 +53,7 @@ Partial Class Ana
         rsSoru = db.OpenRecordset("select * from oss" & SinavNo)
         If IsNothing(rsSoru) Then
             MsgBox(DilKarsiligi(170))
+            db.Close()
             Exit Sub
         End If
 
@@ -214,6 +215,7 @@ Geri:
                 Loop Until i > 99
             Else
                 MsgBox(DilKarsiligi(177))
+                db.Close()
                 Exit Sub
             End If
             s = .Fields("ListeAdi").Value
@@ -234,6 +236,7 @@ Geri:
 
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))
+            db.Close()
             Exit Sub
         End If
         Err.Clear()
@@ -254,6 +257,7 @@ Geri:
         wb = False
 
         If Combo2.Text = "" Then
+            db.Close()
             Exit Sub
         End If
 
@@ -354,6 +358,9 @@ Geri:
         rsSoru = db.OpenRecordset("select * from oss" + SinavNo)
         ' "zz" marks a caption that has no matching field, so it is treated as no grouping.
         If r = "zz" Then r = ""
+        If Not AlanVarmi(rsSoru, xo) Then xo = ""
+        If Not AlanVarmi(rsSoru, xa) Then xa = ""
+        If Not AlanVarmi(rsSoru, xs) Then xs = ""
 
         ' A sort key is used only when every key before it is set. An empty second key drops the
         ' third and fourth. DESC applies to the last key only, so earlier keys stay ascending.
@@ -439,7 +446,7 @@ Geri:
                                 ws.Cells(w - 2, yx).HorizontalAlignment = -4108
                             End If
                         End If
-                        sr = ""
+                        sr = "" : yy = 0
                     End If
                 Else
                     If sr <> "" Then
@@ -450,7 +457,7 @@ Geri:
                             yx = i
                         End If
                     End If
-                    sr = ""
+                    sr = "" : yy = 0
                 End If
 
             End If
@@ -630,7 +637,7 @@ Geri:
                                                     ws.Cells(w - 2, yx).HorizontalAlignment = -4108
                                                 End If
                                             End If
-                                            sr = ""
+                                            sr = "" : yy = 0
                                         End If
                                     Else
                                         If sr <> "" Then
@@ -641,7 +648,7 @@ Geri:
                                                 yx = i
                                             End If
                                         End If
-                                        sr = ""
+                                        sr = "" : yy = 0
                                     End If
 
                                 End If

@@ -57,6 +57,7 @@ Partial Friend Class Ana
         Rs_oss = DB.OpenRecordset("select * from oss" + SinavNo)
         If IsNothing(Rs_oss) Then
             MsgBox(DilKarsiligi(170))
+            DB.Close()
             Exit Sub
         End If
         oExcel = CreateObject("Excel.Application")

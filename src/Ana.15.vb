@@ -80,6 +80,7 @@ Partial Friend Class Ana
         Sinavgrubu = InputBox(DilKarsiligi(246))
         ' An empty or cancelled group name ends the export before any Excel work.
         If Trim(Sinavgrubu) = "" Then
+            Db.Close()
             Exit Sub
         End If
         Dim Sorgu As DAO.QueryDef
@@ -88,9 +89,10 @@ Partial Friend Class Ana
         Sorgu = Db.CreateQueryDef("", "PARAMETERS pGrup Text(255); select * from ossgenel where Alan01=[pGrup] or Alan02=[pGrup] or Alan03=[pGrup] or Alan04=[pGrup] or Alan05=[pGrup] or Alan06=[pGrup] or Alan07=[pGrup] or Alan08=[pGrup] or Alan09=[pGrup] or Alan10=[pGrup]")
         Sorgu.Parameters("pGrup").Value = Sinavgrubu
         rst4 = Sorgu.OpenRecordset()
-        If IsNothing(rst4) Then
+        If IsNothing(rst4) OrElse (rst4.EOF And rst4.BOF) Then
             ' No matching students found.
             MsgBox(DilKarsiligi(170))
+            Db.Close()
             Exit Sub
         End If
 
@@ -310,6 +312,7 @@ Partial Friend Class Ana
                 ' No Kod_002 row for the selected list means there are no column labels, so
                 ' nothing is exported.
                 MsgBox(DilKarsiligi(177))
+                Db.Close()
                 Exit Sub
             End If
 
@@ -330,6 +333,7 @@ Partial Friend Class Ana
 
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))
+            Db.Close()
             Exit Sub
         End If
 
@@ -406,6 +410,7 @@ Partial Friend Class Ana
                                 End If
                             End If
                             OO1 = ""
+                            QQ = 0
                         End If
                     Else
 
@@ -422,6 +427,7 @@ Partial Friend Class Ana
 
                         End If
                         OO1 = ""
+                        QQ = 0
 
                     End If
                 End If
@@ -751,9 +757,10 @@ Partial Friend Class Ana
 
             If Not CheckBox2.Checked Then
 
-                ' SonSutun moves one column right, so the key uses columns SonSutun and
-                ' SonSutun + 1. The autofit below then reaches the key's last column.
-                SonSutun = SonSutun + 1
+                ' SonSutun moves two columns right, past the rezerve5 column, so the key uses
+                ' columns SonSutun and SonSutun + 1. The autofit below then reaches the key's
+                ' last column.
+                SonSutun = SonSutun + 2
 
                 xSheet.Range(xSheet.Cells(2, SonSutun), xSheet.Cells(2, SonSutun + 1)).Merge
                 xSheet.Cells(2, SonSutun).Value = DilKarsiligi(196)

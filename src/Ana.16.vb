@@ -68,6 +68,7 @@ Partial Friend Class Ana
         Ayar_Tablo = SinavDb.OpenRecordset("select * from oss" & SinavNo)
         If IsNothing(Ayar_Tablo) Then
             MsgBox(DilKarsiligi(170))
+            SinavDb.Close()
             Exit Sub
         End If
         ' The first two characters of the list entry give the layout number. Str plus Trim turn
@@ -228,6 +229,7 @@ Partial Friend Class Ana
                 Next
             Else
                 MsgBox(DilKarsiligi(177))
+                SinavDb.Close()
                 Exit Sub
             End If
             AlanAdi = .Fields("ListeAdi").Value
@@ -244,6 +246,7 @@ Partial Friend Class Ana
         Next
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))
+            SinavDb.Close()
             Exit Sub
         End If
         Err.Clear()
@@ -322,6 +325,7 @@ Partial Friend Class Ana
                                 End If
                             End If
                             Ders_Atla = ""
+                            Sira_No = 0
                         End If
                     Else
                         If Ders_Atla = "" Then
@@ -335,6 +339,7 @@ Partial Friend Class Ana
                             End If
                         End If
                         Ders_Atla = ""
+                        Sira_No = 0
                     End If
                 End If
             Next
@@ -397,6 +402,9 @@ Partial Friend Class Ana
             If UST_AD = "zz" Then
                 UST_AD = ""
             End If
+            If Not AlanVarmi(Ayar_Tablo, dgr) Then dgr = ""
+            If Not AlanVarmi(Ayar_Tablo, Siraya_Gore3) Then Siraya_Gore3 = ""
+            If Not AlanVarmi(Ayar_Tablo, Siraya_Gore4) Then Siraya_Gore4 = ""
             ' Keys are used in order: the second only with the first, the third only with the
             ' second, the fourth only with the third.
             If UST_AD = "" Then

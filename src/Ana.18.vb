@@ -56,7 +56,7 @@ Partial Friend Class Ana
                     If eski_ss <> .Fields("Kitap").Value Then
                         DegistiMi = True
                     End If
-                    If eski_kitap <> .Fields("SozelSayisal").Value Then
+                    If eski_kitap <> IIf(Trim(.Fields("SozelSayisal").Value) = "", "Ders", .Fields("SozelSayisal").Value) Then
                         DegistiMi = True
                     End If
 
@@ -71,7 +71,7 @@ Partial Friend Class Ana
 
                             ' Column R holds the correct answer's percentage. S - 1 is the last
                             ' row written.
-                            KlasorAdi = "R6:R" & Trim(Str(S - 1))
+                            KlasorAdi = "R7:R" & Trim(Str(S - 1))
                             wb.Charts.Add()
                             g.ActiveChart.SetSourceData(Source:=ws.Range(KlasorAdi), PlotBy:=2)
                             If Module1.xAciklama = "" Then
@@ -156,7 +156,7 @@ Partial Friend Class Ana
                     Next
                     ' This maps the correct letter to its count column: "C" gives (67 - 65) * 2 +
                     ' 3 = 7. Characters coded 63 or lower give i ≤ 0 and skip the shading.
-                    i = ((Asc(.Fields("Dogru").Value) - 65) * 2) + 3
+                    i = ((Asc(.Fields("Dogru").Value & " ") - 65) * 2) + 3
                     If i > 0 Then
                         ws.Cells(S, i).Interior.Color = RGB(219, 229, 241)
                         ws.Cells(S, i + 1).Interior.Color = RGB(219, 229, 241)
@@ -170,8 +170,10 @@ Partial Friend Class Ana
                     ' Chr(64 + i) turns column number i into its letter. With i = 7, column 17
                     ' gets "=G7" on row 7 and column 18 gets "=H7", copying the correct answer's
                     ' count and percentage.
-                    ws.Cells(S, 17).Formula = "=" & Chr(64 + i) & Trim(Str(S))
-                    ws.Cells(S, 18).Formula = "=" & Chr(65 + i) & Trim(Str(S))
+                    If i > 0 Then
+                        ws.Cells(S, 17).Formula = "=" & Chr(64 + i) & Trim(Str(S))
+                        ws.Cells(S, 18).Formula = "=" & Chr(65 + i) & Trim(Str(S))
+                    End If
                     ws.Cells(S, 19).Value = .Fields("Zorluk").Value
                     ws.Cells(S, 19).NumberFormat = "0.00"
                     ws.Cells(S, 20).Value = .Fields("Ayirici").Value
@@ -215,6 +217,7 @@ Partial Friend Class Ana
         g = Nothing
         wb = Nothing
         ws = Nothing
+        db.Close()
         db = Nothing
     End Sub
 End Class

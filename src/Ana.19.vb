@@ -98,10 +98,10 @@ Partial Friend Class Ana
                     'Grafik Cizimi
                     If xrow > 0 Then
 
-                        ' The chart runs from header row 6 to the last written row. For 10
+                        ' The chart runs from data row 7 to the last written row. For 10
                         ' questions, data fills rows 7 to 16 and xrow is 17, so the range is
-                        ' R6:R16.
-                        xCell = "R6:R" & Trim(Str(xrow - 1))
+                        ' R7:R16.
+                        xCell = "R7:R" & Trim(Str(xrow - 1))
                         xWB.Charts.Add()
                         sday.ActiveChart.SetSourceData(Source:=xSH.Range(xCell), PlotBy:=2)
 

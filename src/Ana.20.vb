@@ -103,8 +103,8 @@ Partial Friend Class Ana
                         ' charted and saved here.
                         If i1 > 0 Then
                             ' Column R holds the correct option's percentage; the range runs from
-                            ' the header row to the last data row.
-                            SonKolon = "R6:R" & Trim(Str(i1 - 1))
+                            ' the first data row to the last data row.
+                            SonKolon = "R7:R" & Trim(Str(i1 - 1))
                             Ana_Workbook.Charts.Add()
 
                             ' PlotBy 2 is xlColumns.
@@ -204,7 +204,7 @@ Partial Friend Class Ana
 
                     ' Maps the correct-answer letter to its count column; for "C", (67 - 65) * 2 +
                     ' 3 = 7, i.e. column G.
-                    i2 = (Asc(.Fields("Dogru").Value) - 65) * 2 + 3
+                    i2 = (Asc(.Fields("Dogru").Value & " ") - 65) * 2 + 3
                     ' A character before "A", such as a space, gives a column of zero or less, so
                     ' that row gets no highlight.
                     If i2 > 0 Then
@@ -225,8 +225,10 @@ Partial Friend Class Ana
                     ' Column number to letter through Chr(64 + n), so Q and R copy the correct
                     ' option's count and percentage; for "C" they become =G7 and =H7. This only
                     ' yields a letter up to column 26.
-                    Ana_WorkSheet.Cells(i1, 17).Formula = "=" & Chr(64 + i2) & Trim(Str(i1))
-                    Ana_WorkSheet.Cells(i1, 18).Formula = "=" & Chr(65 + i2) & Trim(Str(i1))
+                    If i2 > 0 Then
+                        Ana_WorkSheet.Cells(i1, 17).Formula = "=" & Chr(64 + i2) & Trim(Str(i1))
+                        Ana_WorkSheet.Cells(i1, 18).Formula = "=" & Chr(65 + i2) & Trim(Str(i1))
+                    End If
                     Ana_WorkSheet.Cells(i1, 19).Value = .Fields("Zorluk").Value
                     Ana_WorkSheet.Cells(i1, 19).NumberFormat = "0.00"
                     Ana_WorkSheet.Cells(i1, 20).Value = .Fields("Ayirici").Value

@@ -14,6 +14,7 @@ Partial Friend Class Ana
         Dim db As Recordset
         Dim gun_adi, KlasorAdi As String
         Dim Satir As Long
+        Dim xHata As String = ""
         db = dbsOss.OpenRecordset("Frekans") ' Change Query Name here
         db.Index = "Kitap"
         If IsNothing(db) Then
@@ -83,8 +84,10 @@ Partial Friend Class Ana
                             KlasorAdi = My.Application.Info.DirectoryPath & "\" & KlasorAdi & "\" & KlasorAdi & eski_kitap & eski_ss & ".xlsx"
                             ' With alerts off, SaveAs overwrites an existing file of the same name
                             ' without asking.
+                            Err.Clear()
                             g.DisplayAlerts = False
                             ws.SaveAs(KlasorAdi)
+                            If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
                             wb.Close()
 
                         End If
@@ -202,8 +205,10 @@ Partial Friend Class Ana
         ' The path is the folder name, then a file named with that folder name plus eski_kitap and
         ' eski_ss.
         KlasorAdi = My.Application.Info.DirectoryPath & "\" & KlasorAdi & "\" & KlasorAdi & eski_kitap & eski_ss & ".xlsx"
+        Err.Clear()
         g.DisplayAlerts = False
         ws.SaveAs(KlasorAdi)
+        If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
         wb.Close()
 
         If Module1.xAciklama = "" Then
@@ -212,7 +217,12 @@ Partial Friend Class Ana
             KlasorAdi = Module1.xAciklama
         End If
         KlasorAdi = My.Application.Info.DirectoryPath & "\" & KlasorAdi
-        MsgBox(Module1.DilKarsiligi(179) & " " & KlasorAdi)
+        If xHata <> "" Then
+            MsgBox(xHata, MsgBoxStyle.OkOnly)
+        Else
+            MsgBox(Module1.DilKarsiligi(179) & " " & KlasorAdi)
+        End If
+        g.Quit()
         r = Nothing
         g = Nothing
         wb = Nothing

@@ -27,6 +27,7 @@ Partial Friend Class Ana
         Dim xSoz_Say As String
 
         Dim xCell As String
+        Dim xHata As String = ""
 
         ' Index is set right after opening, so the table is read in Kitap order and each booklet's
         ' rows come together.
@@ -85,7 +86,7 @@ Partial Friend Class Ana
                     xOK = True
                 End If
 
-                If xSoz_Say <> .Fields("SozelSayisal").Value Then
+                If xSoz_Say <> IIf(Trim(.Fields("SozelSayisal").Value) = "", "Ders", .Fields("SozelSayisal").Value) Then
                     xOK = True
                 End If
 
@@ -118,8 +119,10 @@ Partial Friend Class Ana
 
                         ' With alerts off, SaveAs overwrites an existing file of the same name
                         ' without asking.
+                        Err.Clear()
                         sday.DisplayAlerts = False
                         xSH.SaveAs(xCell)
+                        If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
                         xWB.Close()
                     End If
 
@@ -213,6 +216,7 @@ Partial Friend Class Ana
 
                 ' The first letter of the correct answer maps to its count column. "C" gives
                 ' (67-65)*2+3 = 7, column G.
+                xSoz_SayTamami = 0
                 xSoz_SayTamami = ((Asc(.Fields("Dogru").Value) - 65) * 2) + 3
 
                 ' A character code below 64 gives zero or less, and the shading is skipped.
@@ -232,8 +236,10 @@ Partial Friend Class Ana
 
                 ' Columns Q:R repeat the correct option's count and percent. For "C" these are =G
                 ' and =H of the same row.
-                xSH.Cells(xrow, 17).Formula = "=" & Chr(64 + xSoz_SayTamami) & Trim(Str(xrow))
-                xSH.Cells(xrow, 18).Formula = "=" & Chr(65 + xSoz_SayTamami) & Trim(Str(xrow))
+                If xSoz_SayTamami > 0 Then
+                    xSH.Cells(xrow, 17).Formula = "=" & Chr(64 + xSoz_SayTamami) & Trim(Str(xrow))
+                    xSH.Cells(xrow, 18).Formula = "=" & Chr(65 + xSoz_SayTamami) & Trim(Str(xrow))
+                End If
 
 
                 xSH.Cells(xrow, 19).Value = .Fields("Zorluk").Value
@@ -266,8 +272,10 @@ Surekle:
         End If
         xCell = My.Application.Info.DirectoryPath & "\" & xCell & "\" & xCell & xSoz_Say & xKitap & ".xlsx"
 
+        Err.Clear()
         sday.DisplayAlerts = False
         xSH.SaveAs(xCell)
+        If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
         xWB.Close()
 
 
@@ -278,8 +286,18 @@ Surekle:
         End If
         xCell = My.Application.Info.DirectoryPath & "\" & xCell
 
-        MsgBox(DilKarsiligi(179) & " " & xCell, MsgBoxStyle.OkOnly)
+        If xHata <> "" Then
+            MsgBox(xHata, MsgBoxStyle.OkOnly)
+        Else
+            MsgBox(DilKarsiligi(179) & " " & xCell, MsgBoxStyle.OkOnly)
+        End If
 
+
+        dbsRST.Close()
+        sday.Quit()
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(xSH)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(xWB)
+        System.Runtime.InteropServices.Marshal.FinalReleaseComObject(sday)
 
         xGrafik = Nothing
         sday = Nothing

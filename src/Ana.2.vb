@@ -106,7 +106,7 @@ Partial Friend Class Ana
             ' SinavTipNo was cleared at the start, so a row is found only if a call above set it
             ' again.
             .Seek("=", SinavTipNo)
-            If .NoMatch Then Exit Sub
+            If .NoMatch Then .Close() : Exit Sub
             ' Coklumu keeps its earlier value when there is no match, the field is null, or it is
             ' not above zero.
             If Not IsDBNull(.Fields("Alan30U").Value) Then
@@ -115,6 +115,7 @@ Partial Friend Class Ana
                 End If
             End If
         End With
+        rsKoc.Close()
 
     End Sub
 
@@ -159,13 +160,16 @@ Partial Friend Class Ana
         dbsOss.Close()
         dbsOss = Nothing
 
+        Err.Clear()
         AccessDatabaseEngine.CompactDatabase(SinavDosyaAdi, "yedek.accdb", ";LANGID=0x041F;CP=1254;COUNTRY=0")
 
         ' The three renames swap the files: the compacted copy takes the exam file's name and the
         ' uncompacted original is kept as yedek.accdb.
-        Rename("yedek.accdb", "kemo.accdb")
-        Rename(SinavDosyaAdi, "yedek.accdb")
-        Rename("kemo.accdb", SinavDosyaAdi)
+        If Err.Number = 0 Then
+            Rename("yedek.accdb", "kemo.accdb")
+            Rename(SinavDosyaAdi, "yedek.accdb")
+            Rename("kemo.accdb", SinavDosyaAdi)
+        End If
 
         ' The same four recordsets are reopened on the compacted file so later code finds them as
         ' before.
@@ -244,6 +248,7 @@ Partial Friend Class Ana
                 End If
             Next xss
         End With
+        rsSef.Close()
 
         staLabel.Text = DilKarsiligi(162)
         staLabel.Refresh()

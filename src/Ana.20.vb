@@ -96,7 +96,7 @@ Partial Friend Class Ana
                     ' booklet or subject differs from the previous row, so the grouping relies on
                     ' equal keys coming together.
                     If ilk_kitap <> .Fields("Kitap").Value Then yeni = True
-                    If ilk_sube <> .Fields("SozelSayisal").Value Then yeni = True
+                    If ilk_sube <> .Fields("SozelSayisal").Value AndAlso Not (ilk_sube = "Ders" AndAlso Trim(.Fields("SozelSayisal").Value) = "") Then yeni = True
                     If yeni Then
                         Ana_WorkSheet.columns("A:Z").entirecolumn.autofit()
                         ' i1 is still 0 before the first group, so only an already filled sheet is
@@ -275,6 +275,7 @@ Partial Friend Class Ana
         Ana_Excel = Nothing
         Ana_Workbook = Nothing
         Ana_WorkSheet = Nothing
+        rs.Close()
         rs = Nothing
 
     End Sub

@@ -162,7 +162,7 @@ Partial Friend Class Ana
 
 		For i = 1 To 255
 			For k = 1 To ToplamDersSay
-				If i > Dersimiz(2, k) Then Exit For
+				If i > Dersimiz(2, k) Then Continue For
 				xlSheet.Cells(xSatir, 1).Value = i.ToString
 				For m = 1 To KategoriSayisi
 					Harf = Mid(Renk(m, k), i, 1)

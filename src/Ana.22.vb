@@ -62,6 +62,7 @@ Partial Friend Class Ana
         If Len(Secilen_Alan) = 1 Then Secilen_Alan = "0" & Secilen_Alan
         Secilen_Alan = "Alan" & Secilen_Alan
 
+        Err.Clear()
         db1 = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
 
         ' Sorting by the chosen field is required: groups are detected when the value changes
@@ -70,6 +71,7 @@ Partial Friend Class Ana
 
         If IsNothing(rs1) Then
             MsgBox(DilKarsiligi(170))
+            db1.Close()
             Exit Sub
         End If
 
@@ -86,10 +88,10 @@ Partial Friend Class Ana
         Next i
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))
+            db1.Close()
             Exit Sub
         End If
 
-        Err.Clear()
         If Err.Number > 0 Then
             MsgBox(DilKarsiligi(170))
         Else
@@ -173,7 +175,7 @@ Partial Friend Class Ana
                                 SoruNo = ("DersPuan" & Trim(Str(i)))
                                 ' Only positive scores enter a subject's sum and its count, so
                                 ' blank or zero scores do not lower the average.
-                                If (.Fields.Item(SoruNo).Value > 0) Then
+                                If Not IsDBNull(.Fields.Item(SoruNo).Value) AndAlso (.Fields.Item(SoruNo).Value > 0) Then
                                     DersPuanlari(i) = DersPuanlari(i) + (.Fields.Item(SoruNo).Value)
                                     ToplamDersi_SoruSayisi(i) = ToplamDersi_SoruSayisi(i) + 1
                                 End If
@@ -215,8 +217,12 @@ Partial Friend Class Ana
                             ' become the starting sums.
                             For i = 1 To ToplamDersSay
                                 SoruNo = ("DersPuan" & Trim(Str(i)))
-                                DersPuanlari(i) = .Fields.Item(SoruNo).Value
-                                ToplamDersi_SoruSayisi(i) = 1
+                                DersPuanlari(i) = 0
+                                ToplamDersi_SoruSayisi(i) = 0
+                                If Not IsDBNull(.Fields.Item(SoruNo).Value) AndAlso (.Fields.Item(SoruNo).Value > 0) Then
+                                    DersPuanlari(i) = .Fields.Item(SoruNo).Value
+                                    ToplamDersi_SoruSayisi(i) = 1
+                                End If
                             Next i
                             sutunNo = 1
 
@@ -243,9 +249,9 @@ Partial Friend Class Ana
                     SecilenAlan.Cells(satirNo, 3).Value = sutunNo
 
                     For i = 1 To ToplamDersSay
-                        ' A group with sutunNo 0 gets 0 instead of a division by zero.
-                        If sutunNo > 0 Then
-                            DersPuanlari(i) = DersPuanlari(i) / sutunNo
+                        ' A subject with no positive score gets 0 instead of a division by zero.
+                        If ToplamDersi_SoruSayisi(i) > 0 Then
+                            DersPuanlari(i) = DersPuanlari(i) / ToplamDersi_SoruSayisi(i)
                         Else
                             DersPuanlari(i) = 0
                         End If

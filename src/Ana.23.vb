@@ -31,6 +31,7 @@ Partial Friend Class Ana
                 Next I
             End If
         End With
+        rsset.Close()
 
 
     End Sub

@@ -57,6 +57,7 @@ Partial Friend Class Ana
 
         If IsNothing(Rs_oss) = True Then
             MsgBox(DilKarsiligi(170))
+            DB.Close()
             Exit Sub
         End If
 
@@ -71,6 +72,7 @@ Partial Friend Class Ana
         With RS
             If .EOF And .BOF Then
                 MsgBox(DilKarsiligi(177))
+                DB.Close()
                 Exit Sub
             Else
                 .MoveFirst()

@@ -220,6 +220,7 @@ Partial Friend Class Ana
 
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))
+            DB.Close()
             Exit Sub
         End If
 
@@ -467,7 +468,7 @@ Partial Friend Class Ana
                             ABC = ""
                             ABC = .Fields("Alan05").Value
                             ' Removes one leading zero only, so "09A" prints as "9A".
-                            If Mid(ABC, 1, 1) = 0 Then ABC = Mid(ABC, 2)
+                            If Mid(ABC, 1, 1) = "0" Then ABC = Mid(ABC, 2)
                             oShe.Cells(zz, 2).Value = ABC
                         End If
                         oShe.Cells(zz, 2).Font.Size = 12

@@ -45,6 +45,7 @@ Partial Friend Class Ana
         ' the oss table for SinavNo could not be opened.
         If IsNothing(rs2) = True Then
             MsgBox(DilKarsiligi(170))  ''Sonuç tablosu yok.
+            ds.Close()
             Exit Sub
         End If
 
@@ -201,6 +202,7 @@ Partial Friend Class Ana
                 Next i
             Else
                 MsgBox(DilKarsiligi(177)) ''Sınav Sonucu Bulunamadı.
+                ds.Close()
                 Exit Sub
             End If
             DersAdi = .Fields("ListeAdi").Value
@@ -217,6 +219,7 @@ Partial Friend Class Ana
 
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178)) ''Önce Sınav Seçmelisiniz.
+            ds.Close()
             Exit Sub
         End If
 
@@ -433,7 +436,7 @@ Atla4:
                         If Not System.DBNull.Value.Equals(.Fields("Alan05").Value) Then
                             Yer4 = "" : Yer4 = .Fields("Alan05").Value
                             ' Removes one leading zero only: "05" gives "5" and "005" gives "05".
-                            If Mid(Yer4, 1, 1) = 0 Then
+                            If Mid(Yer4, 1, 1) = "0" Then
                                 Yer4 = Mid(Yer4, 2)
                             End If
                             sheet.Cells(Satir, 2).Value = Yer4

@@ -86,6 +86,7 @@ Partial Class Ana
 
         If IsNothing(Kay_Dib1) Then
             MsgBox(DilKarsiligi(170))  'Sınav dosyası açılamıyor.
+            veritabani.Close()
             Exit Sub
         End If
 
@@ -101,6 +102,7 @@ Partial Class Ana
 
             If .EOF And .BOF Then
                 MsgBox(DilKarsiligi(177))
+                veritabani.Close()
                 Exit Sub
             Else
                 .MoveFirst()
@@ -291,6 +293,7 @@ Partial Class Ana
 
         If SinavNo = "" Then
             MsgBox(DilKarsiligi(178))  ' Veri kaydı yok.
+            veritabani.Close()
             Exit Sub
         End If
 
@@ -388,6 +391,7 @@ Partial Class Ana
                             End If
                         End If
                         Derslerin_Baslama_SutunNo = ""
+                        Sira = 0
 
                     End If
 
@@ -407,6 +411,7 @@ Partial Class Ana
                     End If
 
                     Derslerin_Baslama_SutunNo = ""
+                    Sira = 0
 
                 End If
                 '*******************************************************************
@@ -429,10 +434,10 @@ Partial Class Ana
 
         End If
 
-        Adi_Dosya_Tarihli = Format(Now, "yyyyMMddhhmmss")
+        Adi_Dosya_Tarihli = Format(Now, "yyyyMMddHHmmss")
         If xAciklama = "" Then
         Else
-            Adi_Dosya_Tarihli = xAciklama & " " & Format(Now, "yyyyMMddhhmmss")
+            Adi_Dosya_Tarihli = xAciklama & " " & Format(Now, "yyyyMMddHHmmss")
         End If
         ' The file is saved next to the executable and named by a timestamp, with xAciklama and a
         ' space in front when xAciklama is set.
@@ -442,6 +447,7 @@ Partial Class Ana
         xExcel.DisplayAlerts = False
         xWorkSheets.SaveAs(Adi_Dosya_Tarihli)
         xWorkBooks.Close()
+        xExcel.Quit()
 
         xx = Nothing
         xExcel = Nothing
@@ -553,7 +559,7 @@ Partial Class Ana
         KayitSayisi = 0
         ' The workbook saved above is reopened through DAO's Excel driver, so it must already be
         ' saved and closed. Rows are then appended to the first sheet as records.
-        dbs = AccessDatabaseEngine.OpenDatabase(Adi_Dosya_Tarihli, False, 0, "Excel 5.0;")
+        dbs = AccessDatabaseEngine.OpenDatabase(Adi_Dosya_Tarihli, False, 0, "Excel 12.0 Xml;")
         Kay_Dib5 = dbs.OpenRecordset(dbs.TableDefs(0).Name)
 
         With Kay_Dib1

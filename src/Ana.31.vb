@@ -15,6 +15,7 @@ Partial Friend Class Ana
         VeriBulundu = False
         Dim db As Microsoft.Office.Interop.Access.Dao.Database = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
         Dim rcs As DAO.Recordset
+        Try
 
         ' Linear scan by name. Both sides are trimmed, so stray spaces in a stored name do not
         ' hide a match.
@@ -55,13 +56,17 @@ Partial Friend Class Ana
             End If
         Next
         If VeriBulundu Then
-            ' This branch works through dbsOss, not through the db opened above, so it changes
-            ' whatever database dbsOss refers to.
-            tdf = dbsOss.TableDefs("Ogrenciler")
+            ' This branch works through the db opened above and adds Sec_Grup only when the
+            ' table does not have it yet.
+            tdf = db.TableDefs("Ogrenciler")
             With tdf
-                .Fields.Append(.CreateField("Sec_Grup", DAO.DataTypeEnum.dbText, 255))
+                Dim GrupVar As Boolean = False
+                For i = 0 To .Fields.Count - 1
+                    If String.Equals(.Fields(i).Name, "Sec_Grup", StringComparison.OrdinalIgnoreCase) Then GrupVar = True
+                Next
+                If Not GrupVar Then .Fields.Append(.CreateField("Sec_Grup", DAO.DataTypeEnum.dbText, 255))
             End With
-            dbsOss.TableDefs.Refresh()
+            db.TableDefs.Refresh()
         Else
             tdf = db.CreateTableDef("Ogrenciler")
             With tdf
@@ -458,11 +463,14 @@ Partial Friend Class Ana
                 Next
             End If
         End With
-        rcs = Nothing
-        ' The database opened at the start is closed here. The recordset is only released by
-        ' setting it to Nothing.
-        db.Close()
-        db = Nothing
+        Finally
+            ' The recordset and the database opened at the start are closed here, also when an
+            ' error occurs.
+            If rcs IsNot Nothing Then rcs.Close()
+            rcs = Nothing
+            db.Close()
+            db = Nothing
+        End Try
     End Sub
 #End Region
 

@@ -22,7 +22,7 @@ Partial Friend Class Ana
         ' Slots are filled by row position in Sec_No order, not by the Sec_No value. A gap or
         ' duplicate in Sec_No shifts every later label by one slot.
         le = 1
-        dbsOss = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        If dbsOss Is Nothing Then dbsOss = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
         'Diller tablosu Sec_No dan alınıyor.islem yapılıyor.
         rsDiller = dbsOss.OpenRecordset("Select * from Diller where Sec_Kod='" & Replace(KullanilanDil, "'", "''") & "' order by Sec_No")
         With rsDiller
@@ -159,10 +159,11 @@ Partial Friend Class Ana
         dbsOss = Nothing
         ' The combo text is used as a prefix for the period file name. An empty text gives plain
         ' "sinav.accdb".
+        Dim eskiDosyaAdi As String = SinavDosyaAdi
         SinavDosyaAdi = ComboBox9.Text & "sinav.accdb"
         If Dir(SinavDosyaAdi) = "" Then
             ' Yes creates the new period from the blank template. No copies the current
-            ' sinav.accdb as the new period. Cancel leaves the file as it is.
+            ' sinav.accdb as the new period. Cancel keeps the period that was open before.
             ll1 = MsgBox("Dönem bulunamadı. Yenisi yapılsın mı?" & CarR & "EVET - > Yenisi yapılsın" & CarR & "HAYIR - > sinav.accdb seçtiğim sezon olsun", MsgBoxStyle.YesNoCancel)
             If ll1 = MsgBoxResult.Yes Then
                 If Dir("sinavbos.accdb") = "" Then
@@ -189,6 +190,7 @@ Partial Friend Class Ana
                 staLabel.Refresh()
             End If
             If ll1 = MsgBoxResult.Cancel Then
+                SinavDosyaAdi = eskiDosyaAdi
                 staLabel.Text = DilKarsiligi(133)
                 staLabel.Refresh()
             End If
@@ -218,7 +220,7 @@ Partial Friend Class Ana
     Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
         On Error Resume Next
         menuIptal()
-        dbsOss = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        If dbsOss Is Nothing Then dbsOss = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
         ' The combined table is dropped and rebuilt on every run. If it does not exist yet, the
         ' error is ignored.
         dbsOss.TableDefs.Delete("OSSGENEL")
@@ -275,6 +277,7 @@ Partial Friend Class Ana
         End With
         ' rsSabit goes back to the whole sabit table, replacing the sorted query used for the
         ' merge.
+        rsSabit.Close()
         rsSabit = dbsOss.OpenRecordset("sabit")
         menuGel()
         TumSinav()

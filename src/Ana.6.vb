@@ -65,6 +65,7 @@ Partial Friend Class Ana
         End With
         ' The date-sorted query is only used to fill the lists; rsSabit is then reopened on the
         ' sabit table itself.
+        rsSabit.Close()
         rsSabit = dbsOss.OpenRecordset("sabit")
         ComboBox5.SelectedIndex = 0
         ComboBox6.SelectedIndex = 0
@@ -155,6 +156,8 @@ Partial Friend Class Ana
                 Next
             End If
         End With
+        Kod_001.Close()
+        Kod_003.Close()
 
         ' ABS sorts Sec_Kod by its numeric value.
         recKarneListe = dbsOss.OpenRecordset("select * from [Kod_002] order by ABS(Sec_Kod) ASC")
@@ -184,6 +187,7 @@ Partial Friend Class Ana
         ' entry.
         List3_SelectedIndexChanged(Me, eventArgs)
 
+        recKarneListe.Close()
         recKarneListe = Nothing
         RadioButton1.Checked = True 'Eklendi
         Frame3.Location = New System.Drawing.Point(4, 68) 'Eklendi

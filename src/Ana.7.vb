@@ -345,6 +345,8 @@ Cooklum:
             Next
 
             If eklentiadi <> 0 Then
+                rsEcevap.Close()
+                rsOCob.Close()
                 MsgBox(DilKarsiligi(160))
                 GoTo seKWXz
             End If
@@ -390,19 +392,19 @@ Cooklum:
                     End With
                     YuzdeSayac = YuzdeSayac + 1
                     ilerleme()
-                    Kitapcigi = .Fields("Kitapcik").Value
+                    If IsDBNull(.Fields("Kitapcik").Value) Then Kitapcigi = "" Else Kitapcigi = .Fields("Kitapcik").Value
                     ' In multi-block mode, or when booklets are to be ignored, every sheet is
                     ' scored as booklet A.
                     If Coklumu > 0 Then Kitapcigi = "A"
                     If KitapcikDikkateAlinmasin Then Kitapcigi = "A" 'İSTENİRSE KETAPÇIK DİKKATE ALINMAZ.
                     eKitapcik = Kitapcigi
-                    CevapSekli = .Fields("ALAN01").Value
+                    If IsDBNull(.Fields("ALAN01").Value) Then CevapSekli = "" Else CevapSekli = .Fields("ALAN01").Value
                     Bulunamayan = "Bulunamayan => " & CevapSekli & CarR
                     Yeniden = 1
                     ' A booklet value found inside "ABCDEFGH" is scored against that booklet only.
                     ' Any other value, such as "*", is scored against all eight booklets and the
                     ' best fit is kept.
-                    If InStr("ABCDEFGH", UCase(Kitapcigi)) > 0 Then
+                    If Kitapcigi <> "" AndAlso InStr("ABCDEFGH", UCase(Kitapcigi)) > 0 Then
                         HerKitapAyri = False
                     Else
                         'kitapcik varsa
@@ -430,7 +432,7 @@ Cooklum:
 
                         For xxx As Integer = 1 To 12
                             Dim kym As Integer
-                            kym = Asc(Kitapcigi) - 64
+                            kym = Asc(UCase(Kitapcigi)) - 64
                             ' A booklet letter outside A–H uses booklet A's key.
                             If kym > 8 Or kym < 1 Then kym = 1
                             gelen(xxx) = tcv(0, xxx, kym)
@@ -487,7 +489,10 @@ Cooklum:
                                             End If
                                         End With
                                     Else
-                                        gelen(xxx) = tcv(nk, xxx, kym)
+                                        Dim vk As Integer = 0
+                                        If kab1 <> "" Then vk = Asc(kab1) - If(Asc(kab1) < 58, 47, 64)
+                                        If vk < 0 Then vk = 0
+                                        gelen(xxx) = tcv(vk, xxx, kym)
                                         ' If that variant has no key loaded, the element is still
                                         ' Nothing, so the default variant 0 key is used instead.
                                         If gelen(xxx) Is Nothing Then gelen(xxx) = tcv(0, xxx, kym)
@@ -531,7 +536,7 @@ Cooklum:
                                 ElseIf Mid(gelen(ss), xxx, 1) = "X" Then
                                     gercekler(ss) = gercekler(ss) + 1
                                     Ogrcev(ss) = Ogrcev(ss) & Mid(.Fields(sayfaadi).Value, xxx, 1)
-                                    If AyriAyri Then dogrular(ss) = dogrular(ss) + puanTablosu(xxx, ss, Asc(Kitapcigi) - 64)
+                                    If AyriAyri Then dogrular(ss) = dogrular(ss) + puanTablosu(xxx, ss, Asc(UCase(Kitapcigi)) - 64)
                                 ElseIf Mid(gelen(ss), xxx, 1) = " " Or Mid(gelen(ss), xxx, 1) = "" Then
                                     Ogrcev(ss) = Ogrcev(ss) & LCase(Mid(.Fields(sayfaadi).Value, xxx, 1))
                                 Else
@@ -542,11 +547,13 @@ Cooklum:
                                         Select Case DogruBul(Mid(gelen(ss), xxx, 1), Mid(.Fields(sayfaadi).Value, xxx, 1))
                                             Case 0
                                                 MsgBox(DilKarsiligi(159) & " " & CStr(ss) & " - " & CStr(xxx) & CarR & DilKarsiligi(160))
+                                                rsEcevap.Close()
+                                                rsOCob.Close()
                                                 GoTo seKWXz
                                             Case 1
                                                 gercekler(ss) = gercekler(ss) + 1
                                                 Ogrcev(ss) = Ogrcev(ss) & Mid(.Fields(sayfaadi).Value, xxx, 1)
-                                                If AyriAyri Then dogrular(ss) = dogrular(ss) + puanTablosu(xxx, ss, Asc(Kitapcigi) - 64)
+                                                If AyriAyri Then dogrular(ss) = dogrular(ss) + puanTablosu(xxx, ss, Asc(UCase(Kitapcigi)) - 64)
                                             Case 2
                                                 yanlislar(ss) = yanlislar(ss) + 1
                                                 Ogrcev(ss) = Ogrcev(ss) & LCase(Mid(.Fields(sayfaadi).Value, xxx, 1))
@@ -655,7 +662,7 @@ Cooklum:
                         ' whose key equals the net rounded half up. If no row matches, the
                         ' computed points stay.
                         If CevrimKullanilsin Then
-                            For zx As Integer = 1 To 300
+                            For zx As Integer = 0 To 300
                                 If Int(netler(ss) + 0.5) = puant(zx, 0) Then
                                     dogrular(ss) = puant(zx, 1)
                                     Exit For
@@ -698,6 +705,8 @@ Cooklum:
 
             End With
 
+            rsEcevap.Close()
+            rsOCob.Close()
             staLabel.Text = DilKarsiligi(168)
             staLabel.Refresh()
         End If

@@ -25,6 +25,7 @@ Partial Friend Class Ana
         Dim DersPuan(12), DersNet(12), DersDogru(12), DersYanlis(12) As Single
         Dim OgrCevap(12), DogruCevap(12) As String
         Dim DogruYanlis, Sayac, DersNo, KitapNo As Integer
+        Dim OncekiSoru As Integer
         Dim Bulunamayan, Kitapcik, EKitapcik As String
         Dim Durum As Integer
         Dim Aciklama As String
@@ -220,17 +221,16 @@ Partial Friend Class Ana
                                         Durum = 1
                                     End If
                                 End With
+                                Kitapcik = ""
                                 Kitapcik = .Fields("Kitapcik").Value
                                 EKitapcik = Kitapcik
                                 AlanBir = .Fields("ALAN01").Value
                                 Bulunamayan = "Bulunamayan => " & AlanBir & CarR
                                 KitapSayisi = 1
                                 ' A single booklet letter A to H means only that booklet is
-                                ' checked. InStr returns 1 for an empty string, so an empty
-                                ' booklet value also takes this path, with an empty suffix. A
-                                ' value such as a space fails the test, and all eight booklets
-                                ' A to H are tried.
-                                If InStr("ABCDEFGH", UCase(Kitapcik)) > 0 Then
+                                ' checked. An empty booklet value, or a value such as a space,
+                                ' fails the test, and all eight booklets A to H are tried.
+                                If Kitapcik <> "" AndAlso InStr("ABCDEFGH", UCase(Kitapcik)) > 0 Then
                                     HerKitapAyri = False
                                 Else
                                     HerKitapAyri = True
@@ -277,6 +277,7 @@ Partial Friend Class Ana
                                         DersPuan(Sayac) = 0
                                         OgrCevap(Sayac) = ""
                                     Next
+                                    OncekiSoru = 0
                                     For DersNo = 1 To db
                                         For Sayac = 1 To Dersimiz(2, DersNo)
                                             AlanAdi = "CEVAP" & Trim(Str(DersNo))
@@ -290,10 +291,10 @@ Partial Friend Class Ana
                                                 DersDogru(DersNo) = DersDogru(DersNo) + 1
                                                 OgrCevap(DersNo) = OgrCevap(DersNo) & Mid(.Fields(AlanAdi).Value, Sayac, 1)
                                                 If AyriAyri Then
-                                                    ' The point lookup uses the question's position
-                                                    ' within its subject together with the booklet
+                                                    ' The point lookup uses the question's number
+                                                    ' within the exam together with the booklet
                                                     ' number taken from the letter (A = 1).
-                                                    DersPuan(DersNo) = DersPuan(DersNo) + PuanTablosu(Sayac, Asc(Kitapcik) - 64)
+                                                    DersPuan(DersNo) = DersPuan(DersNo) + PuanTablosu(OncekiSoru + Sayac, Asc(UCase(Kitapcik)) - 64)
                                                 End If
                                             ElseIf Mid(DogruCevap(DersNo), Sayac, 1) <> " " Then
                                                 If Trim(Mid(.Fields(AlanAdi).Value, Sayac, 1)) <> "" Then
@@ -312,7 +313,7 @@ Partial Friend Class Ana
                                                             ' tells which answers scored.
                                                             OgrCevap(DersNo) = OgrCevap(DersNo) & Mid(.Fields(AlanAdi).Value, Sayac, 1)
                                                             If AyriAyri Then
-                                                                DersPuan(DersNo) = DersPuan(DersNo) + PuanTablosu(Sayac, Asc(Kitapcik) - 64)
+                                                                DersPuan(DersNo) = DersPuan(DersNo) + PuanTablosu(OncekiSoru + Sayac, Asc(UCase(Kitapcik)) - 64)
                                                             End If
                                                         Case 2
                                                             DersYanlis(DersNo) = DersYanlis(DersNo) + 1
@@ -325,6 +326,7 @@ Partial Friend Class Ana
                                                 OgrCevap(DersNo) = OgrCevap(DersNo) & LCase(Mid(.Fields(AlanAdi).Value, Sayac, 1))
                                             End If
                                         Next
+                                        OncekiSoru = OncekiSoru + Dersimiz(2, DersNo)
                                     Next
                                     ToplamDogru = 0
                                     EnIyiToplamDogru = 0
@@ -338,9 +340,10 @@ Partial Friend Class Ana
                                     Next
                                     ' When a booklet gives no right answers the strict test
                                     ' below can never pass. This branch still fills the best
-                                    ' slot from a booklet that has wrong answers. A later such
-                                    ' booklet overwrites an earlier one.
-                                    If ToplamDogru = 0 And ToplamYanlis > 0 Then
+                                    ' slot from a booklet that has wrong answers, while no
+                                    ' booklet so far has right answers. A later such booklet
+                                    ' overwrites an earlier one.
+                                    If ToplamDogru = 0 And ToplamYanlis > 0 And EnIyiToplamDogru = 0 Then
                                         For Sayac = 1 To db
                                             EnIyiDogruCevap(Sayac) = DogruCevap(Sayac)
                                             EnIyiDogru(Sayac) = DersDogru(Sayac)

@@ -16,6 +16,7 @@ Partial Friend Class Ana
 
 		menuIptal()
 
+		On Error GoTo ListeHata
 		rsSabit = dbsOss.OpenRecordset("select * from sabit order by TARIH DESC")
 		Dim s As String
 		List4.Items.Clear()
@@ -63,6 +64,9 @@ Partial Friend Class Ana
 				Loop
 			End If
 		End With
+ListeSonu:
+		On Error Resume Next
+		rsSabit.Close()
 
 		' After listing, rsSabit is left on the whole sabit table, not on the sorted query.
 		rsSabit = dbsOss.OpenRecordset("sabit")
@@ -71,7 +75,11 @@ Partial Friend Class Ana
 		Frame1.Visible = True
 
 		menuGel()
+		Exit Sub
 
+ListeHata:
+		MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+		Resume ListeSonu
 	End Sub
 
 	Private Sub Toolbar1_ButtonClick(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles _Toolbar1_Button4.Click, _Toolbar1_Button5.Click, _Toolbar1_Button6.Click, _Toolbar1_Button7.Click, _Toolbar1_Button8.Click, _Toolbar1_Button9.Click, _Toolbar1_Button10.Click, _Toolbar1_Button11.Click, _Toolbar1_Button12.Click, _Toolbar1_Button13.Click, _Toolbar1_Button16.Click, _Toolbar1_Button17.Click, _Toolbar1_Button18.Click, _Toolbar1_Button19.Click, _Toolbar1_Button3.Click

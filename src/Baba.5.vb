@@ -84,7 +84,6 @@ Partial Public Class Baba
             SelectMenu(btnOptik)
             lblTitle.Text = D(15, "Liste")
             lblSubtitle.Text = String.Empty
-            SelectMenu(btnOrnek)
             AddHandler child.FormClosed, AddressOf EmbeddedChild_FormClosed
             child.Show()
         Catch ex As Exception

@@ -296,7 +296,7 @@ Friend Class GenSabit
             Me.RadioButton2.Checked = False
         End If
 
-        OzelListe10 = Me.RadioButton2.Checked
+        OzelListe10 = Me.RadioButton1.Checked
         '********************
         t = LineInput(2)
         If Err.Number <> 0 Then

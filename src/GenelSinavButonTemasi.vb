@@ -60,7 +60,10 @@ Public NotInheritable Class GenelSinavButonTemasi
         ' A container is reordered only once it succeeds. Containers that fail stay out of the set
         ' and are retried on later idle passes.
         If Not ordered.Contains(root) Then
-            If NormalizeOrder(root) Then ordered.Add(root)
+            If NormalizeOrder(root) Then
+                ordered.Add(root)
+                AddHandler root.Disposed, AddressOf OnControlDisposed
+            End If
         End If
     End Sub
 
@@ -118,11 +121,12 @@ Public NotInheritable Class GenelSinavButonTemasi
 
         btn.Cursor = Cursors.Hand
         ' Only the minimum height is forced; the existing minimum width is kept.
+        Dim originalBottom = btn.Bottom
+        Dim originalHeight = btn.Height
         btn.MinimumSize = New Size(btn.MinimumSize.Width, StandardHeight)
 
         ' Yüksekliği standartlara göre eşitle. Alta sabitli butonların alt kenarı korunur.
-        If btn.Dock = DockStyle.None AndAlso btn.Height <> StandardHeight Then
-            Dim originalBottom = btn.Bottom
+        If btn.Dock = DockStyle.None AndAlso originalHeight <> StandardHeight Then
             btn.Height = StandardHeight
 
             If btn.Anchor = (AnchorStyles.Bottom Or AnchorStyles.Right) OrElse
@@ -143,7 +147,10 @@ Public NotInheritable Class GenelSinavButonTemasi
         If btn.Text.Trim() = "X" OrElse btn.Text.Trim() = "×" OrElse IsSidebarExit(btn) Then Return
         ' The first font seen is cached, so later fits start from the original size and can grow
         ' back when the button widens.
-        If Not originalFonts.ContainsKey(btn) Then originalFonts(btn) = btn.Font
+        If Not originalFonts.ContainsKey(btn) Then
+            originalFonts(btn) = btn.Font
+            AddHandler btn.Disposed, AddressOf OnControlDisposed
+        End If
 
         Dim baseFont = originalFonts(btn)
         If baseFont Is Nothing Then Return
@@ -246,6 +253,14 @@ Public NotInheritable Class GenelSinavButonTemasi
         saveBtn.Left = lefts(2)
         Return True
     End Function
+
+    Private Shared Sub OnControlDisposed(sender As Object, e As EventArgs)
+        Dim c = TryCast(sender, Control)
+        If c Is Nothing Then Return
+        ordered.Remove(c)
+        Dim b = TryCast(c, Button)
+        If b IsNot Nothing Then originalFonts.Remove(b)
+    End Sub
 
     ''' <summary>
     ''' Uses case-sensitive Contains, so callers pass lower-cased values.

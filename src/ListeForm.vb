@@ -39,6 +39,7 @@ Public Class ListeForm
         List3.Items.Clear()
         Dim c1 As String = ""
 
+        If rsVisual2 IsNot Nothing Then rsVisual2.Close()
         rsVisual2 = dbsOss.OpenRecordset("select * from [Kod_002] order by ABS(Sec_Kod) ASC")
         With rsVisual2
             .MoveFirst()
@@ -62,6 +63,7 @@ Public Class ListeForm
             Loop
 
         End With
+        rsVisual2.Close()
         rsVisual2 = Nothing
     End Sub
 
@@ -170,6 +172,7 @@ Public Class ListeForm
         ' for codes up to 99.
         c1 = Trim(Str(Val(Mid(List3.Text, 1, 2))))
 
+        If rsVisual2 IsNot Nothing Then rsVisual2.Close()
         rsVisual2 = dbsOss.OpenRecordset("select * from [Kod_002] where Sec_Kod = '" & c1 & "'")
         With rsVisual2
             If .EOF And .BOF Then Exit Sub
@@ -186,6 +189,7 @@ Public Class ListeForm
             If Trim(c1) = "" Then Exit For
             ListBox1.Items.Add(c1)
         Next
+        rsVisual2.Close()
         rsVisual2 = Nothing
 
     End Sub
@@ -222,9 +226,14 @@ Public Class ListeForm
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         On Error Resume Next
+        If ListBox1.Items.Count > 99 Then
+            If KullanilanDil = "001" Then MsgBox("En fazla 99 alan kaydedilebilir") Else MsgBox("At most 99 fields can be saved")
+            Exit Sub
+        End If
         Dim c1 As String = ""
 
         c1 = Trim(Str(Val(Mid(List3.Text, 1, 2))))
+        If rsVisual2 IsNot Nothing Then rsVisual2.Close()
         rsVisual2 = dbsOss.OpenRecordset("Kod_002")
         With rsVisual2
             If .EOF And .BOF Then Exit Sub
@@ -232,7 +241,8 @@ Public Class ListeForm
             .MoveFirst()
             .Seek("=", c1)
             If .NoMatch Then
-
+                If KullanilanDil = "001" Then MsgBox("Kaydedilecek listeyi seçiniz") Else MsgBox("Select the list to save")
+                Exit Sub
             Else
                 ' A list name of "0" means unnamed, so the user is asked for one here. Blank input
                 ' leaves without saving.
@@ -273,6 +283,7 @@ Public Class ListeForm
             .Fields("SinavTipi").Value = ComboBox1.Text
             .Update(1, 0)
         End With
+        rsVisual2.Close()
         rsVisual2 = Nothing
 
     End Sub
@@ -324,6 +335,7 @@ Public Class ListeForm
         Label1.Text = DilKarsiligi(21)
         Button3.Text = DilKarsiligi(28)
         Button4.Text = DilKarsiligi(29)
+        If List3.Items.Count = 0 Then ComboSec()
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
@@ -333,6 +345,7 @@ Public Class ListeForm
         If Trim(yeniad) = "" Then Exit Sub
         Dim aa As Integer = Val(Mid(List3.Text, 1, 2))
         If aa <= 0 Then Exit Sub
+        If rsVisual2 IsNot Nothing Then rsVisual2.Close()
         rsVisual2 = Nothing
 
         rsVisual2 = dbsOss.OpenRecordset("select * from [Kod_002] where Sec_Kod='" & aa.ToString & "'")
@@ -347,6 +360,7 @@ Public Class ListeForm
                 End If
             End With
         End If
+        rsVisual2.Close()
         rsVisual2 = Nothing
         ComboSec()
 

@@ -646,7 +646,7 @@ Module Module1
     Public Function GetHiWord(ByRef dw As Integer) As Short
         On Error Resume Next
         Dim hiWrd As Short
-        If (CBool((dw And &H80000000))) Then hiWrd = dw \ 65535 - 1 Else hiWrd = dw \ 65535
+        If (CBool((dw And &H80000000))) Then hiWrd = (dw - (dw And &HFFFF)) \ 65536 Else hiWrd = dw \ 65536
         GetHiWord = hiWrd
     End Function
     Public Function GetLoWord(ByRef dw As Integer) As Short
@@ -710,6 +710,7 @@ Module Module1
         Dim dbSinav As DAO.Database
         Dim rsSinav As DAO.Recordset
         dbSinav = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        Try
         rsSinav = dbSinav.OpenRecordset(Tablo)
         Kod_Kar = ""
         With rsSinav
@@ -724,8 +725,11 @@ Module Module1
             End If
             Kod_Kar = .Fields(1).Value
 113:    End With
-        rsSinav = Nothing
-        dbSinav.Close()
+        Finally
+            If rsSinav IsNot Nothing Then rsSinav.Close()
+            rsSinav = Nothing
+            dbSinav.Close()
+        End Try
     End Function
     ''' <summary>
     ''' Returns the first field of the first row whose Sec_Ad equals aranacak, or "" if none. Quotes
@@ -737,6 +741,7 @@ Module Module1
         Dim rsSinav1 As DAO.Recordset
         Dim veren1 As String
         dbSinav1 = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+        Try
         rsSinav1 = dbSinav1.OpenRecordset("Select * from " + Tablo + " where Sec_Ad='" + Replace(aranacak, "'", "''") + "'")
         Kod_Kar1 = ""
         If rsSinav1 Is Nothing Then
@@ -746,9 +751,12 @@ Module Module1
             If .EOF And .BOF Then GoTo 112
             Kod_Kar1 = .Fields(0).Value
 112:    End With
-111:    rsSinav1 = Nothing
-        dbSinav1.Close()
-        Exit Function
+111:
+        Finally
+            If rsSinav1 IsNot Nothing Then rsSinav1.Close()
+            rsSinav1 = Nothing
+            dbSinav1.Close()
+        End Try
     End Function
     ''' <summary>
     ''' Each call with themes on shows the next file in the Temalar folder. With 3 files, calls show
@@ -776,8 +784,10 @@ Module Module1
                     sayacim = sayacim + 1
                     If sayacim = ResimSayaci Then
                         secilen = dosya
-                        Using resimStream As Stream = New FileStream(secilen, FileMode.Open)
-                            gecciyor = Image.FromStream(resimStream)
+                        Using resimStream As Stream = New FileStream(secilen, FileMode.Open, FileAccess.Read)
+                            Using geciciResim As Image = Image.FromStream(resimStream)
+                                gecciyor = New Bitmap(geciciResim)
+                            End Using
                         End Using
                         Ana.Image14.Image = gecciyor
                         ' The image covers the form from y = 40 down.

@@ -129,12 +129,24 @@ Public NotInheritable Class TransferMotor
                 ' Worked example: a field configured as 10..19 (10 wide) that actually spans 13
                 ' characters sets kayma to +3. A following field configured as 20..25 is then read
                 ' at 23..28.
-                Dim eskiUzunluk = CokluCevapUzunlugu(satir, ilk, tanim.Uzunluk)
-                ' beklenen uses the unshifted configuration, so only this field's own difference
-                ' is added to kayma.
-                Dim beklenen = kon.Bitis - kon.Baslangic + 1
-                son = ilk + eskiUzunluk - 1
-                kayma += eskiUzunluk - beklenen
+                Dim eskiUzunluk = 0
+                If ilk <= satir.Length Then
+                    Try
+                        eskiUzunluk = CokluCevapUzunlugu(satir, ilk, tanim.Uzunluk)
+                    Catch ex As InvalidDataException
+                        ' The line ends before the field closes: the rest of the line is kept, as
+                        ' for a fixed field cut off by the line end.
+                        sonuc.Uyarilar.Add("Alan " & tanim.No & " eksik: satir beklenenden kisa.")
+                        son = satir.Length
+                    End Try
+                End If
+                If eskiUzunluk > 0 Then
+                    ' beklenen uses the unshifted configuration, so only this field's own difference
+                    ' is added to kayma.
+                    Dim beklenen = kon.Bitis - kon.Baslangic + 1
+                    son = ilk + eskiUzunluk - 1
+                    kayma += eskiUzunluk - beklenen
+                End If
                 a.Kaynak = "TXT - coklu"
             Else
                 a.Kaynak = "TXT - sabit"

@@ -438,17 +438,18 @@ Partial Public Class frmDBSPuan
 
     ''' <summary>
     ''' Every cell is parsed before the database is opened, so one bad cell throws with its question
-    ''' number and leaves the stored scores untouched. Blank cells produce no row.
+    ''' number and leaves the stored scores untouched. Blank cells produce no row. Nothing is saved
+    ''' after a failed load, so a missing database file is not created.
     ''' </summary>
     Private Sub SaveLesson()
-        If questionCount < 0 Then Return
+        If Not loaded OrElse questionCount < 0 Then Return
         Dim rows As New List(Of Tuple(Of String, Integer, Double))
         For r As Integer = 0 To grid.Rows.Count - 1
             For c As Integer = 1 To 16
                 Dim text As String = Convert.ToString(grid.Rows(r).Cells(c).Value).Trim()
                 If text.Length = 0 Then Continue For
                 Dim score As Double
-                If Not Double.TryParse(text, Globalization.NumberStyles.Number, Globalization.CultureInfo.CurrentCulture, score) AndAlso
+                If Not Double.TryParse(text, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, score) AndAlso
                    Not Double.TryParse(text.Replace(",", "."), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, score) Then
                     Throw New InvalidDataException((r + 1).ToString() & ". sorunun puanı geçersiz.")
                 End If

@@ -58,15 +58,17 @@ Public Class frmKategori
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
         ' The level digit completes the table name: "1" to "5" give Kod_101 to Kod_105. The
         ' drop-down list only allows those items.
+        If rsAna IsNot Nothing Then rsAna.Close()
         rsAna = dbsOss.OpenRecordset("Kod_10" + ComboBox1.Text)
         Call KategoriYukle()
     End Sub
 
     Private Sub DGV1_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DGV1.CellBeginEdit
         On Error Resume Next
-        ' A new row that is still unsaved keeps its flag and old values while its other cell is
+        ' A new row that is still unsaved stays new, with its old values, while its other cell is
         ' edited. The number goes back to -1 once a save happens.
         If DGVSatNo = e.RowIndex Then
+            YeniSatirmi = True
             Exit Sub
         End If
 
@@ -101,19 +103,21 @@ Public Class frmKategori
                             .AddNew()
                             .Fields(e.ColumnIndex).Value = DGV1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                             .Update()
+                            If .EditMode <> 0 Then .CancelUpdate() : MsgBox(Err.Description) : Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
                             DGVSatNo = -1
                         Else
                             MsgBox("Aynı kod verilmiş")
                             ' On a duplicate code, the cell is cleared and the cursor returns to
                             ' it.
                             DGV1.Rows(e.RowIndex).Cells(0).Value = ""
-                            DGV1.CurrentCell = DGV1(e.ColumnIndex, e.RowIndex)
+                            Me.BeginInvoke(New Action(Of DataGridViewCell)(AddressOf HucreyeDon), DGV1(e.ColumnIndex, e.RowIndex))
                         End If
                     Else
                         'tablo bos
                         .AddNew()
                         .Fields(e.ColumnIndex).Value = DGV1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                         .Update()
+                        If .EditMode <> 0 Then .CancelUpdate() : MsgBox(Err.Description) : Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
                         DGVSatNo = -1
                     End If
                 End With
@@ -153,6 +157,7 @@ Public Class frmKategori
                                     .Edit()
                                     .Fields(e.ColumnIndex).Value = DGV1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                                     .Update()
+                                    If .EditMode <> 0 Then .CancelUpdate() : MsgBox(Err.Description) : Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
                                     DGVSatNo = -1
                                 End If
                             Else
@@ -167,6 +172,7 @@ Public Class frmKategori
                                 .Edit()
                                 .Fields(e.ColumnIndex).Value = DGV1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                                 .Update()
+                                If .EditMode <> 0 Then .CancelUpdate() : MsgBox(Err.Description) : Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
                                 DGVSatNo = -1
                             End If
                         End If
@@ -178,10 +184,17 @@ Public Class frmKategori
             If DGV1.IsCurrentCellInEditMode = True Then Exit Sub
             Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
         End If
-
+    End Sub
+    Private Sub HucreyeDon(hucre As DataGridViewCell)
+        DGV1.CurrentCell = hucre
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Me.Close()
+    End Sub
+
+    Private Sub frmKategori_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If rsAna IsNot Nothing Then rsAna.Close()
+        If dbsOss IsNot Nothing Then dbsOss.Close()
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click

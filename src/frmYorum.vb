@@ -75,8 +75,10 @@ Public Class frmYorum
     End Sub
     Private Sub DGV1_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles DGV1.CellBeginEdit
         On Error Resume Next
-        ' Editing the same row again keeps the old values captured at its first edit.
+        ' Editing the same new row again keeps it new, with the old values captured at its first
+        ' edit.
         If DGVSatNo = e.RowIndex Then
+            YeniSatirmi = True
             Exit Sub
         End If
         If DGV1.Rows(e.RowIndex).IsNewRow = True Then
@@ -113,12 +115,18 @@ Public Class frmYorum
                 .Fields(i).Value = satir.Cells(i).Value
             Next
             .Update()
+            If .EditMode <> 0 Then .CancelUpdate() : MsgBox(Err.Description) : Me.BeginInvoke(New MethodInvoker(AddressOf InvokeMethod))
             DGVSatNo = -1
         End With
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Me.Close()
+    End Sub
+
+    Private Sub frmYorum_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If rsAna IsNot Nothing Then rsAna.Close()
+        If dbsOss IsNot Nothing Then dbsOss.Close()
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click

@@ -892,6 +892,18 @@ Namespace Microsoft.Office.Interop.Access.Dao
             End If
         End Sub
 
+        ' 0 no edit, 1 Edit in progress, 2 AddNew in progress (DAO's EditModeEnum).
+        Public ReadOnly Property EditMode As Integer
+            Get
+                Return If(Tampon Is Nothing, 0, If(Yeni, 2, 1))
+            End Get
+        End Property
+
+        Public Sub CancelUpdate()
+            If Tampon Is Nothing Then Throw Hata(3020, "Update or CancelUpdate without AddNew or Edit.")
+            Tampon = Nothing
+        End Sub
+
         Public Sub AddNew()
             Duzenle(True)
         End Sub

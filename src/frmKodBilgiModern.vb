@@ -302,9 +302,14 @@ Public Class frmKodBilgiModern
         grid.EndEdit()
         Dim r As DataRow = tbl.NewRow()
         tbl.Rows.Add(r)
-        ' With AllowUserToAddRows on, the last grid row is the placeholder, so the added row is
-        ' second from last. For example, with 4 data rows Count is 5, giving index 3.
+        ' With AllowUserToAddRows on, the last grid row is the placeholder, so an unsorted added
+        ' row is second from last. For example, with 4 data rows Count is 5, giving index 3.
+        ' A sorted view can place it elsewhere, so the grid row bound to r is looked up.
         Dim index As Integer = Math.Max(0, grid.Rows.Count - 2)
+        For Each gr As DataGridViewRow In grid.Rows
+            Dim v = TryCast(gr.DataBoundItem, DataRowView)
+            If v IsNot Nothing AndAlso v.Row Is r Then index = gr.Index
+        Next
         grid.CurrentCell = grid.Rows(Math.Max(0, index)).Cells(0)
         grid.BeginEdit(True)
     End Sub
@@ -319,7 +324,10 @@ Public Class frmKodBilgiModern
     End Sub
 
     Private Sub Kaydet(ByVal sender As Object, ByVal e As EventArgs)
-        If VerileriKaydet() Then lblDurum.Text = "Kaydedildi"
+        If VerileriKaydet() Then
+            lblDurum.Text = "Kaydedildi"
+            DiliYenile()
+        End If
     End Sub
 
 	Private Function VerileriKaydet() As Boolean

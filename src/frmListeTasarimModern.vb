@@ -163,6 +163,7 @@ Public Class frmListeTasarimModern
         Dim seciliAlan = TryCast(lbSecili.SelectedItem, Alan)
         If mevcutAlan IsNot Nothing Then oncekiMevcut = mevcutAlan.Anahtar
         If seciliAlan IsNot Nothing Then oncekiSecili = seciliAlan.Anahtar
+        Dim oncekiAlanlar As New List(Of Alan)(tumAlanlar)
 
         Try
             AlanlariHazirla()
@@ -184,7 +185,12 @@ Public Class frmListeTasarimModern
                     Exit For
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            tumAlanlar.Clear()
+            tumAlanlar.AddRange(oncekiAlanlar)
+            YenileMevcut()
+            YenileSecili()
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -98,6 +98,8 @@ Public Class frmOptikFormModern_SQLite_V46
     Private gradientText As Color = Color.White
     Private previewPhoto As Image
     Private ReadOnly scalable As New List(Of Control)
+    Private ownedNameFont As Font
+    Private ownedGridFont As Font
 
     ''' <summary>Ust baslik temasi degistiginde cagrilir.</summary>
     Public Sub BaslikTemasiniYenile(secilenRenk As Color, secilenYazi As Color)
@@ -312,7 +314,6 @@ Public Class frmOptikFormModern_SQLite_V46
         nameCard.Controls.Add(nameLayout)
         center.Controls.Add(nameCard, 0, 2)
         scalable.Add(lblFormName)
-        scalable.Add(nameBox)
 
         ' body must exist before BuildFieldCard and BuildInfoCard, since both add their cards to
         ' it.
@@ -759,10 +760,26 @@ Public Class frmOptikFormModern_SQLite_V46
             ' events then do not rebuild every control's font.
             If Math.Abs(old.Size - newSize) > 0.3F Then c.Font = New Font("Segoe UI", newSize, old.Style)
         Next
-        nameBox.Font = New Font("Segoe UI", Math.Max(10, 11 * layoutScale))
-        fields.Font = New Font("Segoe UI", Math.Max(9.5F, 10.5F * layoutScale))
-        fields.DefaultCellStyle.Font = fields.Font
-        fields.ColumnHeadersDefaultCellStyle.Font = New Font("Segoe UI", Math.Max(9.5F, 10.5F * layoutScale), FontStyle.Bold)
+        Dim nameSize As Single = Math.Max(10, 11 * layoutScale)
+        If ownedNameFont Is Nothing OrElse ownedNameFont.Size <> nameSize Then
+            Dim oldNameFont As Font = ownedNameFont
+            ownedNameFont = New Font("Segoe UI", nameSize)
+            nameBox.Font = ownedNameFont
+            If oldNameFont IsNot Nothing Then oldNameFont.Dispose()
+        End If
+        Dim gridSize As Single = Math.Max(9.5F, 10.5F * layoutScale)
+        If ownedGridFont Is Nothing OrElse ownedGridFont.Size <> gridSize Then
+            Dim oldGridFont As Font = ownedGridFont
+            ownedGridFont = New Font("Segoe UI", gridSize)
+            fields.Font = ownedGridFont
+            fields.DefaultCellStyle.Font = fields.Font
+            If oldGridFont IsNot Nothing AndAlso Not fields.IsCurrentCellInEditMode Then oldGridFont.Dispose()
+        End If
+        Dim oldHeaderFont As Font = fields.ColumnHeadersDefaultCellStyle.Font
+        If oldHeaderFont Is Nothing OrElse oldHeaderFont.Size <> gridSize Then
+            fields.ColumnHeadersDefaultCellStyle.Font = New Font("Segoe UI", gridSize, FontStyle.Bold)
+            If oldHeaderFont IsNot Nothing Then oldHeaderFont.Dispose()
+        End If
         ' In compact height the header and rows use fixed factors instead of the width scale.
         fields.ColumnHeadersHeight = CInt(38 * If(compactHeight, 0.9F, layoutScale))
         fields.RowTemplate.Height = CInt(36 * If(compactHeight, 0.88F, layoutScale))

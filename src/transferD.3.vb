@@ -103,6 +103,7 @@ Partial Friend Class transferD
             ' An unchanged dialog pattern means no file was chosen, so the form is closed.
             If Text1.Text = "*.dat" Then
                 Me.Close()
+                Exit Sub
             End If
             If Dir(Text1.Text, FileAttribute.Normal) = "" Then
                 MsgBox("Dosya bulunamadı")
@@ -284,10 +285,11 @@ Partial Friend Class transferD
         Text2den = False
     End Sub
     Private Sub transferD_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
-        ' The file is loaded only on the first activation. Captions are reapplied on every
-        ' activation.
+        ' The file is loaded only on the first activation. Captions other than the record label
+        ' are reapplied on every activation.
         If ilkGecis Then
             ilkGecis = False
+            Label11.Text = DilKarsiligi(78)
             Text1.Text = DosyaAdi
             Siradaki = 1
             Command1_Click(Command1, New System.EventArgs())
@@ -296,7 +298,6 @@ Partial Friend Class transferD
 
         End If
         _Label1_0.Text = DilKarsiligi(77)
-        Label11.Text = DilKarsiligi(78)
         Command5.Text = DilKarsiligi(79)
         Button3.Text = DilKarsiligi(80)
         Button2.Text = DilKarsiligi(81)

@@ -54,8 +54,8 @@ Partial Friend Class transferD
         Next
         ' 999 means the sender is none of the 70 window labels.
         If Sira = 999 Then Exit Sub
-        ' Staying on the same label skips the repaint.
-        If Sira = Eski6 Then Exit Sub
+        ' Staying on the same, still highlighted label skips the repaint.
+        If Sira = Eski6 AndAlso Label6.Item(Sira).BackColor = System.Drawing.ColorTranslator.FromOle(&H80000012) Then Exit Sub
         I = Sira
         tarih = HScroll1.Value
         Sayilacak = 0

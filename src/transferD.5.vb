@@ -406,6 +406,7 @@ sonraki1:
                     If ExcelDosyaAdi Is Nothing Then
                     Else
                         ' In this branch the workbook is opened again for every line read.
+                        If dbsExcel IsNot Nothing Then dbsExcel.Close()
                         dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, "Excel 5.0;")
                         rsExcel = dbsExcel.OpenRecordset((dbsExcel.TableDefs(0)).Name)
                     End If
@@ -581,6 +582,7 @@ Devam1:
 		'UPGRADE_NOTE: rsExcel nesnesi çöp toplayıcı tarafından yok edilir. Bkz: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		rsExcel = Nothing
         'UPGRADE_NOTE: dbsExcel nesnesi çöp toplayıcı tarafından yok edilir. Bkz: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        If dbsExcel IsNot Nothing Then dbsExcel.Close()
         dbsExcel = Nothing
         rsVisual = Nothing
 		

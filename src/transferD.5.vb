@@ -9,6 +9,7 @@ Partial Friend Class transferD
 ' input file depend on this.
 On Error Resume Next
 On Error Resume Next
+        If dbsDBS IsNot Nothing Then dbsDBS.Close()
         dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
 		rsOgrenci = dbsDBS.OpenRecordset("OSGECICI")
 		
@@ -50,7 +51,7 @@ On Error Resume Next
                 ' The Excel connect string lets DAO read the workbook as tables, and the first
                 ' TableDef is the sheet read. In this branch the workbook is opened once, before
                 ' the loop.
-                dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, "Excel 5.0;")
+                dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, If(LCase(Strings.Right(ExcelDosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
                 rsExcel = dbsExcel.OpenRecordset((dbsExcel.TableDefs(0)).Name)
             End If
 
@@ -407,7 +408,7 @@ sonraki1:
                     Else
                         ' In this branch the workbook is opened again for every line read.
                         If dbsExcel IsNot Nothing Then dbsExcel.Close()
-                        dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, "Excel 5.0;")
+                        dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, If(LCase(Strings.Right(ExcelDosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
                         rsExcel = dbsExcel.OpenRecordset((dbsExcel.TableDefs(0)).Name)
                     End If
                     rsExcel.MoveFirst()

@@ -16,8 +16,8 @@ Partial Friend Class transferD
 		On Error Resume Next
         If MsgBox("Cevap Anahtarı olarak atama tamam. Bu kayıt silinecek!", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Cursor.Current = Cursors.WaitCursor
-            dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
-            rsOgrenci = dbsDBS.OpenRecordset("dbsmemo")
+            Dim dbsMemo As DAO.Database = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
+            Dim rsMemo As DAO.Recordset = dbsMemo.OpenRecordset("dbsmemo")
             Err.Clear()
             ' FileClose with no arguments closes every open file number, so number 71 is free
             ' here.
@@ -30,7 +30,7 @@ Partial Friend Class transferD
                 ' The table is emptied before each use, so it holds only the lines of the current
                 ' file. On an empty table the MoveFirst error is ignored and the loop does not
                 ' run.
-                With rsOgrenci
+                With rsMemo
                     .MoveFirst()
                     Do While Not .EOF
                         .Delete()
@@ -43,7 +43,7 @@ Partial Friend Class transferD
                     ' A read error ends the copy, and the lines read so far are still written
                     ' back.
                     If Err.Number <> 0 Then Exit Do
-                    With rsOgrenci
+                    With rsMemo
                         .AddNew()
                         .Fields("Memo1").Value = Satir
                         .Update(1, False)
@@ -57,7 +57,7 @@ Partial Friend Class transferD
                 ' survive if the rewrite fails.
                 Rename(Text1.Text, "yedek.dat")
                 FileOpen(51, Text1.Text, OpenMode.Output)
-                With rsOgrenci
+                With rsMemo
                     ' The first record is dropped before writing back, so the rewritten file lacks
                     ' exactly one line. The other rows are written in the order the recordset
                     ' returns them.
@@ -76,6 +76,8 @@ Partial Friend Class transferD
                 FileClose()
                 Cursor.Current = Cursors.Default
             End If
+            rsMemo.Close()
+            dbsMemo.Close()
         End If
         ' This runs whether or not the deletion was confirmed, so the view always restarts at the
         ' first line.
@@ -225,7 +227,7 @@ Partial Friend Class transferD
             End Select
             OpenFileDialog1.FileName = "*.xls"
             DosyaAdi = "*.xlsx; *.xls"
-            DosyaAdi = OpenFileDialog1.ShowDialog
+            If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             DosyaAdi = OpenFileDialog1.FileName
             If DosyaAdi = "" Or DosyaAdi = "*.xlsx; *.xls" Then Exit Sub
             If Dir(DosyaAdi, FileAttribute.Normal) = "" Then
@@ -235,7 +237,7 @@ Partial Friend Class transferD
             Err.Clear()
             ' The workbook is opened through DAO with the Excel connect string, and the first
             ' TableDefs entry is read as the table.
-            Dim dbsDBS2 As DAO.Database = AccessDatabaseEngine.OpenDatabase(DosyaAdi, False, 0, "Excel 5.0;")
+            Dim dbsDBS2 As DAO.Database = AccessDatabaseEngine.OpenDatabase(DosyaAdi, False, 0, If(LCase(Strings.Right(DosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
             Dim rsOgrenci2 As DAO.Recordset = dbsDBS2.OpenRecordset(dbsDBS2.TableDefs(0).Name)
             With rsOgrenci2
                 .MoveFirst()
@@ -254,6 +256,8 @@ Partial Friend Class transferD
             ExcelDosyaAdi = DosyaAdi
             ' The transfer continues from Frame13 once the user has matched the columns.
             Frame13.Visible = True
+            rsOgrenci2.Close()
+            dbsDBS2.Close()
             rsOgrenci2 = Nothing
             dbsDBS2 = Nothing
         Else
@@ -299,6 +303,7 @@ Partial Friend Class transferD
             Else
                 ' With no Excel or database fields, the temporary table is emptied and the results
                 ' are transferred directly. The form then closes.
+                dbsDBS.Close()
                 dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
                 rsOgrenci = dbsDBS.OpenRecordset("OSGECICI")
                 With rsOgrenci
@@ -345,10 +350,10 @@ Partial Friend Class transferD
         Dim V0 As String = Label3(24).Text
         ' The booklet letter comes from the 25th field. When it is not one of A to H, the user is
         ' asked for it.
-        If InStr("ABCDEFGH", V0) = 0 Then
+        If V0 = "" OrElse InStr("ABCDEFGH", V0) = 0 Then
             V0 = InputBox("Kitapçığı Giriniz")
             V0 = UCase(V0)
-            If InStr("ABCDEFGH", V0) = 0 Then Exit Sub
+            If V0 = "" OrElse InStr("ABCDEFGH", V0) = 0 Then Exit Sub
         End If
         With rsCevap
             ggg = 0

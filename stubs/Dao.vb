@@ -1,5 +1,5 @@
 ' Stand-in for the DAO engine (Microsoft.Office.Interop.Access.Dao; Access is not on this machine).
-' A .accdb/.mdb path is an SQLite file (System.Data.SQLite); OpenDatabase(..., "Excel 5.0;") reads a
+' A .accdb/.mdb path is an SQLite file (System.Data.SQLite); OpenDatabase(..., "Excel 5.0;" or "Excel 12.0 Xml;") reads a
 ' workbook through ClosedXML into an in-memory database, one table per sheet, and writes it back on Close.
 ' Errors are raised as DAO does (COMException, Err.Number = DAO error number).
 Imports System.Data.SQLite

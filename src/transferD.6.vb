@@ -304,6 +304,7 @@ Partial Friend Class transferD
                 ' With no Excel or database fields, the temporary table is emptied and the results
                 ' are transferred directly. The form then closes.
                 dbsDBS.Close()
+                Err.Clear()
                 dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
                 rsOgrenci = dbsDBS.OpenRecordset("OSGECICI")
                 With rsOgrenci
@@ -316,6 +317,7 @@ Partial Friend Class transferD
                     End If
 
                 End With
+                If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Critical) : Exit Sub
                 Aktarim()
                 rsCevap = Nothing
 

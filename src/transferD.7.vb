@@ -45,7 +45,7 @@ Partial Friend Class transferD
 		' önce coklu seçilen kısımları doldur....
 		For i As Integer = CevapBasla To 24
 			yrd2 = (i - 1) * 2
-			If Text2(i).Visible = True Then
+			If Text2(yrd2).Visible = True Then
 				Text2(yrd2).Text = secilen
 				yrd2 += 1 'yrd2 atandığı için 1 arttı
 				ikincisecilen = secilen + Uzunluk(i) - 1
@@ -65,18 +65,18 @@ Partial Friend Class transferD
 	Private Sub Command44_Click(sender As Object, e As EventArgs) Handles Command44.Click
 		' Transfer ekranı çalışır.
 		' Geçici veritabanındaki transfer tablolarını temizle.
-		On Error Resume Next
+		On Error GoTo AktarimHata
 
-		' From here on, errors are passed over, so the form still closes when a step fails.
+		' From here on, a failing step stops the transfer and its error is shown.
 		dbsDBS = AccessDatabaseEngine.OpenDatabase(SinavDosyaAdi)
 		rsOgrenci = dbsDBS.OpenRecordset("OSGECICI")
 
 
 		With rsOgrenci
-			' On an empty table MoveLast raises an error that is passed over. EOF and BOF are then
-			' both true, and no row is deleted.
-			.MoveLast()
+			' On an empty table EOF and BOF are both true, so MoveLast is skipped and no row is
+			' deleted.
 			If .EOF = False And .BOF = False Then
+				.MoveLast()
 				.MoveFirst()
 				While Not .EOF
 					.Delete()
@@ -98,6 +98,10 @@ Partial Friend Class transferD
 
 		dbsDBS.Close()
 		Me.Close()
+		Exit Sub
+
+AktarimHata:
+		MsgBox(Err.Description, MsgBoxStyle.Critical)
 	End Sub
 
 

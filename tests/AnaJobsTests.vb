@@ -400,6 +400,22 @@ Public Class AnaJobsTests
               End Sub)
         Assert.Equal("Merkez Okul", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '01'"))
         Assert.Equal("Şube", O.Sql("SELECT Sec_Ad FROM Kod_101 WHERE Sec_Kod = '02'"))
+        ' A name typed on the new row without a code is not stored; another row left unchanged; then
+        ' the code of that new row: it is added, and the other row keeps its code.
+        Try
+            O.Yap(Sub()
+                      O.Ana.grupgir.PerformClick()
+                      yaz(1, 2, "Yeni")
+                  End Sub)
+            O.Yap(Sub() yaz(1, 0, "Merkez Okul"))
+            O.Yap(Sub()
+                      yaz(0, 2, "03")
+                      Global.LanteLix.My.MyProject.Forms.frmKategori.Close()
+                  End Sub)
+            Assert.Equal("01,02,03", O.Sql("SELECT group_concat(Sec_Kod) FROM (SELECT Sec_Kod FROM Kod_101 ORDER BY Sec_Kod)"))
+        Finally
+            O.Sql("DELETE FROM Kod_101 WHERE Sec_Kod = '03'")
+        End Try
     End Sub
 
     <Fact>
@@ -499,11 +515,22 @@ Public Class AnaJobsTests
         ' Averages by class (Alan02): A 100, B 87.5.
         Dim ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
         Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=100.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=87.50", ort)
+        ' A zero score is left out of its group's average: B 100.
+        Dim eski = O.Sql("SELECT DersPuan1 FROM oss91 WHERE Alan01 = 'Naz'")
+        O.Sql("UPDATE oss91 SET DersPuan1 = 0 WHERE Alan01 = 'Naz'")
+        Try
+            ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
+            Assert.Contains("B5=B" & vbLf & "C5=2" & vbLf & "D5=100.00", ort)
+        Finally
+            O.Sql("UPDATE oss91 SET DersPuan1 = " & CDbl(eski).ToString(Globalization.CultureInfo.InvariantCulture) & " WHERE Alan01 = 'Naz'")
+        End Try
     End Sub
 
     <Fact>
     Public Sub QuestionAnalysisWritesFrequenciesAndAWorkbook()
         Dim once = Now.AddSeconds(-1)
+        ' The frequency table is made again when it is missing.
+        O.Sql("DROP TABLE Frekans")
         O.Yap(Sub()
                   O.Ana.karneliste.PerformClick()
                   AnaOturumu.Tikla(O.Ana.Button3)

@@ -42,9 +42,11 @@ Public Class BabaJobsTests
         Using p As New frmDBSPuan()
             Assert.Empty(Yanitla(Sub() Cagir(p, "FormShown", p, EventArgs.Empty)))
             DirectCast(Al(p, "grid"), DataGridView).Rows(1).Cells("A").Value = "2.5"
+            DirectCast(Al(p, "grid"), DataGridView).Rows(2).Cells("A").Value = "2,5"
             Cagir(p, "SaveLesson")
         End Using
         Assert.Equal(2.5, Sorgu("SELECT Puan FROM DegerlendirmeOzelPuanlar WHERE SinavNo='8101' AND DersNo=1 AND Kitapcik='A' AND SoruNo=2"))
+        Assert.Equal(2.5, Sorgu("SELECT Puan FROM DegerlendirmeOzelPuanlar WHERE SinavNo='8101' AND DersNo=1 AND Kitapcik='A' AND SoruNo=3"))
     End Sub
 
     <Fact>

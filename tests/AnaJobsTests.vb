@@ -258,6 +258,22 @@ Public Class AnaJobsTests
     End Sub
 
     <Fact>
+    Public Sub ConversionTableReplacesThePointsOfANetFromItsFirstRow()
+        ' The table's one row turns a net of 5 into 77 points; Naz's 3.75 (4) has no row.
+        Dim satirlar = {"AliA01AABCDE", "CanA01AABCDE", "EceB01AABCDE", "NazB01AABCDA"}
+        Try
+            O.Sql("UPDATE sabit SET DegerSekil = 1 WHERE S_NO = '91'")
+            O.Sql("INSERT INTO Cevrim (Sec_Kod, Sec_Ad) VALUES (5, 77)")
+            O.Yap(Sub() O.Degerlendir(satirlar))
+            Assert.Equal("77,77,77,75", Sira("DersPuan1"))
+        Finally
+            O.Sql("DELETE FROM Cevrim")
+            O.Sql("UPDATE sabit SET DegerSekil = 0 WHERE S_NO = '91'")
+            O.Yap(Sub() O.Degerlendir(satirlar))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RankingGivesTiedOrDenseRanksOverallAndWithinClass()
         O.Yap(Sub()
                   O.Ana.SiralamaToolStripMenuItem.PerformClick()
@@ -542,14 +558,33 @@ Public Class AnaJobsTests
     End Sub
 
     <Fact>
+    Public Sub QuestionAnalysisRanksSheetsWithoutABookletWithTheirBestFitBooklet()
+        ' Exam 95: Ali 100 (A), Bor 75 (no booklet, scored as A and kept as K), Cem 50 (A), Ded 0 (K).
+        ' Booklet A's four sheets rank 1 to 4, so Ali alone is the upper group and Ded the lower.
+        Try
+            O.Yap(Sub()
+                      O.Tanimla("95", "4", {"TURKCE", "5", "20", "0", "0", False, "ABCDE"})
+                      O.Degerlendir("AliA01AABCDE", "BorA01 ABCDA", "CemA01AABCAA", "DedA01 AAAAA")
+                      O.Ana.karneliste.PerformClick()
+                      AnaOturumu.Tikla(O.Ana.Button3)
+                  End Sub)
+            Assert.Equal("1|0,0.5|0.5,0.5|0.5,0.5|0.5,0.5|0.5", O.Sql("SELECT group_concat(Zorluk || '|' || Ayirici) FROM Frekans WHERE Kitap = 'A' ORDER BY SoruNo"))
+        Finally
+            O.Yap(Sub() O.Sec("91"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AllExamHistoryOfOneStudent()
         AnaOturumu.Eylem = Sub(f)
                                f.Controls.OfType(Of TextBox).First().Text = "Naz"
                                CType(f.AcceptButton, Button).PerformClick()
                            End Sub
         Try
-            Dim gecmis = Hucreler(Rapor("Button21").Worksheet(1))
+            Dim gecmis = Hucreler(Rapor("Button21", Sub() O.Ana.CheckBox2.Checked = False).Worksheet(1))
             Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=75.00", gecmis) : Assert.Contains("G7=91", gecmis)
+            ' The answer key stands beside the exam column, not over it.
+            Assert.Contains("H4=TURKCE", gecmis) : Assert.Contains("H5=A" & vbLf & "I5=ABCDE", gecmis)
         Finally
             AnaOturumu.Eylem = Nothing
         End Try

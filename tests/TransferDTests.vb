@@ -70,9 +70,17 @@ Public Class TransferDTests
     <Fact>
     Public Sub SetAnswerKeyStoresFirstRecordAndDropsItFromFile()
         Dim db = Hazirla()
+        Dim yanit = DialogResult.Cancel
         Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso TypeOf m IsNot transferD).ToList().ForEach(Sub(m) m.DialogResult = DialogResult.Yes)
+        AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso TypeOf m IsNot transferD).ToList().ForEach(Sub(m) m.DialogResult = yanit)
         Using f = Ac()
+            ' With no booklet letter read, the user is asked for one; cancelled, nothing is stored.
+            t.Start()
+            f.Command6.PerformClick()
+            t.Stop()
+            Assert.Equal(0, db.OpenRecordset("Cevap").RecordCount)
+            Assert.Equal(11, File.ReadAllLines(Optik).Length)
+            yanit = DialogResult.Yes
             f.Command5.PerformClick()
             t.Start()
             f.Command6.PerformClick()

@@ -528,6 +528,14 @@ Public Class AnaJobsTests
     <Fact>
     Public Sub AnswerKeysAndGroupAverages()
         Assert.Contains("B4=TURKCE" & vbLf & "A5=Soru No" & vbLf & "B5=A" & vbLf & "A6=1" & vbLf & "B6=A", Hucreler(Rapor("Button4").Worksheet("Cevaplar")))
+        ' Exam 96: a later lesson longer than the first keeps its last questions.
+        Try
+            O.Yap(Sub() O.Tanimla("96", "4", {"TURKCE", "3", "20", "0", "0", False, "ABC"}, {"MAT", "5", "20", "0", "0", False, "EDCBA"}))
+            Dim cevap = Hucreler(Rapor("Button4").Worksheet("Cevaplar"))
+            Assert.Contains("A10=5" & vbLf & "C10=A", cevap)
+        Finally
+            O.Yap(Sub() O.Sec("91"))
+        End Try
         ' Averages by class (Alan02): A 100, B 87.5.
         Dim ort = Hucreler(Rapor("Button5", Sub() O.Ana.ComboBox1.SelectedIndex = 1).Worksheet(1))
         Assert.Contains("B4=A" & vbLf & "C4=2" & vbLf & "D4=100.00" & vbLf & "A5=2" & vbLf & "B5=B" & vbLf & "C5=2" & vbLf & "D5=87.50", ort)

@@ -51,7 +51,7 @@ On Error Resume Next
                 ' The Excel connect string lets DAO read the workbook as tables, and the first
                 ' TableDef is the sheet read. In this branch the workbook is opened once, before
                 ' the loop.
-                dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, If(LCase(Strings.Right(ExcelDosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
+                dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, ExcelBaglantisi(ExcelDosyaAdi))
                 rsExcel = dbsExcel.OpenRecordset((dbsExcel.TableDefs(0)).Name)
             End If
 
@@ -408,7 +408,7 @@ sonraki1:
                     Else
                         ' In this branch the workbook is opened again for every line read.
                         If dbsExcel IsNot Nothing Then dbsExcel.Close()
-                        dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, If(LCase(Strings.Right(ExcelDosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
+                        dbsExcel = AccessDatabaseEngine.OpenDatabase(ExcelDosyaAdi, False, 0, ExcelBaglantisi(ExcelDosyaAdi))
                         rsExcel = dbsExcel.OpenRecordset((dbsExcel.TableDefs(0)).Name)
                     End If
                     rsExcel.MoveFirst()
@@ -588,4 +588,9 @@ Devam1:
         rsVisual = Nothing
 		
 	End Sub
+
+	' DAO's connect string for a workbook: an .xlsx needs the Excel 12.0 driver, older files Excel 5.0.
+	Private Function ExcelBaglantisi(ByVal Dosya As String) As String
+		Return If(LCase(Strings.Right(Dosya, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;")
+	End Function
 End Class

@@ -237,7 +237,7 @@ Partial Friend Class transferD
             Err.Clear()
             ' The workbook is opened through DAO with the Excel connect string, and the first
             ' TableDefs entry is read as the table.
-            Dim dbsDBS2 As DAO.Database = AccessDatabaseEngine.OpenDatabase(DosyaAdi, False, 0, If(LCase(Strings.Right(DosyaAdi, 5)) = ".xlsx", "Excel 12.0 Xml;", "Excel 5.0;"))
+            Dim dbsDBS2 As DAO.Database = AccessDatabaseEngine.OpenDatabase(DosyaAdi, False, 0, ExcelBaglantisi(DosyaAdi))
             Dim rsOgrenci2 As DAO.Recordset = dbsDBS2.OpenRecordset(dbsDBS2.TableDefs(0).Name)
             With rsOgrenci2
                 .MoveFirst()

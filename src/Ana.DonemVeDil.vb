@@ -245,12 +245,14 @@ Partial Friend Class Ana
                         If Len(S_no) < 4 Then
                             S_no = S_no & Space(4 - Len(S_no))
                         End If
+                        ' An exam never scored has no table; it adds no rows, not the last exam's.
+                        rsOssG = Nothing
                         rsOssG = dbsOss.OpenRecordset("oss" & S_no)
                         ' The combined table is opened again for each exam. Rows are only appended
                         ' to it.
                         rsOssGenel = dbsOss.OpenRecordset("ossgenel")
                         With rsOssG
-                            If Not (.EOF And .BOF) Then
+                            If rsOssG IsNot Nothing AndAlso Not (.EOF And .BOF) Then
                                 .MoveFirst()
                                 While Not .EOF
                                     rsOssGenel.AddNew()

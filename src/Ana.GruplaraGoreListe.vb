@@ -25,6 +25,8 @@ Partial Class Ana
         Dim mxsira(100) As Integer
         Dim PuanSay, SayfaNo As Integer
         Duracak = False
+        ' The answer keys written below are the current exam's.
+        rsCevap.Index = "S_No" : rsCevap.Seek("=", SinavNo)
 
         ' Layout: rows 1 to 4 hold titles, row w-2 (5) the merged subject band, row w-1 (6) the
         ' column captions, and data starts at row w (7).
@@ -598,6 +600,8 @@ Geri:
                             End If
                             ' Autofit reaches k + 1 so the answers column is included.
                             ws.columns("A:" & Sutunlar(k + 1)).entirecolumn.autofit()
+                            ' The next group's sheet has the same data columns as this one.
+                            If CheckBox2.Checked = False Then k = k - 1
                             ws = wb.Worksheets.Item(SayfaNo)
                             With ws.PageSetup
                                 .LeftMargin = 27

@@ -36,6 +36,8 @@ Partial Friend Class Ana
         Dim DijitselTutucu(100) As Integer
         Dim Es10, sira10 As Integer
         Dim Oncel10(100) As Integer
+        ' The mo of each slot, so a formula finds the column a slot's field was moved to.
+        Dim SutunKaymasi(100) As Integer
         Dim katsay1(250, 12, 6) As Single
         Dim Rs2 As Recordset
         Dim statsec As Integer = 1
@@ -322,6 +324,7 @@ Partial Friend Class Ana
         ' mo adds L - 1 so later fields move right: a 20-question grid at slot 4 fills columns 4
         ' to 23 and mo becomes 19.
         For i = 0 To s
+            SutunKaymasi(i) = mo
             If Degistir(i) <> "" Then
                 If Mid(Degistir(i), 1, 5) = "Dogru" Or Mid(Degistir(i), 1, 6) = "OgrCev" Then
                     L = 50
@@ -408,6 +411,7 @@ Partial Friend Class Ana
                     ' mo is reset for every student so each row follows the same column layout as
                     ' the header.
                     mo = 0
+                    statsec = 1
                     For i = 1 To s
                         If Degistir(i) <> "" Then
                             If Degistir(i) = "E_KT" Then
@@ -418,13 +422,15 @@ Partial Friend Class Ana
                                     deg = ""
                                     deg = .Fields(Degistir(i)).Value
                                     ' Booklet letters above J (code 74) are shown as "D-" plus the
-                                    ' letter moved back by ten, so "K" prints as "D-A". Letters up
-                                    ' to J set statsec to 1 for A, 2 for B and so on, and statsec
-                                    ' picks the booklet's coefficient set in katsay1.
+                                    ' letter moved back by ten, so "K" prints as "D-A". Letters A
+                                    ' to F set statsec to 1 for A, 2 for B and so on, and statsec
+                                    ' picks the booklet's coefficient set in katsay1. Any other
+                                    ' booklet keeps set 1, booklet A's.
                                     If Asc(Trim(deg)) > 74 Then
                                         deg = "D-" & Chr(Asc(Trim(deg)) - 10)
                                     Else
                                         statsec = Asc(Trim(deg)) - 64
+                                        If statsec < 1 Or statsec > 6 Then statsec = 1
                                     End If
                                     extap.Cells(A, i + mo).Value = deg
                                 End If
@@ -486,19 +492,20 @@ Partial Friend Class Ana
                                                 extap.Cells(A, i).Value = A - 6
                                             Else
                                                 If Alanlar(i) = "Writing Score" Then
-                                                    extap.Cells(A, i).Value = .Fields(Degistir(i)).Value
-                                                    extap.Cells(A, i).NumberFormat = "#0.00"
+                                                    extap.Cells(A, i + mo).Value = .Fields(Degistir(i)).Value
+                                                    extap.Cells(A, i + mo).NumberFormat = "#0.00"
                                                 Else
                                                     If Degistir(i) = "xxtoppuan" Then
                                                         ' Builds a formula that adds every Writing Score
                                                         ' column of this row, e.g. slots 4 and 6 on row 5
-                                                        ' give "=SUM(D5+F5)". Oncel10 is read up to its
+                                                        ' give "=SUM(D5+F5)", each moved right past any
+                                                        ' answer grid before it. Oncel10 is read up to its
                                                         ' first zero, so with no Writing Score field no
                                                         ' formula is written.
                                                         kats = "=SUM("
                                                         For kt = 1 To 99
                                                             If Oncel10(kt) = 0 Then Exit For
-                                                            kats = kats + Sutunlar(Oncel10(kt)) + Trim(Str(A))
+                                                            kats = kats + Sutunlar(Oncel10(kt) + SutunKaymasi(Oncel10(kt))) + Trim(Str(A))
                                                             If Oncel10(kt + 1) = 0 Then
                                                                 kats = kats + ")"
                                                             Else
@@ -508,8 +515,8 @@ Partial Friend Class Ana
                                                         If kats = "=SUM(" Then
 
                                                         Else
-                                                            extap.Cells(A, i).Formula = kats
-                                                            extap.Cells(A, i).NumberFormat = "#0.00"
+                                                            extap.Cells(A, i + mo).Formula = kats
+                                                            extap.Cells(A, i + mo).NumberFormat = "#0.00"
                                                         End If
                                                     Else
                                                         If Degistir(i) = "zz" Then

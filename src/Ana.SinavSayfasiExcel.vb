@@ -249,8 +249,8 @@ Partial Friend Class Ana
             SinavDb.Close()
             Exit Sub
         End If
-        Err.Clear()
         If Err.Number > 0 Then
+            Err.Clear()
             MsgBox(DilKarsiligi(170))
         Else
             ' Excel create
@@ -259,6 +259,7 @@ Partial Friend Class Ana
             ' ExcelYazModul1 hands in one sheet of its workbook per exam.
             If IsNothing(Sayfa) Then
                 xlsapp = CreateObject("Excel.Application")
+                If xlsapp Is Nothing Then MsgBox(DilKarsiligi(170)) : SinavDb.Close() : Exit Sub
                 xlsapp.Visible = True
                 xlsBook = xlsapp.Workbooks.Add()
                 xlsSayfa = xlsBook.ActiveSheet

@@ -27,6 +27,7 @@ Partial Friend Class Ana
         Dim SonKolon As String
         Dim Ana_WorkSheet As Object
         Dim objExcel As Object
+        Dim xHata As String = ""
 
         Dim rs As Recordset
         rs = dbsOss.OpenRecordset("Frekans")
@@ -123,7 +124,9 @@ Partial Friend Class Ana
                             ' Alerts are off so SaveAs replaces an existing file of the same name
                             ' without asking.
                             Ana_Excel.DisplayAlerts = False
+                            Err.Clear()
                             Ana_WorkSheet.SaveAs(SonKolon)
+                            If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
                             Ana_Workbook.Close()
                         End If
                         ilk_kitap = .Fields("Kitap").Value
@@ -257,7 +260,9 @@ Partial Friend Class Ana
 
         SonKolon = My.Application.Info.DirectoryPath & "\" & SonKolon & "\" & SonKolon & ilk_sube & ilk_kitap & ".xlsx"
         Ana_Excel.DisplayAlerts = False
+        Err.Clear()
         Ana_WorkSheet.SaveAs(SonKolon)
+        If Err.Number <> 0 Then xHata = Trim(Str(Err.Number)) & " " & Err.Description
         Ana_Workbook.Close()
 
         If xAciklama = "" Then
@@ -268,8 +273,12 @@ Partial Friend Class Ana
         SonKolon = My.Application.Info.DirectoryPath & "\" & SonKolon
 
 
-        ' Reports the folder the workbooks went to.
-        MsgBox(DilKarsiligi(179) & " " & SonKolon)
+        ' Reports the folder the workbooks went to, or the last save that failed.
+        If xHata <> "" Then
+            MsgBox(xHata, MsgBoxStyle.OkOnly)
+        Else
+            MsgBox(DilKarsiligi(179) & " " & SonKolon)
+        End If
 
         objExcel = Nothing
         Ana_Excel = Nothing

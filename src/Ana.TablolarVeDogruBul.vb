@@ -200,14 +200,15 @@ Partial Friend Class Ana
 		X = 0
 		' Spaces and quotes separate answers in the student line; each quote counts half, so a
 		' quoted pair is one answer. For "AB" at question 1: P=1, X reaches 1 at position 4,
-		' CL=4-1+1=4, and the slice is the whole quoted text.
+		' CL=4-1+1=4, and the slice is the whole quoted text. For "A BC D" at question 2, Z is the
+		' space before it and CL=5-2=3, so the slice is " BC".
 		For II = Uzl To VB.Len(Ogrencininki) 'cevap satırında sıra geresenin konumu
 			If Mid(Ogrencininki, II, 1) = " " Then
-				Z = II
 				X = X + 1
 				If X <> CL Then
+					Z = II
 				Else
-					CL = II - Z + 1
+					CL = II - Z
 					Exit For
 				End If
 			Else

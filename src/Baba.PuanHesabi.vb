@@ -151,6 +151,7 @@ Partial Public Class Baba
 
     ''' <summary>
     ''' V120.1: Çoklu cevapta ayraç boşluktur; çift tırnak içindeki metin tek cevap sayılır.
+    ''' Son cevaptan sonra boşluk gerekmez.
     ''' </summary>
     Private Function CokluOgrenciCoz(raw As String, soruSayisi As Integer, satirNo As Integer, dersNo As Integer) As String()
         Dim parcalar As New List(Of String)
@@ -170,7 +171,8 @@ Partial Public Class Baba
                 aktif.Append(ch)
             End If
         Next
-        If aktif.Length > 0 OrElse tirnakAcik OrElse parcalar.Count <> soruSayisi Then
+        If aktif.Length > 0 Then parcalar.Add(aktif.ToString().Trim())
+        If tirnakAcik OrElse parcalar.Count <> soruSayisi Then
             Throw New InvalidDataException(String.Format(D(321, ""), satirNo, dersNo, soruSayisi))
         End If
         Return parcalar.ToArray()

@@ -189,12 +189,12 @@ Public NotInheritable Class GenelSinavKonuMaddePdfV119
 
     Private Shared Function DisplayFieldTitle(key As String, original As String, resolver As Func(Of Integer, String)) As String
         Dim k As String = key.ToUpperInvariant()
-        If k.EndsWith(":SORUSAYISI", StringComparison.Ordinal) Then Return L(71, "", resolver)
-        If k.EndsWith(":DOGRU", StringComparison.Ordinal) Then Return L(200, "", resolver)
-        If k.EndsWith(":BOS", StringComparison.Ordinal) Then Return L(201, "", resolver)
-        If k.EndsWith(":OGRENCICEVAP", StringComparison.Ordinal) Then Return L(74, "", resolver)
-        If k.EndsWith(":DOGRUCEVAP", StringComparison.Ordinal) Then Return L(106, "", resolver)
-        If k = "KAYIT:KITAPCIK" Then Return L(84, "", resolver)
+        If k.EndsWith(":SORUSAYISI", StringComparison.Ordinal) Then Return L(71, original, resolver)
+        If k.EndsWith(":DOGRU", StringComparison.Ordinal) Then Return L(200, original, resolver)
+        If k.EndsWith(":BOS", StringComparison.Ordinal) Then Return L(201, original, resolver)
+        If k.EndsWith(":OGRENCICEVAP", StringComparison.Ordinal) Then Return L(74, original, resolver)
+        If k.EndsWith(":DOGRUCEVAP", StringComparison.Ordinal) Then Return L(106, original, resolver)
+        If k = "KAYIT:KITAPCIK" Then Return L(84, original, resolver)
         Return original
     End Function
 
@@ -215,7 +215,7 @@ Public NotInheritable Class GenelSinavKonuMaddePdfV119
         p.Format.Font.Name = "Arial"
         p.Format.Font.Size = 9
         p.Format.Font.Color = Ink
-        p.AddFormattedText(L(84, "", resolver) & "  ", TextFormat.Bold)
+        p.AddFormattedText(L(84, "Kitapçık", resolver) & "  ", TextFormat.Bold)
 
         Dim v As FormattedText = p.AddFormattedText(booklet, TextFormat.Bold)
         v.Font.Color = Blue
@@ -478,7 +478,7 @@ Public NotInheritable Class GenelSinavKonuMaddePdfV119
             Next
 
             AddTitle(sec, "Konu – madde başarısı", 10)
-            Dim topicTable As Table = AddGrid(sec, New Double() {9.1, 1.3, 1.3, 1.3, 1.3, 3.7}, New String() {"Ders / Konu", L(71, "", resolver), "D", "Y", "B", "Başarı %"})
+            Dim topicTable As Table = AddGrid(sec, New Double() {9.1, 1.3, 1.3, 1.3, 1.3, 3.7}, New String() {"Ders / Konu", L(71, "Soru Sayısı", resolver), "D", "Y", "B", "Başarı %"})
             Dim byTopic As New SortedDictionary(Of String, Topic)(StringComparer.CurrentCulture)
             For Each lnk As Link In links
                 If Not st.Courses.ContainsKey(lnk.CourseNo) Then Continue For

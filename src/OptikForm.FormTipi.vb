@@ -253,6 +253,7 @@ LOOP_1:
 
                 ' A blank name never adds a new Kod_004 row.
                 If Trim(TextBox1.Text) = "" Then
+                    If Err.Number <> 0 Then MsgBox(Err.Description)
                     Exit Sub
                 End If
 
@@ -283,6 +284,8 @@ LOOP_1:
 
             End If
         End With
+        ' A save that failed anywhere is reported.
+        If Err.Number <> 0 Then MsgBox(Err.Description)
 
     End Sub
 

@@ -9,6 +9,8 @@ Public Class frmKonuExcelEsleme
 
     Public ReadOnly Sutunlar As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
     Public ReadOnly DersEslemeleri As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+    ' The course column whose values fill the course grid.
+    Private gosterilenDersSutunu As Integer = -1
 
     Public Sub New(fileName As String, examNo As String, Optional translate As Func(Of Integer, String) = Nothing)
         mappingResolver = translate
@@ -141,6 +143,7 @@ Public Class frmKonuExcelEsleme
         courseGrid.Rows.Clear()
         If Not selectedColumns.ContainsKey("DERS") Then Return
         Dim courseColumn As Integer = selectedColumns("DERS")
+        gosterilenDersSutunu = courseColumn
         Dim excelCourses As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         For Index As Integer = 1 To rows.Count - 1
             If courseColumn >= rows(Index).Count Then Continue For
@@ -172,6 +175,8 @@ Public Class frmKonuExcelEsleme
             End If
         Next
 
+        ' A course column changed since the grid was filled shows its own courses first.
+        If selectedColumns("DERS") <> gosterilenDersSutunu Then ShowCourses(sender, e) : Return
         courseGrid.EndEdit()
         For Each row As DataGridViewRow In courseGrid.Rows
             Dim excelCourse As String = Convert.ToString(row.Cells(0).Value)

@@ -137,7 +137,10 @@ Partial Public Class frmLogin303
             If index >= kaydedilmis.Length Then Return False
             If AscW(kaydedilmis(index)) <> AscW(girilen(i)) + 7 Then Return False
         Next
-        Return True
+        ' The slot after the last entered character must still hold the template, else the stored
+        ' password is longer.
+        Dim sonraki As Integer = 6 + 2 * girilen.Length
+        Return sonraki >= kaydedilmis.Length OrElse kaydedilmis(sonraki) = KodKalibi(sonraki)
     End Function
 
     Private Shared Function EskiSifrele(ByVal girilen As String) As String

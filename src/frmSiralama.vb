@@ -478,17 +478,17 @@ Public Class frmSiralama
                 wozelpuan = -9999 : wtoplamsirasay = 0 : wsirasay = 0
                 wozelsirala = ""
                 Sinav_Set = Nothing
-                ' The group key joins the field values as text, and a change in any of them starts
-                ' a new group.
+                ' The group key joins the field values as text, a tab between them, and a change in
+                ' any of them starts a new group.
                 Sinav_Set = CommonDB.OpenRecordset("Select * from " & wsinavtablosu & " Order By " & wsirsira(1) & "," & wsirsira(2) & ", sira" & J.ToString & "1")
 
                 With Sinav_Set
                     .MoveFirst()
-                    wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value
+                    wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value
                     While Not .EOF
-                        If wozelsirala <> .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value Then
+                        If wozelsirala <> .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value Then
                             wtoplamsirasay = 0 : wsirasay = 0 : wozelpuan = -9999
-                            wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value
+                            wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value
                         End If
                         .Edit() : wtoplamsirasay = wtoplamsirasay + 1
                         If Not .BOF Then
@@ -521,11 +521,11 @@ Public Class frmSiralama
 
                 With Sinav_Set
                     .MoveFirst()
-                    wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value
+                    wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value
                     While Not .EOF
-                        If wozelsirala <> .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value Then
+                        If wozelsirala <> .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value Then
                             wtoplamsirasay = 0 : wsirasay = 0 : wozelpuan = -9999
-                            wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value
+                            wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value
                         End If
                         .Edit() : wtoplamsirasay = wtoplamsirasay + 1
                         If Not .BOF Then
@@ -558,11 +558,11 @@ Public Class frmSiralama
 
                 With Sinav_Set
                     .MoveFirst()
-                    wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value & .Fields(wsirsira(4)).Value
+                    wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value & vbTab & .Fields(wsirsira(4)).Value
                     While Not .EOF
-                        If wozelsirala <> .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value & .Fields(wsirsira(4)).Value Then
+                        If wozelsirala <> .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value & vbTab & .Fields(wsirsira(4)).Value Then
                             wtoplamsirasay = 0 : wsirasay = 0 : wozelpuan = -9999
-                            wozelsirala = .Fields(wsirsira(1)).Value & .Fields(wsirsira(2)).Value & .Fields(wsirsira(3)).Value & .Fields(wsirsira(4)).Value
+                            wozelsirala = .Fields(wsirsira(1)).Value & vbTab & .Fields(wsirsira(2)).Value & vbTab & .Fields(wsirsira(3)).Value & vbTab & .Fields(wsirsira(4)).Value
                         End If
                         .Edit() : wtoplamsirasay = wtoplamsirasay + 1
                         If Not .BOF Then
@@ -587,7 +587,7 @@ Public Class frmSiralama
             End If
         Next
 
-        MessageBox.Show("Sıralama tamam")
+        If Err.Number <> 0 Then MessageBox.Show(Err.Description) Else MessageBox.Show("Sıralama tamam")
 
         '****************************************************************************************************
 

@@ -586,6 +586,8 @@ Devam1:
         If dbsExcel IsNot Nothing Then dbsExcel.Close()
         dbsExcel = Nothing
         rsVisual = Nothing
+        ' A record or field that could not be written is reported.
+        If Err.Number <> 0 Then MsgBox(Err.Description)
 		
 	End Sub
 

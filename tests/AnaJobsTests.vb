@@ -246,12 +246,13 @@ Public Class AnaJobsTests
     Public Sub ScoringTakesEachSheetsBookletElseTheBestFitAndMultiAnswers()
         ' Exam 93, DY 0 (10 points a right answer, 2.5 off a wrong one). MAT: booklet A ABCD, B DCBA;
         ' FEN: two multi-answer questions, AB and C. Oya marks booklet B; Tan none, so B fits best (kept as L).
+        ' Efe's answers are parted by spaces.
         Try
             O.Yap(Sub()
                       O.Tanimla("93", "0", {"MAT", "4", "10", "2.5", "0", False, "ABCD", "DCBA"}, {"FEN", "2", "10", "2.5", "0", True, "AB;C", "AB;C"})
-                      O.Degerlendir("OyaA01BDCBA""AB""""C""", "TanA01 DCBB""A""""D""")
+                      O.Degerlendir("OyaA01BDCBA""AB""""C""", "TanA01 DCBB""A""""D""", "EfeA01AABCDAB C ")
                   End Sub)
-            Assert.Equal("Oya|B|DCBA|4|0|40|AB;C|2|0|20|60,Tan|L|DCBb|3|1|27.5|A;d|0.5|1|2.5|30", Sira("Alan01 || '|' || E_KT || '|' || OgrCev1 || '|' || DersDog1 || '|' || DersYan1 || '|' || DersPuan1 || '|' || OgrCev2 || '|' || DersDog2 || '|' || DersYan2 || '|' || DersPuan2 || '|' || tt", "oss93"))
+            Assert.Equal("Efe|A|ABCD|4|0|40|AB;C|2|0|20|60,Oya|B|DCBA|4|0|40|AB;C|2|0|20|60,Tan|L|DCBb|3|1|27.5|A;d|0.5|1|2.5|30", Sira("Alan01 || '|' || E_KT || '|' || OgrCev1 || '|' || DersDog1 || '|' || DersYan1 || '|' || DersPuan1 || '|' || OgrCev2 || '|' || DersDog2 || '|' || DersYan2 || '|' || DersPuan2 || '|' || tt", "oss93"))
         Finally
             O.Yap(Sub() O.Sec("91"))
         End Try
@@ -288,6 +289,21 @@ Public Class AnaJobsTests
             Assert.Equal("100,100,100,75", Sira("toppuan"))
         Next
         Assert.True(O.Ana.sinav.Enabled)
+        ' By class and school: Ece (B, school 1) and Naz (B1, no school) are two groups.
+        Try
+            O.Sql("UPDATE oss91 SET Alan02 = CASE Alan01 WHEN 'Naz' THEN 'B1' ELSE Alan02 END, Alan03 = CASE Alan01 WHEN 'Ece' THEN '1' WHEN 'Naz' THEN '' ELSE Alan03 END")
+            O.Yap(Sub()
+                      O.Ana.SiralamaToolStripMenuItem.PerformClick()
+                      Dim f = Global.LanteLix.My.MyProject.Forms.frmSiralama
+                      f.ComboBox0.Text = "Sınıf" : f.ComboBox1.Text = "Okul" : f.RadioButton1.Checked = True
+                      AnaOturumu.Tikla(f.Button1)
+                      f.Close()
+                  End Sub)
+            Assert.Equal("1,1,1,1", Sira("sira13"))
+        Finally
+            O.Sql("UPDATE oss91 SET Alan02 = CASE Alan01 WHEN 'Naz' THEN 'B' ELSE Alan02 END, Alan03 = '01'")
+            O.Yap(Sub() O.Sirala("1"))
+        End Try
     End Sub
 
     <Fact>
@@ -487,6 +503,25 @@ Public Class AnaJobsTests
         For Each h In {"F2=5", "G2=Sınıf", "G6=B"}
             Assert.Contains(h, ozel)
         Next
+        ' A Writing Score and the Toplam Puan that adds it go after the grid too. With coefficients,
+        ' Naz's booklet G (no set of its own) takes booklet A's.
+        Dim onlu = Module1.OzelListe10
+        Try
+            O.Sql("UPDATE Kod_001 SET Alan04 = 'Writing Score' WHERE Sec_Kod = '1'")
+            O.Sql("UPDATE oss91 SET Alan04 = '7', E_KT = CASE Alan01 WHEN 'Naz' THEN 'G' WHEN 'Ece' THEN '' ELSE E_KT END")
+            O.Sql("UPDATE Kod_002 SET Alan01 = 'Kitapçık', Alan04 = 'Writing Score', Alan05 = 'Toplam Puan' WHERE Sec_Kod = '3'")
+            Module1.OzelListeKat = True : Module1.OzelListe10 = False
+            Dim ws = Rapor("Button11", Sub() O.Ana.List3.SelectedIndex = O.Ana.List3.FindString("3 - ")).Worksheet(1)
+            ozel = Hucreler(ws)
+            For Each h In {"A3=AB", "A6=G", "B6=20", "F6=0", "H6=7.00"}
+                Assert.Contains(h, ozel)
+            Next
+            Assert.Equal("SUM(H6)", ws.Cell("I6").FormulaA1)
+        Finally
+            Module1.OzelListeKat = False : Module1.OzelListe10 = onlu
+            O.Sql("UPDATE Kod_001 SET Alan04 = '0' WHERE Sec_Kod = '1'")
+            O.Sql("UPDATE oss91 SET E_KT = CASE Alan01 WHEN 'Naz' THEN 'A' WHEN 'Ece' THEN 'A' ELSE E_KT END")
+        End Try
     End Sub
 
     <Fact>
@@ -511,6 +546,18 @@ Public Class AnaJobsTests
         ' The lesson band stands over the lesson's columns on every sheet.
         Dim b = Hucreler(wb.Worksheets.First(Function(w) w.Name.StartsWith("B")))
         Assert.Contains("A8=Naz", b) : Assert.Contains("D5=TURKCE", a) : Assert.Contains("D5=TURKCE", b)
+        ' With the answer key, every sheet has exam 91's in the same column.
+        Dim anahtarli = O.Ana.CheckBox2.Checked
+        Try
+            wb = Rapor("Button19", Sub()
+                                       O.Ana.Combo2.Text = "Sınıf"
+                                       O.Ana.CheckBox2.Checked = False
+                                   End Sub)
+            Assert.Single(wb.Worksheets.Where(Function(w) w.Name <> "Sheet1").Select(Function(w) w.CellsUsed().First(Function(c) c.GetString() = "Cevaplar").Address.ToStringRelative()).Distinct())
+            Assert.Equal("ABCDE", wb.Worksheet(2).Cell("H5").GetString())
+        Finally
+            O.Ana.CheckBox2.Checked = anahtarli
+        End Try
     End Sub
 
     <Theory>
@@ -588,13 +635,16 @@ Public Class AnaJobsTests
                                f.Controls.OfType(Of TextBox).First().Text = "Naz"
                                CType(f.AcceptButton, Button).PerformClick()
                            End Sub
+        ' Exam 95 was never scored, so it has no table and adds no rows.
+        O.Sql("INSERT INTO sabit (S_NO, TARIH) VALUES ('95', '2000-01-15 00:00:00')")
         Try
             Dim gecmis = Hucreler(Rapor("Button21", Sub() O.Ana.CheckBox2.Checked = False).Worksheet(1))
-            Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=75.00", gecmis) : Assert.Contains("G7=91", gecmis)
+            Assert.Contains("A4=Toplam Sayı : 1", gecmis) : Assert.Contains("A7=Naz", gecmis) : Assert.Contains("E7=75.00", gecmis) : Assert.Contains("G7=91", gecmis)
             ' The answer key stands beside the exam column, not over it.
             Assert.Contains("H4=TURKCE", gecmis) : Assert.Contains("H5=A" & vbLf & "I5=ABCDE", gecmis)
         Finally
             AnaOturumu.Eylem = Nothing
+            O.Sql("DELETE FROM sabit WHERE S_NO = '95'")
         End Try
     End Sub
 

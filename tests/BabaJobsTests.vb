@@ -218,6 +218,8 @@ Public Class BabaJobsTests
             Using f As New frmLogin303()
                 DirectCast(Al(f, "txtPassword"), TextBox).Text = "123456"
                 Assert.Single(Yanitla(Sub() Cagir(f, "LoginOK", f, EventArgs.Empty)))
+                DirectCast(Al(f, "txtPassword"), TextBox).Text = "4"
+                Assert.Single(Yanitla(Sub() Cagir(f, "LoginOK", f, EventArgs.Empty)))
                 DirectCast(Al(f, "txtPassword"), TextBox).Text = "4321"
                 Assert.Empty(Yanitla(Sub() Cagir(f, "LoginOK", f, EventArgs.Empty)))
             End Using

@@ -182,10 +182,22 @@ Public Class OfficeJobTests
     <Fact>
     Public Sub KonuMaddeExceldenAktarilir()
         Dim dosya = KonuDosyasi()
+        ' The course and topic columns swapped before applying: the course list shows the new one first.
+        Dim listelenen As Object = Nothing
         Using f As New frmKonuMaddeModern(OfficeSinavi.No)
             DirectCast(Ekran.Alan(f, "txtFile"), TextBox).Text = dosya
             Ekran.Calistir(Sub() Ekran.Cagir(f, "Preview_Click", Nothing, EventArgs.Empty), Nothing,
-                           Sub(m) Ekran.Denetimler(Of Button)(m).First(Function(x) x.Text.StartsWith("Sütun")).PerformClick())
+                           Sub(m)
+                               Dim gridler = Ekran.Denetimler(Of DataGridView)(m)
+                               Dim uygula = Ekran.Denetimler(Of Button)(m).First(Function(x) x.Text.StartsWith("Sütun"))
+                               gridler(0).Rows(0).Cells(1).Value = "02 | KONU" : gridler(0).Rows(1).Cells(1).Value = "01 | DERS"
+                               uygula.PerformClick()
+                               listelenen = gridler(1).Rows(0).Cells(0).Value
+                               gridler(0).Rows(0).Cells(1).Value = "01 | DERS" : gridler(0).Rows(1).Cells(1).Value = "02 | KONU"
+                               uygula.PerformClick()
+                               uygula.PerformClick()
+                           End Sub)
+            Assert.Equal("Sözcükte Anlam", listelenen)
             Ekran.Cagir(f, "Save_Click", Nothing, EventArgs.Empty)
         End Using
         Assert.Equal("Sözcükte Anlam", OfficeSinavi.Deger("SELECT k.KonuAdi FROM KonuSoruEsleme m JOIN KonuSozlugu k ON k.KonuID=m.KonuID WHERE m.SinavNo=@s AND m.DersNo=1 AND m.Kitapcik='A' AND m.SoruNo=2"))

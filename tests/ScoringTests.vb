@@ -125,12 +125,14 @@ Public Class ScoringTests
         ' Sabitler keeps a key within the question count, so a multi-answer key comes in as imported.
         SinavKaydet("8002", 3, 0, {"Coklu:2:1"}, New Dictionary(Of String, String()))
         Sorgu("INSERT INTO CevapAnahtarlari VALUES('8002',1,'A','AB;C')")
-        Using b = Degerlendirme("8002", {"ALI  001AAB C ", "VELI 002AA C ", "AYSE 003AAC D "})
+        ' Can's last answer has no space after it.
+        Using b = Degerlendirme("8002", {"ALI  001AAB C ", "VELI 002AA C ", "AYSE 003AAC D ", "CAN  004AA C"})
             Assert.Empty(Yanitla(Sub() Cagir(b, "TransferDegerlendir", b, EventArgs.Empty)))
         End Using
         Assert.Equal(2, Sonuc("8002", 1, "ToplamDogru"))
         Assert.Equal(1.5, Sonuc("8002", 2, "ToplamDogru"))
         Assert.Equal(0.5, Sonuc("8002", 3, "ToplamDogru"))
+        Assert.Equal(1.5, Sonuc("8002", 4, "ToplamDogru"))
     End Sub
 
     <Fact>
